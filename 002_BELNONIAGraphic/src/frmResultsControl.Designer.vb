@@ -1,0 +1,66 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmResultsControl
+    Inherits System.Windows.Forms.Form
+
+    'Форма переопределяет dispose для очистки списка компонентов.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Является обязательной для конструктора форм Windows Forms
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents btn_Details As System.Windows.Forms.Button
+    Friend WithEvents btn_reinforcement As System.Windows.Forms.Button
+    Friend WithEvents btn_thorns As System.Windows.Forms.Button
+
+    'Примечание: следующая процедура является обязательной для конструктора форм Windows Forms
+    'Для ее изменения используйте конструктор форм Windows Form.  
+    'Не изменяйте ее в редакторе исходного кода.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmResultsControl))
+        Me.btn_Details = New System.Windows.Forms.Button()
+        Me.btn_reinforcement = New System.Windows.Forms.Button()
+        Me.btn_thorns = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'btn_Details
+        '
+        Me.btn_Details.BackColor = System.Drawing.SystemColors.ActiveCaption
+        resources.ApplyResources(Me.btn_Details, "btn_Details")
+        Me.btn_Details.Name = "btn_Details"
+        Me.btn_Details.UseVisualStyleBackColor = False
+        '
+        'btn_reinforcement
+        '
+        resources.ApplyResources(Me.btn_reinforcement, "btn_reinforcement")
+        Me.btn_reinforcement.Name = "btn_reinforcement"
+        Me.btn_reinforcement.UseVisualStyleBackColor = True
+        '
+        'btn_thorns
+        '
+        resources.ApplyResources(Me.btn_thorns, "btn_thorns")
+        Me.btn_thorns.Name = "btn_thorns"
+        Me.btn_thorns.UseVisualStyleBackColor = True
+        '
+        'frmResultsControl
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.White
+        Me.Controls.Add(Me.btn_Details)
+        Me.Controls.Add(Me.btn_reinforcement)
+        Me.Controls.Add(Me.btn_thorns)
+        Me.Name = "frmResultsControl"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmInput
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LoadPointDataGridView As System.Windows.Forms.DataGridView
+    Friend WithEvents LoadLinWorkOnButton As System.Windows.Forms.Button
+    Friend WithEvents LoadLinDeleteButton As System.Windows.Forms.Button
+    Friend WithEvents LoadLinAddButton As System.Windows.Forms.Button
+    Friend WithEvents LoadPointWorkOnButton As System.Windows.Forms.Button
+    Friend WithEvents ButtonLoadPointDelete As System.Windows.Forms.Button
+    Friend WithEvents LoadPointAddButton As System.Windows.Forms.Button
+    Friend WithEvents OptionBackButton As System.Windows.Forms.Button
+    Friend WithEvents GeometryForwardButton As System.Windows.Forms.Button
+    Friend WithEvents gBx_Options As System.Windows.Forms.GroupBox
+    Friend WithEvents DesignCodeImageList As System.Windows.Forms.ImageList
+    Friend WithEvents tp_armouring As System.Windows.Forms.TabPage
+    Friend WithEvents ReinforcementBackButton As System.Windows.Forms.Button
+    Friend WithEvents GeoCom2UnitKindComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents GeoCom1UnitKindComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents tp_general As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents DesignCodeComboBox As System.Windows.Forms.ImageCombo
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Line3D5 As SellaVia.Windows.Line3D
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents PositionTextBox As SellaVia.Windows.NumEditNL
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Line3D6 As SellaVia.Windows.Line3D
+    Friend WithEvents CountNumEdit As SellaVia.Windows.NumEditNL
+    Friend WithEvents CommentTextBox As SellaVia.Windows.NumEditNL
+    Friend WithEvents gpBx_UnitJointLengthMode As System.Windows.Forms.GroupBox
+    Friend WithEvents GeoUnitCalcModAutoButton As System.Windows.Forms.RadioButton
+    Friend WithEvents GeoUnitCalcModeManButton As System.Windows.Forms.RadioButton
+    Friend WithEvents GeometriesBackButton As System.Windows.Forms.Button
+    Friend WithEvents GenerallyForwardButton As System.Windows.Forms.Button
+    Friend WithEvents GeoUnitJointWidthComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents GeoBondReeinforceASX1TopLabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinforceASYTopLabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinforceASX2TopLabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom1ASX1NbILabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfASYLabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfASX2Label As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfASX1Label As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom2ASX1NbILabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom1ASZNbILabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom2ASYNbILabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom1ASX2NbILabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom2ASX2NbILabel As System.Windows.Forms.Label
+    Friend WithEvents GeoBondReeinfCom2ASX1NbIComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents GeoBondReeinfCom1ASX1DmComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents GeoBondReeinfCom1ASX1NbIComboBox1 As System.Windows.Forms.ComboBox
+End Class
