@@ -54,6 +54,11 @@ namespace SellaVia.Measurement
             }
         }
 
+        public void SetValue(TMeasureUnit unit, double value)
+        {
+            this[unit] = value;
+        }
+
         public static TMeasureType Create()
         {
             return new TMeasureType();
