@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmDetailCutAA
-    Inherits SellaVia.Windows.FormBaseDockMinMax
+    Inherits BELNONIA.Graphic.FormBaseDockMinMax
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
     <System.Diagnostics.DebuggerNonUserCode()> _
