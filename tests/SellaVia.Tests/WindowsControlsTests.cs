@@ -39,12 +39,15 @@ namespace SellaVia.Tests
             var count = new TypingNumEdit { ValueType = NumEditNL.EditType.Count };
             Assert.That(count.Type(CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator[0]), Is.False);
 
-            var real = new TypingNumEdit { ValueType = NumEditNL.EditType.real };
-            Assert.That(real.Type('-') && real.Type('3'), Is.True);
-            Assert.That(real.Value, Is.EqualTo(-3));
+            var integer = new TypingNumEdit { ValueType = NumEditNL.EditType.integer };
+            Assert.That(integer.Type('-') && integer.Type('3'), Is.True);
+            Assert.That(integer.Value, Is.EqualTo(-3));
 
-            real.Clear();
-            Assert.That(real.Value, Is.EqualTo(0));
+            integer.Clear();
+            Assert.That(integer.Value, Is.EqualTo(0));
+
+            var text = new TypingNumEdit { ValueType = NumEditNL.EditType.real };
+            Assert.That(text.Type('P') && text.Type('1'), Is.True);
         }
 
         [Test]

@@ -16,7 +16,10 @@ namespace SellaVia.Windows
         {
             /// <summary>A real number, not negative.</summary>
             positiv,
-            /// <summary>Any real number.</summary>
+            /// <summary>
+            /// Any text (the program's position name and comment boxes); Value holds its number when
+            /// the text reads as one.
+            /// </summary>
             real,
             /// <summary>Any whole number.</summary>
             integer,
@@ -81,12 +84,13 @@ namespace SellaVia.Windows
 
         /// <summary>
         /// Whether text is a number of ValueType or the start of one ("", "-", "3," …): a sign only
-        /// for real and integer, a decimal separator only for the real types.
+        /// for integer, a decimal separator only for positiv and Length; real takes any text.
         /// </summary>
         private bool IsNumberStart(string text)
         {
+            if (ValueType == EditType.real) return true;
             NumberFormatInfo format = CultureInfo.CurrentCulture.NumberFormat;
-            bool signed = ValueType == EditType.real || ValueType == EditType.integer;
+            bool signed = ValueType == EditType.integer;
             bool whole = ValueType == EditType.integer || ValueType == EditType.Count;
             string pattern = "^" + (signed ? "(" + Regex.Escape(format.NegativeSign) + ")?" : "") + "[0-9]*" +
                              (whole ? "" : "(" + Regex.Escape(format.NumberDecimalSeparator) + "[0-9]*)?") + "$";
