@@ -187,53 +187,6 @@ Public Class BELNONIADesignCodeAttribute
 End Class
 
 ''' <summary>
-''' Materialklasse für TestMaterial
-''' Projectspezifisch
-''' </summary>
-''' <remarks></remarks>
-<Serializable()>
-<TypeConverter(GetType(ExpandableObjectConverter))>
-Public Class Concrete
-    Inherits Object
-
-    Private mName As String
-    Private mEModul As Double
-
-    Public ReadOnly Property Name() As String
-        Get
-            Return mName
-        End Get
-    End Property
-    Public ReadOnly Property EModul() As Double
-        Get
-            Return mEModul
-        End Get
-    End Property
-
-    Public Sub New()
-        MyBase.New()
-    End Sub
-
-    Public Sub New(ByVal name As String, ByVal eModul As Double)
-        mName = name
-        mEModul = eModul
-    End Sub
-
-    Public Overrides Function ToString() As String
-        Return mName
-    End Function
-
-    Public Function ValueEquals(ByVal con As Concrete) As Boolean
-        If con Is Nothing Then Return False
-        ' Equal when names match and the moduli differ by less than 0.001. For example, 30000
-        ' and 30000.0005 are equal, while 30000.002 is not. A name of Nothing compares equal
-        ' to an empty name under VB string comparison.
-        Return Name = con.Name And Math.Abs(EModul - con.EModul) < 0.001
-    End Function
-
-End Class
-
-''' <summary>
 ''' Geometrie Recheneinstellungen
 ''' </summary>
 ''' <remarks></remarks>
