@@ -30,13 +30,13 @@ Public Class DIN10451DesignCode
 		Me.Concrete.Clear()
 
 		' Each entry pairs a strength class with its elastic modulus, e.g. C20/25 with 28800.
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C20/25", 28800))
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C25/30", 30500))
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C30/37", 31900))
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C35/45", 33300))
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C40/50", 34500))
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C45/55", 35700))
-		Me.Concrete.Add(New SellaVia.Common.Concrete("C50/60", 36800))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C20/25", 28800))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C25/30", 30500))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C30/37", 31900))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C35/45", 33300))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C40/50", 34500))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C45/55", 35700))
+		Me.Concrete.Add(New BELNONIA.Project.Concrete("C50/60", 36800))
 
 		' Selectable bar diameters; this list goes beyond 16 to include 20 and 25.
 		_BarDiameterList.Add(8)

@@ -2,13 +2,15 @@ using System.Globalization;
 using System.Text;
 using System.Xml;
 
-namespace SellaVia
+namespace SellaVia.XML
 {
     /// <summary>
     /// Helpers for the XML fragments of the project file: one element per value, the value(s) in
-    /// attributes.
+    /// attributes. A VB module, so that VB reaches its members as XML.ValueString (through the
+    /// namespace) and, after Imports SellaVia.XML, unqualified.
     /// </summary>
-    public static class XML
+    [Microsoft.VisualBasic.CompilerServices.StandardModule]
+    public static class XMLFunctions
     {
         /// <summary>
         /// Returns &lt;name value="…"/&gt; with the value XML-escaped.

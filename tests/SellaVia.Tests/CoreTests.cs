@@ -8,6 +8,7 @@ using System.Threading;
 using System.Windows.Forms;
 using System.Xml;
 using NUnit.Framework;
+using SellaVia.XML;
 
 namespace SellaVia.Tests
 {
@@ -57,25 +58,25 @@ namespace SellaVia.Tests
             try
             {
                 Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
-                string written = XML.ValueString("Position", new[] { "value", text, "width", 1234.5.ToString("0.##") })
-                                 + XML.ValueString("Count", "1.5")
-                                 + XML.ValueString("Form", "Square");
+                string written = XMLFunctions.ValueString("Position", new[] { "value", text, "width", 1234.5.ToString("0.##") })
+                                 + XMLFunctions.ValueString("Count", "1.5")
+                                 + XMLFunctions.ValueString("Form", "Square");
                 var doc = new XmlDocument();
                 doc.LoadXml("<root>" + written + "</root>");
                 XmlNode position = doc.DocumentElement.SelectSingleNode("Position");
 
                 Thread.CurrentThread.CurrentCulture = new CultureInfo("en-US");
-                Assert.That(XML.GetAttributes(position, "value", ""), Is.EqualTo(text));
-                Assert.That(XML.GetAttributes(position, "width", 0.0), Is.EqualTo(1234.5));
+                Assert.That(XMLFunctions.GetAttributes(position, "value", ""), Is.EqualTo(text));
+                Assert.That(XMLFunctions.GetAttributes(position, "width", 0.0), Is.EqualTo(1234.5));
 
                 Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
-                Assert.That(XML.GetAttributes(doc.DocumentElement.SelectSingleNode("Count"), "value", 0.0), Is.EqualTo(1.5));
-                Assert.That(XML.GetAttributes(position, "Value", -1.0), Is.EqualTo(-1.0));
-                Assert.That(XML.GetAttributes(position, "value", 3), Is.EqualTo(3));
-                Assert.That(XML.GetAttributes(doc.DocumentElement.SelectSingleNode("Missing"), "value", 2), Is.EqualTo(2));
+                Assert.That(XMLFunctions.GetAttributes(doc.DocumentElement.SelectSingleNode("Count"), "value", 0.0), Is.EqualTo(1.5));
+                Assert.That(XMLFunctions.GetAttributes(position, "Value", -1.0), Is.EqualTo(-1.0));
+                Assert.That(XMLFunctions.GetAttributes(position, "value", 3), Is.EqualTo(3));
+                Assert.That(XMLFunctions.GetAttributes(doc.DocumentElement.SelectSingleNode("Missing"), "value", 2), Is.EqualTo(2));
 
-                Assert.That(XML.ParseEnum(doc.DocumentElement, "Form", "value", Shape.Round), Is.EqualTo(Shape.Square));
-                Assert.That(XML.ParseEnum(position, "value", Shape.Round), Is.EqualTo(Shape.Round));
+                Assert.That(XMLFunctions.ParseEnum(doc.DocumentElement, "Form", "value", Shape.Round), Is.EqualTo(Shape.Square));
+                Assert.That(XMLFunctions.ParseEnum(position, "value", Shape.Round), Is.EqualTo(Shape.Round));
             }
             finally
             {
@@ -93,7 +94,7 @@ namespace SellaVia.Tests
         [Test]
         public void ImagesAndStringsLoadFromTheResources()
         {
-            var resources = new ResourceManager("SellaVia.Resources", typeof(XML).Assembly);
+            var resources = new ResourceManager("SellaVia.Resources", typeof(Setting).Assembly);
             Assert.That(resources.GetString("SaveChanges"), Is.EqualTo("Änderungen speichern?"));
             Assert.That(resources.GetObject("Dalnono_Logo"), Is.InstanceOf<Bitmap>());
             Assert.That(resources.GetObject("Meldator_L_Tuna_weiß"), Is.InstanceOf<Icon>());
