@@ -84,7 +84,7 @@ Public Class PagePrintingPartList
                 'Die erste Zeile und Spalte sind Fix und farbig hinterlegt
                 table.ColorFixed = System.Drawing.Color.FromArgb(192, 192, 255)
                 If Me._PrintOptions.ColorBlackWhite Then
-                    table.ColorFixed = SellaVia.ViewGraphic.Geo.ConvertColorToBlackWhite(table.ColorFixed)
+                    table.ColorFixed = SellaVia.Math.Geo.ConvertColorToBlackWhite(table.ColorFixed)
                 End If
             End If
 
@@ -206,7 +206,7 @@ Public Class PagePrintingPartList
                 'Die erste Zeile und Spalte sind Fix und farbig hinterlegt
                 table.ColorFixed = System.Drawing.Color.FromArgb(192, 192, 255)
                 If Me._PrintOptions.ColorBlackWhite Then
-                    table.ColorFixed = SellaVia.ViewGraphic.Geo.ConvertColorToBlackWhite(table.ColorFixed)
+                    table.ColorFixed = SellaVia.Math.Geo.ConvertColorToBlackWhite(table.ColorFixed)
                 End If
             End If
 

@@ -526,7 +526,7 @@ Public Class PagePrintingResults
             Else
                 tab.ColorFixed = Color.FromArgb(192, 192, 255)
                 If _PrintOptions.ColorBlackWhite Then
-                    tab.ColorFixed = Geo.ConvertColorToBlackWhite(tab.ColorFixed)
+                    tab.ColorFixed = SellaVia.Math.Geo.ConvertColorToBlackWhite(tab.ColorFixed)
                 End If
             End If
 
@@ -675,7 +675,7 @@ Public Class PagePrintingResults
             Else
                 tab.ColorFixed = Color.FromArgb(192, 192, 255)
                 If _PrintOptions.ColorBlackWhite Then
-                    tab.ColorFixed = Geo.ConvertColorToBlackWhite(tab.ColorFixed)
+                    tab.ColorFixed = SellaVia.Math.Geo.ConvertColorToBlackWhite(tab.ColorFixed)
                 End If
             End If
 
