@@ -74,8 +74,8 @@ namespace SellaVia.Windows
         {
             if (!char.IsControl(e.KeyChar))
             {
-                int start = Math.Min(SelectionStart, TextLength);
-                int length = Math.Min(SelectionLength, TextLength - start);
+                int start = System.Math.Min(SelectionStart, TextLength);
+                int length = System.Math.Min(SelectionLength, TextLength - start);
                 string text = Text.Remove(start, length).Insert(start, e.KeyChar.ToString());
                 if (!IsNumberStart(text)) e.Handled = true;
             }
