@@ -399,7 +399,7 @@ End Class
 ''' frequently registered with the PropertyTypeRegistry.
 ''' </summary>
 ''' <remarks></remarks>
-Public Class DescriptionAttribute
+Friend Class DescriptionAttribute
     Inherits Attribute
 
 #Region "Fields"

@@ -144,7 +144,7 @@ Public Class BELNONIADesignCode
         RaiseEvent DesignCodeChanged(Me, System.EventArgs.Empty)
     End Sub
 
-    Public ReadOnly Property Item(ByVal designCode As String) As SellaVia.Common.IDesignCode Implements IDesignCodeService.Item
+    Public ReadOnly Property Item(ByVal designCode As String) As SellaVia.Common.IDesignCode Implements IDesignCodeService.Item, BELNONIA.Interfaces.Service.IBelnoniaDesignCodeService.Item
         Get
             For i As Integer = 0 To mAvailableCodes.Count - 1
                 If mAvailableCodes(i).ID = designCode Then

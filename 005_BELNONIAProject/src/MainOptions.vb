@@ -88,7 +88,7 @@ Public Class MainOptions
         End Set
     End Property
 
-    Public Property AutoReinforcementFactory As AutoReinforcementFactoryType Implements IMainOptions.AutoReinforcementFactory
+    Public Property AutoReinforcementFactory As AutoReinforcementFactoryType
         Get
             Return _AutoReinforcementFactory
         End Get

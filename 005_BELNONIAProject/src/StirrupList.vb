@@ -51,7 +51,7 @@ Public Class StirrupList
     End Get
   End Property
 
-  Public ReadOnly Property Item(index As Integer) As Interfaces.IStirrup Implements Interfaces.IStirrupList.Item
+  Default Public ReadOnly Property Item(index As Integer) As Interfaces.IStirrup Implements Interfaces.IStirrupList.Item
     Get
       Return _List(index)
     End Get

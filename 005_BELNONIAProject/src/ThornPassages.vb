@@ -18,10 +18,10 @@ Public Class ThornPassages
     Private _EndPoint As Measurement.Linear = MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create()
     Private _th_string As String = ""
 
-    Public Event PropertyChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs) Implements ComponentModel.INotifyPropertyChanged.PropertyChanged
+    Public Event PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs) Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Protected Sub OnPropertyChanged(ByVal info As String)
         ' Listeners get the type name as a prefix, e.g. "ThornPassages.EndPoint".
-        RaiseEvent PropertyChanged(Me, New ComponentModel.PropertyChangedEventArgs(String.Format("{0}.{1}", Me.GetType.Name, info)))
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(String.Format("{0}.{1}", Me.GetType.Name, info)))
     End Sub
     Public Sub New()
 

@@ -1,7 +1,6 @@
 Imports System.Text
 Imports System.IO
 Imports SellaVia.Data
-Imports BELNONIA.Project.Interfaces
 Imports System.ComponentModel
 Imports SellaVia.Measurement
 Imports System.Runtime.Serialization.Formatters.Binary

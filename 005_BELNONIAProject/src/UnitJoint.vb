@@ -67,8 +67,8 @@ End Sub
 ''' it. The Description text is the display label, so "ohne" shows as "None".
 ''' </summary>
 Enum FireResistanceType
-  <Description("F120")> F120
-  <Description("None")> ohne
+  <SellaVia.Description("F120")> F120
+  <SellaVia.Description("None")> ohne
 End Enum
 
 #Region "Public Interface"

@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Runtime.CompilerServices
-Imports BELNONIA.Project.Interfaces
 Imports SellaVia
 Imports SellaVia.Common
 Imports System.Runtime.Serialization.Formatters.Binary

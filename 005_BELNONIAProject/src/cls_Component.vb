@@ -6,7 +6,7 @@ Imports SellaVia.Measurement
 
 <Serializable()>
 Public Class Component
-    Implements System.ICloneable, ComponentModel.INotifyPropertyChanged, SellaVia.Data.iDataXMLValues, SellaVia.Common.IModel
+    Implements System.ICloneable, System.ComponentModel.INotifyPropertyChanged, SellaVia.Data.iDataXMLValues, SellaVia.Common.IModel
 
 
     Private _len As New Measurement.Linear()
@@ -291,7 +291,7 @@ End Class
 ''' </summary>
 <Serializable()>
 Public Class Geometry
-    Implements Data.iDataXMLValues, ComponentModel.INotifyPropertyChanged, SellaVia.Common.IModel
+    Implements Data.iDataXMLValues, System.ComponentModel.INotifyPropertyChanged, SellaVia.Common.IModel
 
 
     Private _Component1 As New Component

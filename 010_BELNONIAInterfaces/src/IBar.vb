@@ -34,4 +34,5 @@ End Interface
 Public Enum Situation
     up = 0
     down = 1
+    Normal = 2
 End Enum

@@ -46,4 +46,14 @@ Public Enum UnitKind
     <SellaVia.Description("JoistSideEnum")> JoistSide = 3
     <SellaVia.Description("SupportEnum")> Support = 4
     <SellaVia.Description("FreeEnum")> Free = 5
+    Element
+    Insert
+    Bar
+    Sheeting
+    Rib
+    BottomFlangeConnection
+    MiddleConnection
+    TopFlange
+    Web
+    WebColumn
 End Enum

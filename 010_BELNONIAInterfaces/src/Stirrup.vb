@@ -66,4 +66,5 @@ Public Enum StirrupFormType
     BarDown = 13
     closed = 14
     openWithHook = 15
+    EShape = 16
 End Enum
