@@ -37,7 +37,7 @@ namespace SellaVia.Tests
                     if (bitmap.GetPixel(x, y).GetBrightness() < 0.5f)
                     {
                         float mm = x / PixelsPerMm;
-                        range = range == null ? new[] { mm, mm } : new[] { Math.Min(range[0], mm), Math.Max(range[1], mm) };
+                        range = range == null ? new[] { mm, mm } : new[] { System.Math.Min(range[0], mm), System.Math.Max(range[1], mm) };
                     }
             return range;
         }

@@ -4,7 +4,7 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.Globalization;
 using System.Text;
-using SellaVia.Data;
+using SellaVia.Common;
 
 namespace SellaVia
 {
@@ -101,14 +101,14 @@ namespace SellaVia
             _client = new RectangleF(_frame.Left + Gap, _frame.Top + HeaderHeight + Gap,
                 _frame.Width - 2 * Gap, _frame.Height - HeaderHeight - FooterHeight - 2 * Gap);
             _heightRow = _font.GetHeight(25.4f);
-            _rowsPerPage = Math.Max(1, (int)(_client.Height / _heightRow));
+            _rowsPerPage = System.Math.Max(1, (int)(_client.Height / _heightRow));
             Row = 0;
         }
 
         /// <summary>The page (from 1) on which a row lies.</summary>
         public int PageOfRow(int row)
         {
-            return (int)Math.Floor((double)row / _rowsPerPage) + 1;
+            return (int)System.Math.Floor((double)row / _rowsPerPage) + 1;
         }
 
         /// <summary>Moves Row to the first row of the next page.</summary>
@@ -120,7 +120,7 @@ namespace SellaVia
         /// <summary>Moves Row to the first row that starts at or below y (mm) on the current row's page.</summary>
         public void SetRowAtCurrentY(float y)
         {
-            Row = FirstRow(PageOfRow(Row)) + (int)Math.Ceiling((y - _client.Top) / _heightRow - 0.001f);
+            Row = FirstRow(PageOfRow(Row)) + (int)System.Math.Ceiling((y - _client.Top) / _heightRow - 0.001f);
         }
 
         /// <summary>Leaves an empty row: Row moves on by one.</summary>
@@ -234,7 +234,7 @@ namespace SellaVia
             Millimeter(g);
             if (keepAspectRatio)
             {
-                float scale = Math.Min(dest.Width / img.Width, dest.Height / img.Height);
+                float scale = System.Math.Min(dest.Width / img.Width, dest.Height / img.Height);
                 var size = new SizeF(img.Width * scale, img.Height * scale);
                 dest = new RectangleF(dest.X + (dest.Width - size.Width) / 2, dest.Y + (dest.Height - size.Height) / 2, size.Width, size.Height);
             }
@@ -269,8 +269,8 @@ namespace SellaVia
             Millimeter(g);
             float kx = g.DpiX / 25.4f;
             float ky = g.DpiY / 25.4f;
-            double diagonal = Math.Sqrt(_client.Width * _client.Width + _client.Height * _client.Height);
-            float angle = (float)(Math.Atan2(_client.Height * ky, _client.Width * kx) * 180 / Math.PI);
+            double diagonal = System.Math.Sqrt(_client.Width * _client.Width + _client.Height * _client.Height);
+            float angle = (float)(System.Math.Atan2(_client.Height * ky, _client.Width * kx) * 180 / System.Math.PI);
             float size;
             using (var probe = new Font(_font.FontFamily, 40f, FontStyle.Bold))
             {

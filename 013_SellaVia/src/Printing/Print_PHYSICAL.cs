@@ -70,7 +70,7 @@ namespace SellaVia
 
         private static int ToHundredths(int mm)
         {
-            return (int)Math.Round(mm / MmPerHundredthInch);
+            return (int)System.Math.Round(mm / MmPerHundredthInch);
         }
     }
 }
