@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports SellaVia.ViewGraphic
 Imports BELNONIA.Project
+Imports SellaVia.Measurement.Linear
 
 ''' <summary>
 ''' Draws cut A-A: the hatched joint band, both members, the thorn seen from the side, stirrups and
@@ -97,7 +98,7 @@ Public Class DetailCutAA
 
 
         If _StirrupList1.Count > 0 Then
-            _stirrDat1.Diameter = _StirrupList1(0).Diameter
+            _stirrDat1.Diameter(mm) = _StirrupList1(0).Diameter(mm)
         End If
 
         _locPicture.Add(_comp1det)
@@ -105,7 +106,7 @@ Public Class DetailCutAA
 
 
         If _StirrupList2.Count > 0 Then
-            _stirrDat2.Diameter = _StirrupList2(0).Diameter
+            _stirrDat2.Diameter(mm) = _StirrupList2(0).Diameter(mm)
         End If
 
         If _actCalcList IsNot Nothing Then
@@ -144,7 +145,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y - _Comp_CCfront1
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y + _Comp_CCfront1
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st14
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.closed
 
                         _isreinfO = True
                         _isreinfU = True
@@ -162,7 +163,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st4
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.BarLeftRight
 
 
                         _isreinfO = False
@@ -179,7 +180,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y + _Comp_CCfront1
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st1
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.openAbove
 
 
                         _isreinfO = False
@@ -196,7 +197,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y - _Comp_CCfront1
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st3
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.openDown
 
 
                         _isreinfO = True
@@ -222,7 +223,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y - _Comp_CCfront1
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y + _Comp_CCfront1
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st0
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.openLeft
 
                         _isreinfO = True
                         _isreinfU = True
@@ -238,7 +239,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st11
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.BarRight
 
 
                         _isreinfO = False
@@ -254,7 +255,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y + _Comp_CCfront1
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st6
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.BarRightDown
 
 
                         _isreinfO = False
@@ -270,7 +271,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove1.Y = _Comp1pLeftAbove.Y - _Comp_CCfront1
                         ReinfRightDown1.X = _Comp1pRightDown.X - _Comp_CCfront1
                         ReinfRightDown1.Y = _Comp1pRightDown.Y
-                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.st9
+                        _stirrDat1.StirrupForm = Interfaces.StirrupFormType.BarLeftAbove
 
 
                         _isreinfO = True
@@ -283,7 +284,7 @@ Public Class DetailCutAA
             End If
 
 
-            _Pos = ApplicationServices.GetInstance().GetService(GetType(SellaVia.Common.IViewController)).Model
+            _Pos = CType(ApplicationServices.GetInstance().GetService(GetType(SellaVia.Common.IViewController)), SellaVia.Common.IViewController).Model
             ' Only these design code strings draw member 1's reinforcement and anchorage; any
             ' other code leaves the member bare. _Pos must be assigned first, because the
             ' anchorage routines read _Pos.Geometry.
@@ -325,7 +326,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y - _Comp_CCfront2
                         ReinfRightDown2.X = _Comp2pRightDown.X - _Comp_CCfront2
                         ReinfRightDown2.Y = _Comp2pRightDown.Y + _Comp_CCfront2
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st14
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.closed
 
                         _isreinfO = True
                         _isreinfU = True
@@ -340,7 +341,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y
                         ReinfRightDown2.X = _Comp2pRightDown.X - _Comp_CCfront2
                         ReinfRightDown2.Y = _Comp2pRightDown.Y
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st4
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.BarLeftRight
 
 
                         _isreinfO = False
@@ -355,7 +356,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y
                         ReinfRightDown2.X = _Comp2pRightDown.X - _Comp_CCfront2
                         ReinfRightDown2.Y = _Comp2pRightDown.Y + _Comp_CCfront2
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st1
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.openAbove
 
                         _isreinfO = False
                         _isreinfU = True
@@ -369,7 +370,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y - _Comp_CCfront2
                         ReinfRightDown2.X = _Comp2pRightDown.X - _Comp_CCfront2
                         ReinfRightDown2.Y = _Comp2pRightDown.Y
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st3
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.openDown
 
 
                         _isreinfO = True
@@ -393,7 +394,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y - _Comp_CCfront2
                         ReinfRightDown2.X = _Comp2pRightDown.X
                         ReinfRightDown2.Y = _Comp2pRightDown.Y + _Comp_CCfront2
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st2
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.openRight
 
                         _isreinfO = True
                         _isreinfU = True
@@ -408,7 +409,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y
                         ReinfRightDown2.X = _Comp2pRightDown.X
                         ReinfRightDown2.Y = _Comp2pRightDown.Y
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st10
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.BarLeft
 
                         _isreinfO = False
                         _isreinfU = False
@@ -422,7 +423,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y
                         ReinfRightDown2.X = _Comp2pRightDown.X
                         ReinfRightDown2.Y = _Comp2pRightDown.Y + _Comp_CCfront2
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st7
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.BarLeftDown
 
                         _isreinfO = False
                         _isreinfU = True
@@ -436,7 +437,7 @@ Public Class DetailCutAA
                         ReinfLeftAbove2.Y = _Comp2pLeftAbove.Y - _Comp_CCfront2
                         ReinfRightDown2.X = _Comp2pRightDown.X
                         ReinfRightDown2.Y = _Comp2pRightDown.Y
-                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.st8
+                        _stirrDat2.StirrupForm = Interfaces.StirrupFormType.BarRightAbove
 
                         _isreinfO = True
                         _isreinfU = False
@@ -447,7 +448,7 @@ Public Class DetailCutAA
 
             End If
 
-            _Pos = ApplicationServices.GetInstance().GetService(GetType(SellaVia.Common.IViewController)).Model
+            _Pos = CType(ApplicationServices.GetInstance().GetService(GetType(SellaVia.Common.IViewController)), SellaVia.Common.IViewController).Model
             ' As for member 1, a design code not listed here draws no reinforcement, anchorage or
             ' height dimension for member 2.
             Select Case _Pos.GeneralStatements.DesignCode
@@ -502,7 +503,7 @@ Public Class DetailCutAA
         End If
 
         Dim locdiameter As Double
-        locdiameter = _ReinfAgExpansion(0).Diameter
+        locdiameter = _ReinfAgExpansion(0).Diameter(mm)
 
 
         Select Case _ReinfCase_Bt1
@@ -588,7 +589,7 @@ Public Class DetailCutAA
     Private Sub paintBearing_Bt1(ByVal ReinfLeftAbove1 As vp_Point, ByVal ReinfRightDown1 As vp_Point, ByVal ZOrderComp1 As Integer)
 
         Dim locdiameter As Double
-        locdiameter = _ReinfAgExpansion(0).Diameter
+        locdiameter = _ReinfAgExpansion(0).Diameter(mm)
 
 
         Select Case _ReinfCase_Bt1
@@ -815,26 +816,26 @@ Public Class DetailCutAA
         _stirrupGraph.PosAnchorPoint.YDraw = -5
 
 
-        ' Forms st7, st13, st1 and st6 label at PosAnchorPoint1, the other listed forms at
+        ' Forms BarLeftDown, BarDown, openAbove and BarRightDown label at PosAnchorPoint1, the other listed forms at
         ' PosAnchorPoint. Any form not listed leaves the anchor list empty.
         Select Case _stirrDat1.StirrupForm
-            Case Interfaces.StirrupFormType.st5, Interfaces.StirrupFormType.st10, Interfaces.StirrupFormType.st12
+            Case Interfaces.StirrupFormType.BarAboveDown, Interfaces.StirrupFormType.BarLeft, Interfaces.StirrupFormType.BarAbove
                 _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint.Clone)
-            Case Interfaces.StirrupFormType.st4, Interfaces.StirrupFormType.st9, Interfaces.StirrupFormType.st11
+            Case Interfaces.StirrupFormType.BarLeftRight, Interfaces.StirrupFormType.BarLeftAbove, Interfaces.StirrupFormType.BarRight
                 _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint.Clone)
-            Case Interfaces.StirrupFormType.st3, Interfaces.StirrupFormType.st8, Interfaces.StirrupFormType.st14
+            Case Interfaces.StirrupFormType.openDown, Interfaces.StirrupFormType.BarRightAbove, Interfaces.StirrupFormType.closed
                 _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint.Clone)
-            Case Interfaces.StirrupFormType.st0, Interfaces.StirrupFormType.st2, Interfaces.StirrupFormType.st15
+            Case Interfaces.StirrupFormType.openLeft, Interfaces.StirrupFormType.openRight, Interfaces.StirrupFormType.openWithHook
                 _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint.Clone)
-            Case Interfaces.StirrupFormType.st7, Interfaces.StirrupFormType.st13
+            Case Interfaces.StirrupFormType.BarLeftDown, Interfaces.StirrupFormType.BarDown
                 _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint1.Clone)
-            Case Interfaces.StirrupFormType.st1, Interfaces.StirrupFormType.st6
+            Case Interfaces.StirrupFormType.openAbove, Interfaces.StirrupFormType.BarRightDown
                 _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint1.Clone)
         End Select
 
         ' Position numbers: 1 for these stirrups, 4 for member 2 stirrups, 2 and 3 for member 1
         ' bars, and 5 and 6 for member 2 bars.
-        _PosText.SetValue(_locPicture.Viewport, _AnchorPointList, 1, _stirrDat1.Diameter, _StirrupList1.Count.ToString, "Asx")
+        _PosText.SetValue(_locPicture.Viewport, _AnchorPointList, 1, _stirrDat1.Diameter(mm), _StirrupList1.Count.ToString, "Asx")
 
 
     End Sub
@@ -925,7 +926,7 @@ Public Class DetailCutAA
         _stirrupGraph.PosAnchorPoint.XDraw = 1
         _AnchorPointList.Add(_stirrupGraph.PosAnchorPoint1.Clone) 'Ankerpunkt in rechte Obere Ecke vom Bügel
 
-        _PosText.SetValue(_locPicture.Viewport, _AnchorPointList, 4, _stirrDat2.Diameter, _StirrupList2.Count.ToString, "Asx")
+        _PosText.SetValue(_locPicture.Viewport, _AnchorPointList, 4, _stirrDat2.Diameter(mm), _StirrupList2.Count.ToString, "Asx")
     End Sub
     Private Sub paintB_Max_line_Bt2PL()
 
@@ -1019,12 +1020,12 @@ Public Class DetailCutAA
         Dim locBarPosition As New vp_Point
         ' Centre height is the inner top edge minus the stirrup diameter minus the bar radius. For
         ' example, 500 - 10 - 8 = 492 for a 16 mm bar.
-        locBarPosition.Y = LeftAbove.Y - _StirrupList1(0).Diameter - _BarList1(0).Diameter / 2
+        locBarPosition.Y = LeftAbove.Y - _StirrupList1(0).Diameter(mm) - _BarList1(0).Diameter(mm) / 2
         locBarPosition.XDraw = -5
         locBarPosition.YDraw = -5
         ' This holds half the first bar's diameter. Every circle uses it, and the label gets it
         ' doubled back.
-        Dim locBarDiameter As Single = BarList(0).Diameter / 2
+        Dim locBarDiameter As Single = BarList(0).Diameter(mm) / 2
         Dim Bar As vp_Circle
 
         Dim PosText As ReinfPositionText
@@ -1035,7 +1036,7 @@ Public Class DetailCutAA
                 ' Bars are laid out leftwards from the inner right edge. With rightDown.X 370, a
                 ' stirrup diameter of 10, StirrupCornerDistance 40 and a bar diameter of 20, the
                 ' centre is at 370 - 10 - 40 - 10 = 310.
-                locBarPosition.X = rightDown.X - _StirrupList1(0).Diameter - BarList(i).StirrupCornerDistance - BarList(i).Diameter / 2
+                locBarPosition.X = rightDown.X - _StirrupList1(0).Diameter(mm) - BarList(i).StirrupCornerDistance(mm) - BarList(i).Diameter(mm) / 2
                 ' A bar whose centre would fall at or left of LeftAbove.X is not drawn. The label
                 ' count still uses BarList.Count, so it can exceed the number of circles drawn.
                 If LeftAbove.X < locBarPosition.X Then
@@ -1061,17 +1062,17 @@ Public Class DetailCutAA
     Private Sub paintBars1U(ByVal BarList As Project.BarList, ByVal LeftAbove As vp_Point, ByVal rightDown As vp_Point)
         Dim locBarPosition As New vp_Point
         ' Centre height is the inner bottom edge plus the stirrup diameter plus the bar radius.
-        locBarPosition.Y = rightDown.Y + _StirrupList1(0).Diameter + _BarList1(0).Diameter / 2
+        locBarPosition.Y = rightDown.Y + _StirrupList1(0).Diameter(mm) + _BarList1(0).Diameter(mm) / 2
         locBarPosition.XDraw = -5
         locBarPosition.YDraw = -7
-        Dim locBarDiameter As Single = BarList(0).Diameter / 2
+        Dim locBarDiameter As Single = BarList(0).Diameter(mm) / 2
         Dim Bar As vp_Circle
 
         Dim PosText As ReinfPositionText
         Dim TextAnchorPointList As New List(Of vp_Point)
         If _BarList1.Count > 0 Then
             For i = 0 To (BarList.Count - 1)
-                locBarPosition.X = rightDown.X - _StirrupList1(0).Diameter - BarList(i).StirrupCornerDistance - BarList(i).Diameter / 2
+                locBarPosition.X = rightDown.X - _StirrupList1(0).Diameter(mm) - BarList(i).StirrupCornerDistance(mm) - BarList(i).Diameter(mm) / 2
                 If LeftAbove.X < locBarPosition.X Then
                     Bar = New vp_Circle
                     _locPicture.Add(Bar)
@@ -1095,10 +1096,10 @@ Public Class DetailCutAA
         If (BarList Is Nothing) OrElse (BarList.Count < 1) OrElse (_StirrupList2 Is Nothing) OrElse (_StirrupList2.Count < 1) Then Exit Sub
 
         Dim locBarPosition As New vp_Point
-        locBarPosition.Y = LeftAbove.Y - _StirrupList2(0).Diameter - BarList(0).Diameter / 2
+        locBarPosition.Y = LeftAbove.Y - _StirrupList2(0).Diameter(mm) - BarList(0).Diameter(mm) / 2
         locBarPosition.XDraw = 4
         locBarPosition.YDraw = -5
-        Dim locBarDiameter As Single = BarList(0).Diameter / 2
+        Dim locBarDiameter As Single = BarList(0).Diameter(mm) / 2
         Dim Bar As vp_Circle
 
         Dim PosText As ReinfPositionText
@@ -1108,7 +1109,7 @@ Public Class DetailCutAA
                 ' Member 2 bars are laid out rightwards from the inner left edge. With LeftAbove.X
                 ' 630, a stirrup diameter of 10, StirrupCornerDistance 40 and a bar diameter of
                 ' 20, the centre is at 630 + 10 + 40 + 10 = 690.
-                locBarPosition.X = LeftAbove.X + _StirrupList2(0).Diameter + BarList(i).StirrupCornerDistance + BarList(i).Diameter / 2
+                locBarPosition.X = LeftAbove.X + _StirrupList2(0).Diameter(mm) + BarList(i).StirrupCornerDistance(mm) + BarList(i).Diameter(mm) / 2
                 ' A bar whose centre would fall at or right of rightDown.X is not drawn, but it
                 ' still counts in the label.
                 If rightDown.X > locBarPosition.X Then
@@ -1134,17 +1135,17 @@ Public Class DetailCutAA
         If (_StirrupList2 Is Nothing) OrElse (_StirrupList2.Count < 1) OrElse (BarList Is Nothing) OrElse (BarList.Count < 1) Then Exit Sub
 
         Dim locBarPosition As New vp_Point
-        locBarPosition.Y = rightDown.Y + _StirrupList2(0).Diameter + BarList(0).Diameter / 2
+        locBarPosition.Y = rightDown.Y + _StirrupList2(0).Diameter(mm) + BarList(0).Diameter(mm) / 2
         locBarPosition.XDraw = 4
         locBarPosition.YDraw = -7
-        Dim locBarDiameter As Single = BarList(0).Diameter / 2
+        Dim locBarDiameter As Single = BarList(0).Diameter(mm) / 2
         Dim Bar As vp_Circle
 
         Dim PosText As ReinfPositionText
         Dim TextAnchorPointList As New List(Of vp_Point)
 
         For i = 0 To (BarList.Count - 1)
-            locBarPosition.X = LeftAbove.X + _StirrupList2(0).Diameter + BarList(i).StirrupCornerDistance + BarList(i).Diameter / 2
+            locBarPosition.X = LeftAbove.X + _StirrupList2(0).Diameter(mm) + BarList(i).StirrupCornerDistance(mm) + BarList(i).Diameter(mm) / 2
             If rightDown.X > locBarPosition.X Then
                 Bar = New vp_Circle
                 _locPicture.Add(Bar)

@@ -581,15 +581,15 @@ Public MustInherit Class DetailReinfBase
         _b_max_Bt1 = _actvalues1.b_max.Value(Linear.mm)
         _b_max_Bt2 = _actvalues2.b_max.Value(Linear.mm)
         Select Case _DatComp1.ConstrUnitKind
-            Case UnitKind.Dowell
+            Case UnitKind.Slab
                 _ReinfCase_Bt1 = ReinfCases.normal
-            Case UnitKind.Jointseal
+            Case UnitKind.WallSide
                 _ReinfCase_Bt1 = ReinfCases.withoutAsx2
-            Case UnitKind.Expand
+            Case UnitKind.WallFace
                 _ReinfCase_Bt1 = ReinfCases.normal
-            Case UnitKind.ExpandWithoutAsx2
+            Case UnitKind.JoistSide
                 _ReinfCase_Bt1 = ReinfCases.AsyStirrup
-            Case UnitKind.Precomp
+            Case UnitKind.Support
                 ' The concrete resistance is compared with the absolute shear, so the sign of
                 ' V_existing does not matter. Only a strictly greater resistance keeps
                 ' OnlyDefault; equality already adds open stirrups and bars.
@@ -599,7 +599,7 @@ Public MustInherit Class DetailReinfBase
                     _ReinfCase_Bt1 = ReinfCases.AsXstirrupOpenAsyBar
                 End If
 
-            Case UnitKind.Precompr
+            Case UnitKind.Free
                 If _actvalues1.F_Rd_c.Value(Pointload.kN) > Math.Abs(_actThorn.V_existing.Value(Pointload.kN)) Then
                     _ReinfCase_Bt1 = ReinfCases.AsyStirrupOpen
                 Else
@@ -610,17 +610,17 @@ Public MustInherit Class DetailReinfBase
 
         ' Component 2 takes its case from the unit kind alone, without a resistance check.
         Select Case _DatComp2.ConstrUnitKind
-            Case UnitKind.Dowell
+            Case UnitKind.Slab
                 _ReinfCase_Bt2 = ReinfCases.normal
-            Case UnitKind.Jointseal
+            Case UnitKind.WallSide
                 _ReinfCase_Bt2 = ReinfCases.withoutAsx2
-            Case UnitKind.Expand
+            Case UnitKind.WallFace
                 _ReinfCase_Bt2 = ReinfCases.normal
-            Case UnitKind.ExpandWithoutAsx2
+            Case UnitKind.JoistSide
                 _ReinfCase_Bt2 = ReinfCases.AsyStirrup
-            Case UnitKind.Precomp
+            Case UnitKind.Support
                 _ReinfCase_Bt2 = ReinfCases.OnlyDefault
-            Case UnitKind.Precompr
+            Case UnitKind.Free
                 _ReinfCase_Bt2 = ReinfCases.AsyStirrupOpen
         End Select
         ' Cover plus 1.5 times d_m. Example: cover 30 and d_m 200 give 330 mm.
@@ -639,13 +639,13 @@ Public MustInherit Class DetailReinfBase
         _b_max_Bt1 = _actvalues1.b_max.Value(Linear.mm)
         _b_max_Bt2 = _actvalues2.b_max.Value(Linear.mm)
         Select Case _DatComp1.ConstrUnitKind
-            Case UnitKind.Dowell
+            Case UnitKind.Slab
                 _ReinfCase_Bt1 = ReinfCases.normal
-            Case UnitKind.Jointseal
+            Case UnitKind.WallSide
                 _ReinfCase_Bt1 = ReinfCases.withoutAsx2
-            Case UnitKind.Expand
+            Case UnitKind.WallFace
                 _ReinfCase_Bt1 = ReinfCases.normal
-            Case UnitKind.ExpandWithoutAsx2
+            Case UnitKind.JoistSide
                 ' Unlike the PL path, here ExpandWithoutAsx2 on component 1 also depends on
                 ' the resistance check.
                 If _actvalues1.Vrd_c0.Value(Pointload.kN) > Math.Abs(_actThorn.V_existing.Value(Pointload.kN)) Then
@@ -654,14 +654,14 @@ Public MustInherit Class DetailReinfBase
                     _ReinfCase_Bt1 = ReinfCases.AsXstirrupOpenAsyStirrup
 
                 End If
-            Case UnitKind.Precomp
+            Case UnitKind.Support
                 If _actvalues1.Vrd_c0.Value(Pointload.kN) > Math.Abs(_actThorn.V_existing.Value(Pointload.kN)) Then
                     _ReinfCase_Bt1 = ReinfCases.OnlyDefault
                 Else
                     _ReinfCase_Bt1 = ReinfCases.AsXstirrupOpenAsyBar
                 End If
 
-            Case UnitKind.Precompr
+            Case UnitKind.Free
                 If _actvalues1.Vrd_c0.Value(Pointload.kN) > Math.Abs(_actThorn.V_existing.Value(Pointload.kN)) Then
                     _ReinfCase_Bt1 = ReinfCases.AsyStirrupOpen
                 Else
@@ -671,17 +671,17 @@ Public MustInherit Class DetailReinfBase
         End Select
 
         Select Case _DatComp2.ConstrUnitKind
-            Case UnitKind.Dowell
+            Case UnitKind.Slab
                 _ReinfCase_Bt2 = ReinfCases.normal
-            Case UnitKind.Jointseal
+            Case UnitKind.WallSide
                 _ReinfCase_Bt2 = ReinfCases.withoutAsx2
-            Case UnitKind.Expand
+            Case UnitKind.WallFace
                 _ReinfCase_Bt2 = ReinfCases.normal
-            Case UnitKind.ExpandWithoutAsx2
+            Case UnitKind.JoistSide
                 _ReinfCase_Bt2 = ReinfCases.AsyStirrup
-            Case UnitKind.Precomp
+            Case UnitKind.Support
                 _ReinfCase_Bt2 = ReinfCases.OnlyDefault
-            Case UnitKind.Precompr
+            Case UnitKind.Free
                 _ReinfCase_Bt2 = ReinfCases.AsyStirrupOpen
         End Select
         _c_nomPlus1_5DM_Bt1 = _Comp_CCfront1 + _actvalues1.comp_d_m.Value(Linear.mm) * 1.5

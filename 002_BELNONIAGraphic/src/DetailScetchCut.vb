@@ -219,7 +219,7 @@ Public Class DetailScetchCut
                 Case ReinfCases.AsyStirrup
                     ' The stirrup form must be set before paintStirrups1, which passes
                     ' _stirrDat1 to the stirrup graphic.
-                    _stirrDat1.StirrupForm = StirrupFormType.ungleichschenkelig
+                    _stirrDat1.StirrupForm = StirrupFormType.closed
                     paintStirrups1(_ReinfAgExpansion, _ReinfLeftAbove, _ReinfRightDown)
                     paintBars1default(_defaultBarList1, _ReinfLeftAbove, _ReinfRightDown)
                 Case ReinfCases.AsXstirrupOpenAsyStirrup
@@ -228,11 +228,11 @@ Public Class DetailScetchCut
                     ' 40 to 260.
                     Dim dummLeftAbove As New vp_Point(_ReinfLeftAbove.X + as_dia, _ReinfLeftAbove.Y)
                     Dim dummRightdown As New vp_Point(_ReinfRightDown.X - as_dia, _ReinfRightDown.Y)
-                    _stirrDat1.StirrupForm = StirrupFormType.ungleichschenkelig
+                    _stirrDat1.StirrupForm = StirrupFormType.closed
                     paintStirrups1(_ReinfAgExpansion, _ReinfLeftAbove, _ReinfRightDown)
                     paintStirrups(_StirrupList1, dummLeftAbove, dummRightdown, True)
                 Case ReinfCases.AsyStirrupOpen
-                    _stirrDat1.StirrupForm = StirrupFormType.offen
+                    _stirrDat1.StirrupForm = StirrupFormType.openLeft
                     paintStirrups1(_ReinfAgExpansion, _ReinfLeftAbove, _ReinfRightDown)
                     paintBars1defaultWall(_defaultBarList1, _ReinfLeftAbove, _ReinfRightDown)
                 Case ReinfCases.AsXstirrupOpenAsyStirrupopen
@@ -240,7 +240,7 @@ Public Class DetailScetchCut
                     ' Asy stirrup.
                     Dim dummLeftAbove As New vp_Point(_ReinfLeftAbove.X, _ReinfLeftAbove.Y)
                     Dim dummRightdown As New vp_Point(_ReinfRightDown.X - as_dia, _ReinfRightDown.Y)
-                    _stirrDat1.StirrupForm = StirrupFormType.offen
+                    _stirrDat1.StirrupForm = StirrupFormType.openLeft
                     paintStirrups1(_ReinfAgExpansion, _ReinfLeftAbove, _ReinfRightDown)
                     paintStirrups(_StirrupList1, dummLeftAbove, dummRightdown, True)
             End Select

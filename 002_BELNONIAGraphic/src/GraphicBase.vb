@@ -41,8 +41,8 @@ Public MustInherit Class GraphicBase
     Protected _UJ_V_AreaRight As Double
     Protected _UJpRightDown As New vp_Point
     Protected _UJpLeftAbove As New vp_Point
-    Protected _DatComp1 As Component
-    Protected _DatComp2 As Component
+    Protected _DatComp1 As Project.Component
+    Protected _DatComp2 As Project.Component
     Protected _DatUnitJ1 As UnitJoint
 
     Protected _Bounds As New vp_Rectangle
@@ -68,6 +68,10 @@ Public MustInherit Class GraphicBase
         <SellaVia.Description("Dorn mit der meisten Bewehrung im Bauteil 2")> mostReinfThorn_Bt2
         <SellaVia.Description("ausgelastetster Dorn")> ThornWithHighestLoadDegree
         <SellaVia.Description("meist belasteter Dorn")> ThornWithHighestLoad
+        ' Names of the printed report: the thorns of component 1 and 2, and the comparison cut.
+        Thrust_1 = mostReinfThorn_Bt1
+        Thrust_2 = mostReinfThorn_Bt2
+        Comparison_4 = ThornWithHighestLoad
     End Enum
 
 #Region "Kontruktor"
@@ -281,7 +285,7 @@ Public MustInherit Class GraphicBase
         End If
     End Sub
 
-    Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs) Implements IModel.PropertyChanged
+    Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs) Implements IView.ModelPropertyChanged
 
         ' One notification can carry several property names joined by "|"; each name is
         ' handled in turn, so one event may refresh more than once.

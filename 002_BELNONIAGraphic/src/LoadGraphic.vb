@@ -57,9 +57,9 @@ Public Class LineLoadGraphic
         Dim LineLoad As vp_Dimensional_Line
         Dim StartX As Double = 0.0
         Dim StartY As Double
-        ' Chosen so that -LLPosY equals -(_hight2() + _U_JDY), the y value of _Comp2's
+        ' Chosen so that -LLPosY equals -(_hight2 + _U_JDY), the y value of _Comp2's
         ' outer edge, which is where the first dimension chain is drawn.
-        Dim LLPosY As Double = _U_JDY + MyBase._hight2()
+        Dim LLPosY As Double = _U_JDY + MyBase._hight2
         Dim Load1 As Double
         Dim Load2 As Double
         Dim MaxLoad As Double
@@ -78,11 +78,11 @@ Public Class LineLoadGraphic
         ' created again on every pass.
         MyBase._locPicture.Clear()
         MyBase._locPicture.Add(_Comp2)
-        _Comp2.SetValue(0.0# + _U_JDX, -(_hight2() + _U_JDY), MyBase._length2() + _U_JDX, -_U_JDY)
+        _Comp2.SetValue(0.0# + _U_JDX, -(_hight2 + _U_JDY), MyBase._length2 + _U_JDX, -_U_JDY)
         _Comp2.FillColor() = Color.SteelBlue
         _Comp2.LineStyle = Drawing2D.DashStyle.Solid
         MyBase._locPicture.Add(_Comp1)
-        _Comp1.SetValue(0.0#, -MyBase._hight1(), MyBase._length1(), 0)
+        _Comp1.SetValue(0.0#, -MyBase._hight1, MyBase._length1, 0)
         _Comp1.FillColor() = Color.Transparent
         _Comp1.LineStyle = Drawing2D.DashStyle.Dash
 
@@ -208,8 +208,8 @@ Public Class LineLoadGraphic
                 LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
                 LineLoad.MLFakt = _FactDimLine + 0.7
                 _locPicture.Add(LineLoad)
-                ' Closes the row's chain at the right end of _Comp2 (_length2() + _U_JDX).
-                LineLoad.SetValue(StartX, -LLPosY, MyBase._length2() + _U_JDX, -LLPosY, "")
+                ' Closes the row's chain at the right end of _Comp2 (_length2 + _U_JDX).
+                LineLoad.SetValue(StartX, -LLPosY, MyBase._length2 + _U_JDX, -LLPosY, "")
                 _locPicture.Reset()
                 ' Each row gets its own chain, pushed outward by the height of the last
                 ' dimension line drawn.
@@ -218,11 +218,11 @@ Public Class LineLoadGraphic
             Next Ebene
         Else
             ' An empty load list still gets one dimension line covering the full length
-            ' from 0 to _length2() + _U_JDX.
+            ' from 0 to _length2 + _U_JDX.
             LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
             LineLoad.MLFakt = _FactDimLine + 0.7
             _locPicture.Add(LineLoad)
-            LineLoad.SetValue(StartX, -LLPosY, MyBase._length2() + _U_JDX, -LLPosY, "")
+            LineLoad.SetValue(StartX, -LLPosY, MyBase._length2 + _U_JDX, -LLPosY, "")
             _locPicture.Reset()
         End If
     End Sub
@@ -276,7 +276,7 @@ Public Class LoadGraphic
         Dim PointLoadSymbol As SellaVia.ViewGraphic.vp_PointLoad
         Dim StartX As Double = 0.0
         Dim StartY As Double
-        Dim LPosY As Double = _U_JDY + MyBase._hight2()
+        Dim LPosY As Double = _U_JDY + MyBase._hight2
         Dim Load1 As Double
         Dim Load2 As Double
         Dim MaxLoad As Double
@@ -292,11 +292,11 @@ Public Class LoadGraphic
 
         MyBase._locPicture.Clear()
         MyBase._locPicture.Add(_Comp2)
-        _Comp2.SetValue(0.0# + _U_JDX, -(_hight2() + _U_JDY), MyBase._length2() + _U_JDX, -_U_JDY)
+        _Comp2.SetValue(0.0# + _U_JDX, -(_hight2 + _U_JDY), MyBase._length2 + _U_JDX, -_U_JDY)
         _Comp2.FillColor() = Color.SteelBlue
         _Comp2.LineStyle = Drawing2D.DashStyle.Solid
         MyBase._locPicture.Add(_Comp1)
-        _Comp1.SetValue(0.0#, -MyBase._hight1(), MyBase._length1(), 0)
+        _Comp1.SetValue(0.0#, -MyBase._hight1, MyBase._length1, 0)
         _Comp1.FillColor() = Color.Transparent
         _Comp1.LineStyle = Drawing2D.DashStyle.Dash
 
@@ -367,7 +367,7 @@ Public Class LoadGraphic
                     LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
                     LineLoad.MLFakt = _FactDimLine + 0.7
                     _locPicture.Add(LineLoad)
-                    LineLoad.SetValue(StartX, -LPosY, MyBase._length2() + _U_JDX, -LPosY, "")
+                    LineLoad.SetValue(StartX, -LPosY, MyBase._length2 + _U_JDX, -LPosY, "")
                     ' Moves the distributed-load chains past the point-load chain so the
                     ' two do not overlap.
                     LPosY += LineLoad.Height()
@@ -473,7 +473,7 @@ Public Class LoadGraphic
                         LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
                         LineLoad.MLFakt = _FactDimLine + 0.7
                         _locPicture.Add(LineLoad)
-                        LineLoad.SetValue(StartX, -LPosY, MyBase._length2() + _U_JDX, -LPosY, "")
+                        LineLoad.SetValue(StartX, -LPosY, MyBase._length2 + _U_JDX, -LPosY, "")
                         _locPicture.Reset()
                         LPosY += LineLoad.Height
                         StartY += 300.0 * _FactComp
@@ -482,7 +482,7 @@ Public Class LoadGraphic
                     LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
                     LineLoad.MLFakt = _FactDimLine + 0.7
                     _locPicture.Add(LineLoad)
-                    LineLoad.SetValue(StartX, -LPosY, MyBase._length2() + _U_JDX, -LPosY, "")
+                    LineLoad.SetValue(StartX, -LPosY, MyBase._length2 + _U_JDX, -LPosY, "")
                 End If
             End If
         End If

@@ -70,38 +70,37 @@ Public Class ReinfGraphic : Inherits vp_Polygon
             _BasisPoint = BasisPoint
             _Height = Height
             _Width = Width
-            ' The open forms map as open00 Left, open01 Above, open02 Right and open03 Down. The
-            ' order of these Case lines does not follow the numbers.
+            ' The order of these Case lines does not follow the enum values.
             Select Case stirrdat.StirrupForm
-                Case Interfaces.StirrupFormType.AboveDown
+                Case Interfaces.StirrupFormType.BarAboveDown
                     AboveDown()
-                Case Interfaces.StirrupFormType.Above
+                Case Interfaces.StirrupFormType.BarAbove
                     Above()
-                Case Interfaces.StirrupFormType.Down
+                Case Interfaces.StirrupFormType.BarDown
                     Down()
-                Case Interfaces.StirrupFormType.Left
+                Case Interfaces.StirrupFormType.BarLeft
                     Left()
-                Case Interfaces.StirrupFormType.LeftAbove
+                Case Interfaces.StirrupFormType.BarLeftAbove
                     LeftAbove()
-                Case Interfaces.StirrupFormType.LeftDown
+                Case Interfaces.StirrupFormType.BarLeftDown
                     LeftDown()
-                Case Interfaces.StirrupFormType.LeftRight
+                Case Interfaces.StirrupFormType.BarLeftRight
                     LeftRight()
-                Case Interfaces.StirrupFormType.Right
+                Case Interfaces.StirrupFormType.BarRight
                     Right()
-                Case Interfaces.StirrupFormType.RightAbove
+                Case Interfaces.StirrupFormType.BarRightAbove
                     RightAbove()
-                Case Interfaces.StirrupFormType.RightDown
+                Case Interfaces.StirrupFormType.BarRightDown
                     RightDown()
-                Case Interfaces.StirrupFormType.Closed
+                Case Interfaces.StirrupFormType.closed
                     drawClosed()
-                Case Interfaces.StirrupFormType.open01
+                Case Interfaces.StirrupFormType.openAbove
                     drawOpenAbove()
-                Case Interfaces.StirrupFormType.open03
+                Case Interfaces.StirrupFormType.openDown
                     drawOpenDown()
-                Case Interfaces.StirrupFormType.open00
+                Case Interfaces.StirrupFormType.openLeft
                     drawOpenLeft()
-                Case Interfaces.StirrupFormType.open02
+                Case Interfaces.StirrupFormType.openRight
                     drawOpenRight()
             End Select
 

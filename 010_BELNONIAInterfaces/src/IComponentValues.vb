@@ -56,4 +56,6 @@ Public Enum UnitKind
     TopFlange
     Web
     WebColumn
+    ' Named by 002's detail cuts (the anchorage line of metric members).
+    Metric
 End Enum
