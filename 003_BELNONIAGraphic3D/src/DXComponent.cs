@@ -119,7 +119,7 @@ namespace BELNONIA.Graphic3D
             if (_DataComponent == null) return;
             float width = (float)_DataComponent.get_Width(SellaVia.Measurement.Linear.mm);
             float hight = (float)_DataComponent.get_Hight(SellaVia.Measurement.Linear.mm);
-            float length = (float)_DataComponent.get_len(SellaVia.Measurement.Linear.mm);
+            float length = (float)_DataComponent[SellaVia.Measurement.Linear.mm];
             // The joint is read without a null check, so a component set with a null UnitJoint
             // fails here.
             float jointWidth = (float)_DataUnitJoint.get_Width(SellaVia.Measurement.Linear.mm);

@@ -9,6 +9,7 @@ using Microsoft.DirectX.Direct3D;
 
 using SellaVia.DirectX;
 using SellaVia.Common;
+using SellaVia.Common.Model;
 using SellaVia.Measurement;
 using SellaVia.Localization;
 using BELNONIA.Project;

@@ -41,7 +41,7 @@ namespace BELNONIA.Graphic3D
             // null, so callers must check it.
             try
             {
-                _GraphicWindow = new View3D();
+                _GraphicWindow = new ViewDX();
             }
             catch (Exception)
             {

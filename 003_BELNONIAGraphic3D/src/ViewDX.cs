@@ -12,7 +12,8 @@ using SellaVia.Windows;
 using SellaVia.Windows.Contracts;
 using SellaVia.Measurement;
 
-using SellaVia.DirectX.Camera;
+using static SellaVia.DirectX.Camera;
+using View = SellaVia.DirectX.Camera.View;
 using BELNONIA.Graphic3D.Ressources;
 
 namespace BELNONIA.Graphic3D
@@ -943,6 +944,15 @@ namespace BELNONIA.Graphic3D
 
         }
         private Control locDockControl = null;
+
+        /// <summary>
+        /// Shows or hides the maximise/restore button, as the docked 2-D panes do.
+        /// </summary>
+        public bool Dockabled
+        {
+            get { return dockMinMaxControl1.Visible; }
+            set { dockMinMaxControl1.Visible = value; }
+        }
         /// <summary>
         /// This starts as LayoutMaximized, which must match the DockState given to
         /// dockMinMaxControl1 in InitializeComponent, or the first toggle will show the wrong icon.

@@ -108,11 +108,11 @@ namespace BELNONIA.Graphic3D.ViewModels
 
             leftBox.Width = belnoniaPosition.Geometry.Component1.get_Width(Linear.mm);
             leftBox.Height = belnoniaPosition.Geometry.Component1.get_Hight(Linear.mm);
-            leftBox.Length = belnoniaPosition.Geometry.Component1.get_len(Linear.mm);
+            leftBox.Length = belnoniaPosition.Geometry.Component1[Linear.mm];
 
             rightBox.Width = belnoniaPosition.Geometry.Component2.get_Width(Linear.mm);
             rightBox.Height = belnoniaPosition.Geometry.Component2.get_Hight(Linear.mm);
-            rightBox.Length = belnoniaPosition.Geometry.Component2.get_len(Linear.mm);
+            rightBox.Length = belnoniaPosition.Geometry.Component2[Linear.mm];
 
             // Both boxes sit on X either side of the joint gap. Example: widths 300, joint 20 give
             // left centre -160 and right 160, leaving a 20 gap between inner faces at ±10.
