@@ -33,7 +33,7 @@ Partial Class frmResults
         Me.splCt_Results = New System.Windows.Forms.SplitContainer()
         Me.splCt_ResultGraphic = New System.Windows.Forms.SplitContainer()
         Me.splCt_CarryUnitJointDetail = New System.Windows.Forms.SplitContainer()
-        Me.dgv_simpleSolutions = New System.Windows.Forms.DataGridView()
+        Me.dgv_simpleSolutions = New ValueSortedDataGridView()
         Me.Index = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.choosed_solution = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.th_number = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -119,7 +119,7 @@ Partial Class frmResults
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         Me.th_type.DefaultCellStyle = DataGridViewCellStyle3
         resources.ApplyResources(Me.th_type, "th_type")
-        Me.th_type.Name = "th_type"
+        Me.th_type.Name = "Th_type"
         Me.th_type.ReadOnly = True
         '
         'Vrd_trag
@@ -146,7 +146,7 @@ Partial Class frmResults
         DataGridViewCellStyle6.Format = "0.0 %"
         Me.degreeOfLoad.DefaultCellStyle = DataGridViewCellStyle6
         resources.ApplyResources(Me.degreeOfLoad, "degreeOfLoad")
-        Me.degreeOfLoad.Name = "degreeOfLoad"
+        Me.degreeOfLoad.Name = "DegreeOfLoad"
         Me.degreeOfLoad.ReadOnly = True
         '
         'cost_Index

@@ -33,7 +33,6 @@ Partial Class frmUnitJointDetail
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
 
 
 End Class
