@@ -650,32 +650,33 @@ Partial Public Class GeometryGuard
         GuardInfoListManager(locTestWorkOrder, minErrorExaminer(_minlength, _BT1_length))
     End Sub
     ''' <summary>
-    ''' Limits by kind: Beam, Lintel, Thorn and Column are flagged above 4, Wall below 2 and
-    ''' wallConsole below 4. A zero height gives Infinity, or NaN if the length is also zero, and
-    ''' both count as above a max limit.
+    ''' Limits by kind: Bar (the beam; its three repeated branches were Lintel, Thorn and Column
+    ''' of an older UnitKind) is flagged above 4, WallFace (the wall) below 2 and WallSide (the wall
+    ''' console) below 4; Free is the undefined kind. A zero height gives Infinity, or NaN if the
+    ''' length is also zero, and both count as above a max limit.
     ''' </summary>
     Public Sub BT1_examineLengthToHight()
         Select Case _BT1_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Beam
+            Case UnitKind.Free
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
             ' A Slab with a ratio above 2 and up to 4 is reclassified as Beam in the model, with
             ' no entry added. _BT1_Kind keeps Slab until setComponentData runs again.
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT1_length / _BT1_hight) Then
                     If maxErrorExaminer(4, _BT1_length / _BT1_hight) Then
-                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.Beam
+                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.Bar
                     End If
                 End If
-            Case UnitKind.Lintel
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            Case UnitKind.Thorn
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            Case UnitKind.Column
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            Case UnitKind.Wall
+            Case UnitKind.WallFace
                 GuardInfoListManager(_BT1_lengthToHightLowTWO, minErrorExaminer(2, _BT1_length / _BT1_hight))
-            Case UnitKind.wallConsole
+            Case UnitKind.WallSide
                 GuardInfoListManager(_BT1_lengthToHightLowTWO, minErrorExaminer(4, _BT1_length / _BT1_hight))
             Case Else
 
@@ -688,23 +689,23 @@ Partial Public Class GeometryGuard
     Public Sub BT2_examineLengthToHight()
 
         Select Case _BT2_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Beam
+            Case UnitKind.Free
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT2_Length / _BT2_hight) Then
                     If maxErrorExaminer(4, _BT2_Length / _BT2_hight) Then
-                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.Beam
+                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.Bar
                     End If
                 End If
-            Case UnitKind.Lintel
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
-            Case UnitKind.Thorn
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
-            Case UnitKind.Column
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
-            Case UnitKind.Wall
-            Case UnitKind.wallConsole
+            Case UnitKind.WallFace
+            Case UnitKind.WallSide
                 GuardInfoListManager(_BT2_lengthToHightLowTWO, minErrorExaminer(4, _BT2_Length / _BT2_hight))
             Case Else
 
@@ -718,23 +719,23 @@ Partial Public Class GeometryGuard
     Public Sub BT1_examineWidthToHight()
 
         Select Case _BT1_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Beam
+            Case UnitKind.Free
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT1_width / _BT1_hight) Then
                     If maxErrorExaminer(4, _BT1_width / _BT1_hight) Then
-                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.Beam
+                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.Bar
                     End If
                 End If
-            Case UnitKind.Lintel
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
-            Case UnitKind.Thorn
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
-            Case UnitKind.Column
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
-            Case UnitKind.Wall
-            Case UnitKind.wallConsole
+            Case UnitKind.WallFace
+            Case UnitKind.WallSide
                 GuardInfoListManager(_BT1_WidthLowToHightTWO, minErrorExaminer(4, _BT1_width / _BT1_hight))
             Case Else
 
@@ -743,23 +744,23 @@ Partial Public Class GeometryGuard
     End Sub
     Public Sub BT2_examineWidthToHight()
         Select Case _BT2_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Beam
+            Case UnitKind.Free
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT2_width / _BT2_hight) Then
                     If maxErrorExaminer(4, _BT2_width / _BT2_hight) Then
-                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.Beam
+                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.Bar
                     End If
                 End If
-            Case UnitKind.Lintel
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
-            Case UnitKind.Thorn
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
-            Case UnitKind.Column
+            Case UnitKind.Bar
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
-            Case UnitKind.Wall
-            Case UnitKind.wallConsole
+            Case UnitKind.WallFace
+            Case UnitKind.WallSide
                 GuardInfoListManager(_BT2_WidthToHightLowTWO, minErrorExaminer(4, _BT2_width / _BT2_hight))
             Case Else
 
