@@ -403,6 +403,7 @@ End Class
 
 
 Public Interface I_a_D_min
+    Function det_a_D_min(ByVal thorn As IThornData, ByVal V As Double, ByVal compValues As IComponentValues, ByVal stirrupList As IStirrupList) As Double
     ReadOnly Property V_Rd_c As Double
     ReadOnly Property roh_L As Double
     ReadOnly Property bw As Double
