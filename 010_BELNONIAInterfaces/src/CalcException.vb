@@ -30,23 +30,32 @@ End Class
 <Serializable>
 Public Class CalcMessage
 
-    Private ReadOnly _ID As Integer
-    Private ReadOnly _Message As String
+    Private _ID As Integer
+    Private _Message As String
+
+    Public Sub New()
+    End Sub
 
     Public Sub New(id As Integer, msg As String)
         _ID = id
         _Message = msg
     End Sub
 
-    Public ReadOnly Property ID As Integer
+    Public Property ID As Integer
         Get
             Return _ID
         End Get
+        Set(value As Integer)
+            _ID = value
+        End Set
     End Property
 
-    Public ReadOnly Property Message As String
+    Public Property Message As String
         Get
             Return _Message
         End Get
+        Set(value As String)
+            _Message = value
+        End Set
     End Property
 End Class

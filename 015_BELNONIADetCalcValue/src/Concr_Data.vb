@@ -28,11 +28,11 @@ Public Class Concr_Data
             End If
 
             'read concrete fck_cube
-            _F_ck_cube = Convert.ToDouble(name.Substring(indexOfF + 1).Trim())
+            _F_ck_cube = System.Convert.ToDouble(name.Substring(indexOfF + 1).Trim())
             'read concrete fck (cyl)
             name_Fc = name.Substring(indexOfF - 2, 2).Trim()
 
-            _F_ck_cyl = Convert.ToDouble(name_Fc)
+            _F_ck_cyl = System.Convert.ToDouble(name_Fc)
             _Concrete_Class = name
         Catch ex As Exception
             onError("New", ex)

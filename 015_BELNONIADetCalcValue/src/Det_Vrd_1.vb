@@ -52,7 +52,7 @@ Public Class Det_Vrd_1
 
     ''' <summary> Bemessungswert der Last in kN</summary>
     <Description("Bemessungswert der übertragbaren Last der Hacken")>
-    Public ReadOnly Property get_Vrd_1 As Double Implements IDet_Vrd_1.get_Vrd_1
+    Public ReadOnly Property Vrd_1 As Double Implements IDet_Vrd_1.Vrd_1
         Get
             ' _Vrd_1 is in N (mm² times N/mm²). Dividing by 1000 gives kN.
             Return _Vrd_1 / 1000

@@ -86,7 +86,7 @@ Public Class Det_Vrd_c
 
         _det_Vrd_s_Bügel = New Det_Vrd_s_Bügel(_stirrup_List, _b_max)
 
-        Dim Vrd_1 As Double = _det_Vrd_1.get_Vrd_1
+        Dim Vrd_1 As Double = _det_Vrd_1.Vrd_1
         Dim Vrd_2 As Double = _det_Vrd_2.get_Vrd_2
         Dim Vrd_c_0 As Double = _det_Vrd_c_0.get_Vrd_c_0
         Dim Vrd_s_Bügel As Double = _det_Vrd_s_Bügel.get_Vrd_s_Bügel
@@ -149,7 +149,7 @@ Public Class Det_Vrd_c
 
     Public ReadOnly Property det_vrd_1 As Double Implements IDet_Vrd_c.det_vrd_1
         Get
-            Return _det_Vrd_1.get_Vrd_1
+            Return _det_Vrd_1.Vrd_1
         End Get
     End Property
 

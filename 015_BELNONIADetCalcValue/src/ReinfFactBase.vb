@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 
 Imports BELNONIA.Interfaces
 Imports BELNONIA.Project

@@ -25,4 +25,21 @@ Public Class ReinfFactorySwitch
 
 #End Region
 
+    ''' <summary>
+    ''' A new reinforcement factory for the option AutoReinforcementFactory: optimiced computes the
+    ''' lists (ReinforcementFactoryStandard), optimicedWithDataBase takes the spacings from the
+    ''' dowel data service (ReinforcementFactoryStandard_DB), onlyDataBase takes the whole record
+    ''' from it (ReinforcementFactoryTest1).
+    ''' </summary>
+    Public Function GetActFactory() As ReinfFactBase
+        Select Case _sMainoptions.AutoReinforcementFactory
+            Case MainOptions.AutoReinforcementFactoryType.optimicedWithDataBase
+                Return New ReinforcementFactoryStandard_DB
+            Case MainOptions.AutoReinforcementFactoryType.onlyDataBase
+                Return New ReinforcementFactoryTest1
+            Case Else
+                Return New ReinforcementFactoryStandard
+        End Select
+    End Function
+
 End Class

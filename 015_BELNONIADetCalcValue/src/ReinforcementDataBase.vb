@@ -1,7 +1,6 @@
 Imports SellaVia.Measurement
 Imports BELNONIA.Interfaces
 Imports BELNONIA.Data
-Imports System.ComponentModel
 Imports BELNONIA.DetCalcValuePL
 Imports BELNONIA.Project
 

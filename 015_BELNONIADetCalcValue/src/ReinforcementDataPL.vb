@@ -68,10 +68,10 @@ Public Class ReinforcementDataPL
         _Z_Rd_s = New Z_Rd_s(CountryID)
         Dim _V_SummerBursting As Boolean = False
         ' The governing load is the smallest of F_Rd_1, F_Rd_2, F_Rd_c and the existing shear.
-        Dim maxV_1 As Double = _F_Rd_1.get_detF_Rd_1(_compVal, _thorn, _UnitJointWhite)
-        Dim maxV_2 As Double = _F_Rd_2.get_detF_Rd_2(_compVal, _thorn, _UnitJointWhite)
+        Dim maxV_1 As Double = _F_Rd_1.detF_Rd_1(_compVal, _thorn, _UnitJointWhite)
+        Dim maxV_2 As Double = _F_Rd_2.detF_Rd_2(_compVal, _thorn, _UnitJointWhite)
         If maxV_1 > maxV_2 Then maxV_1 = maxV_2
-        Dim maxV_c As Double = _F_Rd_c.get_detF_Rd_c(_thorn, _compVal)
+        Dim maxV_c As Double = _F_Rd_c.detF_Rd_c(_thorn, _compVal)
         If maxV_1 > maxV_c Then maxV_1 = maxV_c : _V_SummerBursting = True
         Dim maxV_ex As Double = _CalcObj.V_existing.Value(Pointload.kN)
         If maxV_1 > maxV_ex Then maxV_1 = maxV_ex
@@ -82,7 +82,7 @@ Public Class ReinforcementDataPL
             Dim bearable As Boolean = True
 
             Dim ds = _reinf_dsList(i_dsList)
-            _V_Z_Rd_s = _Z_Rd_s.get_detF_Rd_s(_compVal, _thorn, ds)
+            _V_Z_Rd_s = _Z_Rd_s.det_Z_Rd_s(_compVal, _thorn, ds)
             _n_stirrup = 0
             'Ermituttlung Anzahl der Bügelschenkel
             Dim R_s As Double

@@ -105,8 +105,8 @@ Public Class ReinforcementFactoryPL
 
         stirrup_r = New Stirrup
         stirrup_l = New Stirrup
-        stirrup_r.setDiameter(Linear.mm, _reinf_ds)
-        stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+        stirrup_r.Diameter(Linear.mm) = _reinf_ds
+        stirrup_l.Diameter(Linear.mm) = _reinf_ds
         stirrup_r.AxleBase(Linear.mm) = _l_c1_2
         stirrup_l.AxleBase(Linear.mm) = -_l_c1_2
         _StirrupList.Add(stirrup_r)
@@ -120,7 +120,7 @@ Public Class ReinforcementFactoryPL
             ' Die Bügel sind nach Tabelle 3.5 - 6.11
             If _l_c2_2 < _comp_iw_r Then
                 stirrup_r = New Stirrup
-                stirrup_r.setDiameter(Linear.mm, _reinf_ds)
+                stirrup_r.Diameter(Linear.mm) = _reinf_ds
                 stirrup_r.AxleBase(Linear.mm) = _l_c2_2
                 _StirrupList.Add(stirrup_r)
                 _exStirrupCount += 1
@@ -128,7 +128,7 @@ Public Class ReinforcementFactoryPL
             End If
             If _l_c2_2 < _comp_iw_l Then
                 stirrup_l = New Stirrup
-                stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                stirrup_l.Diameter(Linear.mm) = _reinf_ds
                 stirrup_l.AxleBase(Linear.mm) = -_l_c2_2
                 _StirrupList.Add(stirrup_l)
                 _exStirrupCount += 1
@@ -139,7 +139,7 @@ Public Class ReinforcementFactoryPL
                 ' die Bügel sind nach Tabelle 3.5 - 6.12
                 If _l_c3_2 < _comp_iw_r Then
                     stirrup_r = New Stirrup
-                    stirrup_r.setDiameter(Linear.mm, _reinf_ds)
+                    stirrup_r.Diameter(Linear.mm) = _reinf_ds
                     stirrup_r.AxleBase(Linear.mm) = _l_c3_2
                     _StirrupList.Add(stirrup_r)
                     _exStirrupCount += 1
@@ -147,7 +147,7 @@ Public Class ReinforcementFactoryPL
                 End If
                 If _l_c3_2 < _comp_iw_l Then
                     stirrup_l = New Stirrup
-                    stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                    stirrup_l.Diameter(Linear.mm) = _reinf_ds
                     stirrup_l.AxleBase(Linear.mm) = -_l_c3_2
                     _StirrupList.Add(stirrup_l)
                     _exStirrupCount += 1
@@ -158,7 +158,7 @@ Public Class ReinforcementFactoryPL
                     ' Die Bügel sind nach Tabelle 3.5 - 6.13
                     If _l_c4_2 < _comp_iw_r Then
                         stirrup_r = New Stirrup
-                        stirrup_r.setDiameter(Linear.mm, _reinf_ds)
+                        stirrup_r.Diameter(Linear.mm) = _reinf_ds
                         stirrup_r.AxleBase(Linear.mm) = _l_c4_2
                         _StirrupList.Add(stirrup_r)
                         _exStirrupCount += 1
@@ -166,7 +166,7 @@ Public Class ReinforcementFactoryPL
                     End If
                     If _l_c4_2 < _comp_iw_l Then
                         stirrup_l = New Stirrup
-                        stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                        stirrup_l.Diameter(Linear.mm) = _reinf_ds
                         stirrup_l.AxleBase(Linear.mm) = -_l_c4_2
                         _StirrupList.Add(stirrup_l)
                         _exStirrupCount += 1
@@ -188,7 +188,7 @@ Public Class ReinforcementFactoryPL
                         Do
                             If Abs(lw) < _comp_iw_l And x_r < 5 Then
                                 stirrup_l = New Stirrup
-                                stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                                stirrup_l.Diameter(Linear.mm) = _reinf_ds
                                 stirrup_l.AxleBase(Linear.mm) = lw
                                 _StirrupList.Add(stirrup_l)
                                 _exStirrupCount += 1
@@ -200,7 +200,7 @@ Public Class ReinforcementFactoryPL
                             End If
                             If up < _comp_iw_r And x_l < 5 Then
                                 stirrup_r = New Stirrup
-                                stirrup_r.setDiameter(Linear.mm, _reinf_ds)
+                                stirrup_r.Diameter(Linear.mm) = _reinf_ds
                                 stirrup_r.AxleBase(Linear.mm) = up
                                 _StirrupList.Add(stirrup_r)
                                 _exStirrupCount += 1
@@ -237,7 +237,7 @@ Public Class ReinforcementFactoryPL
 
         _BarList.Clear()
         Bar = New Bar
-        Bar.setDiameter(Linear.mm, _reinf_dsl)
+        Bar.Diameter(Linear.mm) = _reinf_dsl
         Bar.StirrupCornerDistance(Linear.mm) = _reinf_dsl / 2
         _BarList.Add(Bar)
 
@@ -246,7 +246,7 @@ Public Class ReinforcementFactoryPL
         ' _reinf_dsl 12 the positions are 6, 56, 156 and 256 mm, and the last of these is
         ' rejected against 208.
         weite = _ex1 + _reinf_dsl / 2
-        Bar.setDiameter(Linear.mm, _reinf_dsl)
+        Bar.Diameter(Linear.mm) = _reinf_dsl
         Bar.StirrupCornerDistance(Linear.mm) = weite
         _BarList.Add(Bar)
 
@@ -257,7 +257,7 @@ Public Class ReinforcementFactoryPL
                 ' loop stops; otherwise the error is recorded and no further bars are tried.
                 If weite < maxWeite Then
                     Bar = New Bar
-                    Bar.setDiameter(Linear.mm, _reinf_dsl)
+                    Bar.Diameter(Linear.mm) = _reinf_dsl
                     Bar.StirrupCornerDistance(Linear.mm) = weite
                     _BarList.Add(Bar)
                 Else

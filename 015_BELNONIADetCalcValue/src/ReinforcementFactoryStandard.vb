@@ -66,8 +66,8 @@ Public Class ReinforcementFactoryStandard
 
         Stirrup = New Stirrup
         Dim stirrup_l As New Stirrup
-        Stirrup.setDiameter(Linear.mm, _reinf_ds)
-        stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+        Stirrup.Diameter(Linear.mm) = _reinf_ds
+        stirrup_l.Diameter(Linear.mm) = _reinf_ds
         Stirrup.AxleBase(Linear.mm) = _l_c1_2
         stirrup_l.AxleBase(Linear.mm) = -_l_c1_2
         _StirrupList.Add(Stirrup)
@@ -77,14 +77,14 @@ Public Class ReinforcementFactoryStandard
         ' Die Bügel sind nach Tabelle 3.5 - 6.11
         If _l_c2_2 < _comp_iw_r Then
             Stirrup = New Stirrup
-            Stirrup.setDiameter(Linear.mm, _reinf_ds)
+            Stirrup.Diameter(Linear.mm) = _reinf_ds
             Stirrup.AxleBase(Linear.mm) = _l_c2_2
             _StirrupList.Add(Stirrup)
             _exStirrupCount += 1
         End If
         If _l_c2_2 < _comp_iw_l Then
             stirrup_l = New Stirrup
-            stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+            stirrup_l.Diameter(Linear.mm) = _reinf_ds
             stirrup_l.AxleBase(Linear.mm) = -_l_c2_2
             _StirrupList.Add(stirrup_l)
             _exStirrupCount += 1
@@ -94,14 +94,14 @@ Public Class ReinforcementFactoryStandard
             ' die Bügel sind nach Tabelle 3.5 - 6.12
             If _l_c3_2 < _comp_iw_r Then
                 Stirrup = New Stirrup
-                Stirrup.setDiameter(Linear.mm, _reinf_ds)
+                Stirrup.Diameter(Linear.mm) = _reinf_ds
                 Stirrup.AxleBase(Linear.mm) = _l_c3_2
                 _StirrupList.Add(Stirrup)
                 _exStirrupCount += 1
             End If
             If _l_c3_2 < _comp_iw_l Then
                 stirrup_l = New Stirrup
-                stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                stirrup_l.Diameter(Linear.mm) = _reinf_ds
                 stirrup_l.AxleBase(Linear.mm) = -_l_c3_2
                 _StirrupList.Add(stirrup_l)
                 _exStirrupCount += 1
@@ -111,14 +111,14 @@ Public Class ReinforcementFactoryStandard
                 ' Die Bügel sind nach Tabelle 3.5 - 6.13
                 If _l_c4_2 < _comp_iw_r Then
                     Stirrup = New Stirrup
-                    Stirrup.setDiameter(Linear.mm, _reinf_ds)
+                    Stirrup.Diameter(Linear.mm) = _reinf_ds
                     Stirrup.AxleBase(Linear.mm) = _l_c4_2
                     _StirrupList.Add(Stirrup)
                     _exStirrupCount += 1
                 End If
                 If _l_c4_2 < _comp_iw_l Then
                     stirrup_l = New Stirrup
-                    stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                    stirrup_l.Diameter(Linear.mm) = _reinf_ds
                     stirrup_l.AxleBase(Linear.mm) = -_l_c4_2
                     _StirrupList.Add(stirrup_l)
                     _exStirrupCount += 1
@@ -137,7 +137,7 @@ Public Class ReinforcementFactoryStandard
                     Do
                         If Abs(lw) < _comp_iw_l Then
                             stirrup_l = New Stirrup
-                            stirrup_l.setDiameter(Linear.mm, _reinf_ds)
+                            stirrup_l.Diameter(Linear.mm) = _reinf_ds
                             stirrup_l.AxleBase(Linear.mm) = lw
                             _StirrupList.Add(stirrup_l)
                             _exStirrupCount += 1
@@ -148,7 +148,7 @@ Public Class ReinforcementFactoryStandard
                         End If
                         If up < _comp_iw_r Then
                             Stirrup = New Stirrup
-                            Stirrup.setDiameter(Linear.mm, _reinf_ds)
+                            Stirrup.Diameter(Linear.mm) = _reinf_ds
                             Stirrup.AxleBase(Linear.mm) = up
                             _StirrupList.Add(Stirrup)
                             _exStirrupCount += 1
@@ -182,24 +182,24 @@ Public Class ReinforcementFactoryStandard
 
         _BarList.Clear()
         Bar = New Bar
-        Bar.setDiameter(Linear.mm, _reinf_dsl)
+        Bar.Diameter(Linear.mm) = _reinf_dsl
         Bar.StirrupCornerDistance(Linear.mm) = _reinf_dsl / 2
         _BarList.Add(Bar)
 
         Bar = New Bar
-        Bar.setDiameter(Linear.mm, _reinf_dsl)
+        Bar.Diameter(Linear.mm) = _reinf_dsl
         Bar.StirrupCornerDistance(Linear.mm) = _ex1 + _reinf_dsl / 2
         _BarList.Add(Bar)
 
         Bar = New Bar
-        Bar.setDiameter(Linear.mm, _reinf_dsl)
+        Bar.Diameter(Linear.mm) = _reinf_dsl
         Bar.StirrupCornerDistance(Linear.mm) = _ex1 + _ex2 + _reinf_dsl / 2
         _BarList.Add(Bar)
 
         If _erfBarCount > 3 Then
 
             Bar = New Bar
-            Bar.setDiameter(Linear.mm, _reinf_dsl)
+            Bar.Diameter(Linear.mm) = _reinf_dsl
             ' The fourth bar sits at the far end of the band.
             Bar.StirrupCornerDistance(Linear.mm) = _YSector
             _BarList.Add(Bar)
@@ -223,7 +223,7 @@ Public Class ReinforcementFactoryStandard
 
                 For i As Integer = 0 To _erfBarCount - 4
                     Bar = New Bar
-                    Bar.setDiameter(Linear.mm, _reinf_dsl)
+                    Bar.Diameter(Linear.mm) = _reinf_dsl
                     Bar.StirrupCornerDistance(Linear.mm) = summe + 100
                     _BarList.Add(Bar)
                     summe += weite

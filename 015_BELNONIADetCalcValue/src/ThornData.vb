@@ -745,11 +745,9 @@ Public Class ThornData
     End Property
 
     ''' <summary>
-    ''' Not part of IThornData, so code holding only the interface cannot tell whether the
-    ''' dimensions are valid. Check it before reading the other properties, since a failed lookup
-    ''' leaves them at 0.
+    ''' Check it before reading the other properties, since a failed lookup leaves them at 0.
     ''' </summary>
-    Public ReadOnly Property status As ICalculationStatus
+    Public ReadOnly Property status As ICalculationStatus Implements IThornData.status
         Get
             Return _ThoDatStatus
         End Get
