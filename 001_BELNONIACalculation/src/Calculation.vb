@@ -160,7 +160,7 @@ Public Class Calculation
         _isCleared = False
     End Sub
 
-    Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+    Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs) Implements SellaVia.Common.IView.ModelPropertyChanged
         ' Any model change after a calculation discards the results and raises Cleared.
         If _isCleared = False Then
             clear()
@@ -207,7 +207,7 @@ Public Class Calculation
 
 
 #Region "IView implementation"
-    Public ReadOnly Property Name As String Implements SellaVia.Common.IView.Name
+    Public ReadOnly Property Name As String Implements ICalculation.Name
         Get
             Return Me.GetType.Name
         End Get
@@ -393,29 +393,29 @@ Public Class Calculation
                 Next
                 'Start calculation switch CalculationMode
                 Select Case _locPos.GeneralStatements.CalculatinMode
-                    Case GeneralStatements.CalculationModeType.Manually
+                    Case GeneralStatements.CalculationModeType.halfautomatic
 
 
                         Select Case _locPos.GeneralStatements.OptimationMode
-                            Case GeneralStatements.OptimationType.ReduceCosts
+                            Case GeneralStatements.OptimationType.optimalExtentOfUtilization
                                 _Kernel.StrategyList.Item(3).useable = True
-                            Case GeneralStatements.OptimationType.InceasingReliablity
+                            Case GeneralStatements.OptimationType.distributeEvenly
 
                                 _Kernel.StrategyList.Item(0).useable = True
                         End Select
 
 
-                    Case GeneralStatements.CalculationModeType.TechnicallyReasonable
+                    Case GeneralStatements.CalculationModeType.automatic
                         Select Case _locPos.GeneralStatements.OptimationMode
-                            Case GeneralStatements.OptimationType.ReduceCosts
+                            Case GeneralStatements.OptimationType.optimalExtentOfUtilization
 
                                 _Kernel.StrategyList.Item(3).useable = True
-                            Case GeneralStatements.OptimationType.InceasingReliablity
+                            Case GeneralStatements.OptimationType.distributeEvenly
                                 _Kernel.StrategyList.Item(1).useable = True
 
                         End Select
 
-                    Case GeneralStatements.CalculationModeType.SystemEntryCheck
+                    Case GeneralStatements.CalculationModeType.manual
 
                         _Kernel.StrategyList.Item(2).useable = True
 

@@ -211,11 +211,11 @@ Public Class ComponentData
 
             'the detailed calculation will go the automatic reinforcement calculation way
             Select Case _sMainoptions.AutoReinforcementFactory
-                ' Automatic and Manual take the same route. Without a general diameter on the
+                ' optimiced and optimicedWithDataBase take the same route. Without a general diameter on the
                 ' joint, each entry is computed first and then recomputed so that all entries
                 ' share the largest stirrup diameter. With a general diameter, every entry is
                 ' computed straight away with it for both components.
-                Case MainOptions.AutoReinforcementFactoryType.Automatic, MainOptions.AutoReinforcementFactoryType.Manual
+                Case MainOptions.AutoReinforcementFactoryType.optimiced, MainOptions.AutoReinforcementFactoryType.optimicedWithDataBase
                     If Not UnitJoint.GeneralReinfChecked Then
                         If Not Det_Lists() Then Return
                         Select Case _Pos.GeneralStatements.DesignCode
@@ -229,7 +229,7 @@ Public Class ComponentData
                         _biggestSteal2 = UnitJoint.GeneralReinfDiameter(Measurement.Linear.mm)
                         SetInAllListsToDefaultDiameter()
                     End If
-                Case MainOptions.AutoReinforcementFactoryType.Database
+                Case MainOptions.AutoReinforcementFactoryType.onlyDataBase
                     ' Only components without user reinforcement are filled, each with an 8 mm
                     ' stirrup diameter, and no diameter unification follows. The result is not
                     ' checked because errors already sit in status.

@@ -52,7 +52,7 @@ Imports BELNONIA.DetCalcValuePL
         _ResValErrorList = _ResValStatus.ErrorList
     End Sub
 
-    Public Sub init(comp As IComponentData, compValues As IComponentValues, thorn As IThornData, CalcObj As ICalculationObject, CompNo As Integer) Implements IResultValuesDIN.init
+    Public Sub init(comp As IComponentData, compValues As IComponentValues, thorn As IThornData, CalcObj As ICalculationObject, CompNo As Integer)
 
         m_Reporting = CType(ApplicationServices.GetInstance().GetService(GetType(IReportingService)), IReportingService)
 
@@ -158,15 +158,15 @@ Imports BELNONIA.DetCalcValuePL
         ' the closing report lines, so Vrd_Trag stays at its previous value (0 on a new
         ' instance).
         Select Case compValues.UnitKind
-            Case UnitKind.Appliance
+            Case UnitKind.Free
                 _Vrd_Trag = Min(_V_Rrd_s, _V_Rrd_c)
                 ' This kind ignores V_Rrd_ct, so it is zeroed after being computed, and both
                 ' the report and the Vrd_ct property show 0.
                 _V_Rrd_ct = 0.0
-            Case UnitKind.Appliance_AFS, UnitKind.comparator
+            Case UnitKind.Slab
                 _Vrd_Trag = Min(_V_Rrd_c, _V_Rrd_ct)
                 _Vrd_Trag = Min(_V_Rrd_s, _Vrd_Trag)
-            Case UnitKind.Appliance_AD, UnitKind.Appliance_AS, UnitKind.Appliance_H
+            Case UnitKind.WallSide, UnitKind.WallFace, UnitKind.JoistSide, UnitKind.Support
                 ' When V_Rrd_c0 exceeds V_Rrd_s, steel governs outright; e.g. c0 = 50, s = 40
                 ' gives 40 whatever V_Rrd_c is.
                 If _V_Rrd_c0 > _V_Rrd_s Then

@@ -32,7 +32,7 @@ Public Class ResultValuesDataPL
 
     ''' <summary>
     ''' The default is Nothing. Callers must allow for this after a merge with missing inputs or
-    ''' without a Consolidated unit.
+    ''' without a Slab unit.
     ''' </summary>
     Private _status As ICalculationStatus
 
@@ -110,10 +110,10 @@ Public Class ResultValuesDataPL
                 Me._Vrd_trag = resultvalues2.Resul_F_Rd.Value(Pointload.N)
             End If
 
-            ' Only Consolidated units supply V_Rd_c, a_D_min, the factor, roh_l, d_m and the
-            ' status. If neither kind is Consolidated, these keep their zero defaults and
+            ' Only Slab units supply V_Rd_c, a_D_min, the factor, roh_l, d_m and the
+            ' status. If neither kind is Slab, these keep their zero defaults and
             ' _status stays Nothing.
-            If ConstrUnitKind1 = UnitKind.Consolidated And ConstrUnitKind2 = UnitKind.Consolidated Then
+            If ConstrUnitKind1 = UnitKind.Slab And ConstrUnitKind2 = UnitKind.Slab Then
 
                 If resultvalues1.V_Rd_c <= resultvalues2.V_Rd_c Then
                     Me._V_V_Rd_c = resultvalues1.V_Rd_c.Value(Pointload.N)
@@ -146,20 +146,20 @@ Public Class ResultValuesDataPL
                     Me._roh_l = resultvalues2.roh_l
                 End If
 
-                ' Both units are Consolidated, so the smaller d_m is kept.
+                ' Both units are Slab, so the smaller d_m is kept.
                 Me._d_m.Value(Linear.mm) = Math.Min(resultvalues1.comp_d_m.Value(Linear.mm), resultvalues2.comp_d_m.Value(Linear.mm))
-            ElseIf ConstrUnitKind1 = UnitKind.Consolidated Then
+            ElseIf ConstrUnitKind1 = UnitKind.Slab Then
                 ' a_D_min wird übernommen
                 Me._V_V_Rd_c = resultvalues1.V_Rd_c.Value(Pointload.N)
-                ' Only the first unit is Consolidated, so its values are taken without
+                ' Only the first unit is Slab, so its values are taken without
                 ' comparison, even where they are zero.
                 Me._V_a_D_min = resultvalues1.a_d_min.Value(Linear.mm)
                 Me._Faktor_a_D_min = resultvalues1.Factor_a_D_min
                 Me._status = resultvalues1.status
                 Me._roh_l = resultvalues1.roh_l
                 Me._d_m.Value(Linear.mm) = resultvalues1.comp_d_m.Value(Linear.mm)
-            ElseIf ConstrUnitKind2 = UnitKind.Consolidated Then
-                ' Only the second unit is Consolidated, so its values are taken without
+            ElseIf ConstrUnitKind2 = UnitKind.Slab Then
+                ' Only the second unit is Slab, so its values are taken without
                 ' comparison.
                 Me._V_V_Rd_c = resultvalues2.V_Rd_c.Value(Pointload.N)
                 Me._V_a_D_min = resultvalues2.a_d_min.Value(Linear.mm)

@@ -1,5 +1,6 @@
 Imports BELNONIA.DetCalcValuePL
 Imports BELNONIA.Interfaces
+Imports BELNONIA.DetCalcValue
 Imports SellaVia.Measurement
 
 
@@ -90,8 +91,7 @@ Public Class ResultValuesPL
     ''' Each failed check records an error, sets the status to not OK and returns, so every result
     ''' computed later keeps its default value.
     ''' </summary>
-    Public Sub init(ByVal CountryID As String, ByVal comp As IComponentData, ByVal compValues As IComponentValues, ByVal thorn As IThornData, ByVal CalcObj As ICalculationObject, ByVal CompNo As Integer) _
-                                                         Implements IResultValuesPL.init
+    Public Sub init(ByVal CountryID As String, ByVal comp As IComponentData, ByVal compValues As IComponentValues, ByVal thorn As IThornData, ByVal CalcObj As ICalculationObject, ByVal CompNo As Integer)
 
         If comp Is Nothing Then
             onForeSeeableError(143120, My.Resources.BelnoniaCalculationRessources.ComponentDataIsNothing)
@@ -195,7 +195,7 @@ Public Class ResultValuesPL
         _F_Rd_2 = New F_Rd_2(CountryID)
         _V_F_Rd_2 = _F_Rd_2.detF_Rd_2(compValues:=compValues, thorn:=thorn)
 
-        _F_Rd_c = New F_Rd_c(stirrupDiameter:=_stirrupList(0).Diameter(unit:=Linear.mm), countryID:=CountryID)
+        _F_Rd_c = New F_Rd_c(d_s_Asx:=_stirrupList(0).Diameter(unit:=Linear.mm), countryID:=CountryID)
         _V_F_Rd_c = _F_Rd_c.detF_Rd_c(thorn:=thorn, compValues:=compValues)
 
         _F_Rd_s = New F_Rd_s(CountryID)
@@ -205,10 +205,10 @@ Public Class ResultValuesPL
         ' The governing capacity is the smallest resistance, starting with F_Rd_1 and F_Rd_2.
         _Vrd_Trag = Math.Min(_V_F_Rd_1, _V_F_Rd_2)
 
-        ' For Top1, Top2, Pier and Wall, the concrete and stirrup resistances are set to 1E+10 so
+        ' For WallSide and WallFace, the concrete and stirrup resistances are set to 1E+10 so
         ' they never govern. Only the other kinds include them in the minimum.
         Select Case _Component.ConstrUnitKind
-            Case UnitKind.Top1, UnitKind.Top2, UnitKind.Pier, UnitKind.Wall
+            Case UnitKind.WallSide, UnitKind.WallFace
                 _V_F_Rd_c = 1.0E+10
                 _V_F_Rd_s = 1.0E+10
             Case Else
@@ -216,11 +216,11 @@ Public Class ResultValuesPL
                 _Vrd_Trag = Math.Min(_Vrd_Trag, _V_F_Rd_s)
         End Select
 
-        ' Computed for every component kind. Only Deck and Abutment use it below.
+        ' Computed for every component kind. Only Slab uses it below.
         _minHeight = getMinHight(thorn)
 
         Select Case _Component.ConstrUnitKind
-            Case UnitKind.Deck, UnitKind.Abutment
+            Case UnitKind.Slab
                 ' The capacity is divided by the factor before the factor is reset below. The
                 ' factor starts at 1.
                 _V_a_D_min = _a_D_min.det_a_D_min(_thorn, _Vrd_Trag / _Factor_a_D_min, compValues, _stirrupList)
@@ -459,7 +459,7 @@ Public Class ResultValuesPL
 
 
     ''' <summary>
-    ''' init overwrites this for Deck and Abutment components.
+    ''' init overwrites this for Slab components.
     ''' </summary>
     Public Property roh_l As Double Implements IResultValuesPL.roh_l
         Get

@@ -119,7 +119,7 @@ Public Class StaticCal
                 If loadEnd > fStart Then
                     ' The load begins at or left of fStart, so the intensity at the field start is
                     ' interpolated.
-                    dltLoadMagStart = MathPlus.Interpolation(loadStart, loadMagStart, loadEnd, loadMagEnd, fStart)
+                    dltLoadMagStart = SellaVia.Math.MathPlus.Interpolation(loadStart, loadMagStart, loadEnd, loadMagEnd, fStart)
                 Else
                     bL = False
                 End If
@@ -169,7 +169,7 @@ Public Class StaticCal
                     dltLoadEnd = loadEnd - (fStart + dltLoadStart)
                     dltLoadMagEnd = loadMagEnd
                 Else
-                    dltLoadMagEnd = MathPlus.Interpolation(loadStart, loadMagStart, loadEnd, loadMagEnd, fEnd)
+                    dltLoadMagEnd = SellaVia.Math.MathPlus.Interpolation(loadStart, loadMagStart, loadEnd, loadMagEnd, fEnd)
                     dltLoadEnd = Math.Min(fEnd - fStart - dltLoadStart, _DLT.GetL(i) - dltLoadStart)
                     ' On the last field, the part right of the last dowel becomes a resultant at
                     ' the field end with a positive moment.

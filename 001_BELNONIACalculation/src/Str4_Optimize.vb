@@ -15,6 +15,12 @@ Public MustInherit Class Str4_Optimize
     Inherits StrategyBaseAuto
 
     Protected _PullTogetherStartetd As Boolean = False
+    ''' <summary>State of the moving phase of the optimising variants (Str4_OptimizeSchei, …Schei1).</summary>
+    Protected _MoveThorns As Boolean = False
+    Protected LastMoveThornsTrue As Boolean = False
+    ''' <summary>Set once Str4_OptimizeSchei2 has inserted its extra dowel; from then on it only moves dowels.</summary>
+    Protected _MiddleReached As Boolean = False
+    Protected _Method1End As Boolean = False
 
     Protected Overrides Function CalcList() As ICalculationList
         Return MyBase.CalcList()

@@ -3,7 +3,6 @@ Imports BELNONIA.DetCalcValue
 Imports BELNONIA.Interfaces
 Imports BELNONIA.Project
 Imports BELNONIA.DetCalcValuePL
-Imports SellaVia.ContinuousBeam
 ''' <summary>
 ''' Lays out dowels as densely as the rounding step allows, then removes dowels from both ends
 ''' in turn while every remaining dowel stays within _maxVrd and the spacing rules. Only a call

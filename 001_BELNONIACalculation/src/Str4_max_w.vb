@@ -443,7 +443,7 @@ Public Class Str4_max_w
                 Dim measurDist As Double
 
                 'getAbsMax is only used for finding the position of the extreme value
-                Dim maxwsk = Convert.ToDouble(_StaticCal.ContinousBeam.GetAbsMax_w(actThornIndex, measurDist))
+                Dim maxwsk = System.Convert.ToDouble(_StaticCal.ContinousBeam.GetAbsMax_w(actThornIndex, measurDist))
 
                 ' Insertion stops when the peak lies within _dist_int_0pt of its dowel. measurDist
                 ' is scaled by 1000 to the unit of th_pl_X_dir.

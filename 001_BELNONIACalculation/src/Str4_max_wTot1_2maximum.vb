@@ -94,7 +94,7 @@ Public Class Str4_max_wTot1_2maximum
         Dim endC As Double = _StartCalculationList.CalcList(1).V_existing.Value(kN)
         ' The shared Pointload is zeroed before the sum is accumulated.
         _SumLoads.Value(kN) = 0
-        For n = 0 To _StartCalculationList.CalcList.Count - 1
+        For n As Integer = 0 To _StartCalculationList.CalcList.Count - 1
             _SumLoads += _StartCalculationList.CalcList(n).V_existing
         Next
         'Providing that the 1st static calculation is not erased

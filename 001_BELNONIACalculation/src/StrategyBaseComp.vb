@@ -162,8 +162,8 @@ Public MustInherit Class StrategyBaseComp
             'Hier hole ich mir die Mindestkantenabstaende nach der EN 1992-1-1
             Select Case (locPos.Geometry.Component1.ConstrUnitKind)
 
-                Case UnitKind.Bridge, _
-                     UnitKind.Wall
+                Case UnitKind.Slab, _
+                     UnitKind.WallFace
 
                     ' For example, BELNONIA 124 has a minimum height of 200, so the edge minimum is
                     ' 150.
@@ -191,9 +191,9 @@ Public MustInherit Class StrategyBaseComp
 
 
             ' A user edge distance is checked only when it is enabled and the mode is not
-            ' CalculationWithNoDimension. Otherwise the minimum is used as is.
+            ' manual. Otherwise the minimum is used as is.
             If locPos.Geometry.BounderyConditions.EdgeDistanceChecked And _
-               locPos.GeneralStatements.CalculatinMode <> GeneralStatements.CalculationModeType.CalculationWithNoDimension Then
+               locPos.GeneralStatements.CalculatinMode <> GeneralStatements.CalculationModeType.manual Then
 
                 _dist_edge = locPos.Geometry.BounderyConditions.EdgeDistance(Linear.mm)
 
@@ -241,8 +241,8 @@ Public MustInherit Class StrategyBaseComp
             If Not checkComponents(_Comp1, _Comp2) Then
                 Exit Sub
             Else
-                ' Only Wall, Bridge or Foundation for component 1 paired with Bridge or Wall for
-                ' component 2 get sections. Foundation is accepted only as component 1.
+                ' Only WallFace, Slab or Support for component 1 paired with Slab or WallFace for
+                ' component 2 get sections. Support is accepted only as component 1.
                 If checkConstrUnitKind(_Comp1, _Comp2) Then
 
                     _dist_int_max = _distFact * _UJ_hight
@@ -283,9 +283,9 @@ Public MustInherit Class StrategyBaseComp
             End If
 
 
-            ' A user dowel count is checked only in Calculation mode. It runs last because it
+            ' A user dowel count is checked only in automatic mode. It runs last because it
             ' replaces _Numb_OfSections and relies on _l_int and both spacing limits.
-            If _locPos.GeneralStatements.CalculatinMode = GeneralStatements.CalculationModeType.Calculation Then
+            If _locPos.GeneralStatements.CalculatinMode = GeneralStatements.CalculationModeType.automatic Then
                 If _locPos.Geometry.BounderyConditions.NumberOfThornsChecked Then
 
                     NumberOfThornsisChecked()
@@ -304,7 +304,7 @@ Public MustInherit Class StrategyBaseComp
     End Sub
 
     ''' <summary>
-    ''' True only for an allowed pair of unit kinds. The check is not symmetric, since Foundation
+    ''' True only for an allowed pair of unit kinds. The check is not symmetric, since Support
     ''' passes for comp1 only.
     ''' </summary>
     Protected Function checkConstrUnitKind(comp1 As Component, comp2 As Component) As Boolean
@@ -313,8 +313,8 @@ Public MustInherit Class StrategyBaseComp
 
         Select Case (comp1.ConstrUnitKind)
 
-            Case UnitKind.Wall, UnitKind.Bridge, _
-                 UnitKind.Foundation
+            Case UnitKind.WallFace, UnitKind.Slab, _
+                 UnitKind.Support
 
                 result1 = True
 
@@ -324,8 +324,8 @@ Public MustInherit Class StrategyBaseComp
 
         Select Case (comp2.ConstrUnitKind)
 
-            Case UnitKind.Bridge, _
-                 UnitKind.Wall
+            Case UnitKind.Slab, _
+                 UnitKind.WallFace
 
                 result2 = True
 

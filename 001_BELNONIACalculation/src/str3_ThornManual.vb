@@ -62,7 +62,6 @@ Public Class str3_ThornManual
             Dim LinearValueMM As Double
             For i = 0 To _ThornList.Count - 1
                 LinearValueMM = _ThornList(i).PlaceXDirection(Linear.mm)
-                _ThornList(i).PlaceYDirection(Linear.mm)
 
                 ' The 0.0001 mm tolerance lets a dowel exactly at the minimum edge distance count
                 ' as inside.

@@ -25,6 +25,4 @@ Public Interface IResultValuesDIN
 
     ReadOnly Property comp_d_m As Linear
     ReadOnly Property b_max As Linear
-
-    Sub init(comp As IComponentData, compValues As IComponentValues, thorn As IThornData, CalcObj As ICalculationObject, CompNo As Integer)
 End Interface

@@ -34,6 +34,4 @@ Public Interface IResultValuesPL
     ''' True wenn strukturell in a_d_min eingegriffen wird
     ''' </summary>
     ReadOnly Property Is_aDminUndercut As Boolean
-
-    Sub init(CountryID As String, comp As IComponentData, compValues As IComponentValues, thorn As IThornData, CalcObj As ICalculationObject, CompNo As Integer)
 End Interface
