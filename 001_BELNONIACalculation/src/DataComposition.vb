@@ -213,21 +213,21 @@ Public Class DataComposition
                 _th_act = CalcList.CalcList.Item(i).th_name
 
                 Dim locThornName As String
-                ' Names over 13 characters are cut to their first 12. The cut name is used for the
-                ' " (V)" marker.
-                If _th_act.Length > 13 Then
-                    locThornName = _th_act.Substring(0, 12) ' shorten it
+                ' Names over 17 characters ("HSD BELNONIA 122 V") are cut to their first 16. The cut
+                ' name is used for the " (V)" marker.
+                If _th_act.Length > 17 Then
+                    locThornName = _th_act.Substring(0, 16) ' shorten it
                 Else
                     locThornName = _th_act
                 End If
                 Dim ThNumberName As Integer
-                ' The dowel number is the three characters from position 9 for names over 8
-                ' characters, otherwise from position 5. If they are missing or not numeric,
+                ' The dowel number is the three characters from position 13 for names over 12
+                ' characters, otherwise from position 9. If they are missing or not numeric,
                 ' Substring or CInt throws out of the constructor.
-                If locThornName.Length > 8 Then
-                    ThNumberName = CInt(locThornName.Substring(9, 3))
+                If locThornName.Length > 12 Then
+                    ThNumberName = CInt(locThornName.Substring(13, 3))
                 Else
-                    ThNumberName = CInt(locThornName.Substring(5, 3))
+                    ThNumberName = CInt(locThornName.Substring(9, 3))
                 End If
 
 

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Optimisation strategy that runs in phases over repeated calls: it pulls the dowels together
-''' once, inserts one extra dowel next to the most loaded one, and then only moves dowels.
+''' once, inserts one extra dowel next to the most loaded one, then moves the dowels, and repeats
+''' until a layout passes or no further dowel fits.
 ''' </summary>
 Public Class Str4_OptimizeSchei2
     Inherits Str4_Optimize
@@ -19,8 +20,7 @@ Public Class Str4_OptimizeSchei2
             Return _locResult
         End If
 
-        ' Takes effect on the call after a dowel was inserted, so every later call goes straight
-        ' to MoveThorns.
+        ' Takes effect on the call after a dowel was inserted, so that call goes to MoveThorns.
         If _hasSetNewThorn Then
             _hasSetNewThorn = False
             _MiddleReached = True
@@ -30,6 +30,8 @@ Public Class Str4_OptimizeSchei2
 
         If _Method1End Then
             MoveThorns()
+            ' One sweep tries every offset; the next call pulls together and inserts again.
+            _Method1End = False
             Return _locResult
         End If
         If Not _PullTogetherStartetd Then
