@@ -27,7 +27,9 @@ namespace SellaVia
             var form = control as Form;
             if (form != null)
             {
-                form.TopLevel = false;
+                // Only when it still is one: Mono hides a form on every TopLevel = false, which
+                // would hide a shown pane that is docked again.
+                if (form.TopLevel) form.TopLevel = false;
                 form.FormBorderStyle = FormBorderStyle.None;
             }
             control.Dock = DockStyle.Fill;
