@@ -160,31 +160,31 @@ Public Class PagePrintingResults
     Private Sub detCompStrings()
         For i = 0 To _CompList.Count - 1
             Select Case _CompList(i).ConstrUnitKind 'Hier werden die Bauteiltypen einfach nur zusammengesetzt zu "Balken, Hilfsquerschnitt,..."
-                Case UnitKind.FREE_COMPONENT
+                Case UnitKind.Free
                     If i = 0 Then
                         _bt1Str = My.Resources.BELNONIAPrintingResx.FreeComponent
                     Else
                         _bt2Str = My.Resources.BELNONIAPrintingResx.FreeComponent
                     End If
-                Case UnitKind.JOIST_SIDE
+                Case UnitKind.JoistSide
                     If i = 0 Then
                         _bt1Str = My.Resources.BELNONIAPrintingResx.JoistSide
                     Else
                         _bt2Str = My.Resources.BELNONIAPrintingResx.JoistSide
                     End If
-                Case UnitKind.SLABe
+                Case UnitKind.Slab
                     If i = 0 Then
                         _bt1Str = My.Resources.BELNONIAPrintingResx.Slab
                     Else
                         _bt2Str = My.Resources.BELNONIAPrintingResx.Slab
                     End If
-                Case UnitKind.SUPPORT
+                Case UnitKind.Support
                     If i = 0 Then
                         _bt1Str = My.Resources.BELNONIAPrintingResx.Support
                     Else
                         _bt2Str = My.Resources.BELNONIAPrintingResx.Support
                     End If
-                Case UnitKind.WALL_FACE
+                Case UnitKind.WallFace
                     If i = 0 Then
                         _bt1Str = My.Resources.BELNONIAPrintingResx.WallFace
                     Else
@@ -192,7 +192,7 @@ Public Class PagePrintingResults
                         ' are labelled.
                         _bt2Str = My.Resources.BELNONIAPrintingResx.WallFace
                     End If
-                Case UnitKind.WALL_SIDE
+                Case UnitKind.WallSide
                     If i = 0 Then
                         _bt1Str = My.Resources.BELNONIAPrintingResx.WallSide
                     Else
@@ -397,7 +397,7 @@ Public Class PagePrintingResults
 
             Dim strArrangement As String = String.Empty
             Select Case _locPos.GeneralStatements.OptimationMode
-                Case GeneralStatements.OptimationType.MaximumLoadCarryingCapacity
+                Case GeneralStatements.OptimationType.optimalExtentOfUtilization
                     strArrangement = My.Resources.BELNONIAPrintingResx.OptimalExtentOfUtilization
                 Case GeneralStatements.OptimationType.DistributeEvenly
                     strArrangement = My.Resources.BELNONIAPrintingResx.DistributionEvenly 'Verteilung gleichmäßig
@@ -423,9 +423,9 @@ Public Class PagePrintingResults
             .OutTextRow(False)
 
             Dim Firesafetymeasures As String = String.Empty
-            ' Only F90 prints the fire-resistance cuff text. Every other value prints that no
+            ' Only F120 prints the fire-resistance cuff text. Every other value prints that no
             ' fire safety measures are planned.
-            If _locPos.Geometry.UnitJoint.FireResistance = BELNONIA.Project.UnitJoint.FireResistanceType.F90 Then
+            If _locPos.Geometry.UnitJoint.FireResistance = BELNONIA.Project.UnitJoint.FireResistanceType.F120 Then
                 Firesafetymeasures = My.Resources.BELNONIAPrintingResx.F90WithDALNONOFireResistanceCuff
             Else
                 Firesafetymeasures = My.Resources.BELNONIAPrintingResx.NoFireSafetyMeasuresPlanned
@@ -1053,12 +1053,12 @@ Public Class PagePrintingResults
                 ' When both components are slabs, bw comes from the combined result. When only
                 ' one is a slab, it comes from that component's own result values. When
                 ' neither is a slab, the bw row keeps its label and "=" with no value.
-                If _BT1.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.SLABe And _BT2.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.SLABe Then
+                If _BT1.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Slab And _BT2.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Slab Then
                     .OutTextRowf(g, String.Format("</TAB[{0}]/>{1:0} mm", _TabD5, R.bw.Value(Measurement.Linear.mm))) 'Wert wird direkt ausgegeben
 
-                ElseIf _BT1.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.SLABe Then
+                ElseIf _BT1.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Slab Then
                     .OutTextRowf(g, String.Format("</TAB[{0}]/>{1:0} mm", _TabD5, CType(_MostLoadedCalcObj.CompValues1.resultvalues, IResultValuesPL).bw.Value(Measurement.Linear.mm))) 'Wert des ersten Bauteils wird ausgelesen
-                ElseIf _BT2.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.SLABe Then
+                ElseIf _BT2.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Slab Then
                     .OutTextRowf(g, String.Format("</TAB[{0}]/>{1:0} mm", _TabD5, CType(_MostLoadedCalcObj.CompValues2.resultvalues, IResultValuesPL).bw.Value(Measurement.Linear.mm))) 'Wert des zweiten Bauteils wird ausgelesen
                 End If
 
@@ -1251,21 +1251,21 @@ Public Class PagePrintingResults
             ' codes. The comparison detail below is drawn for any code.
             Select Case _locPos.GeneralStatements.DesignCode
                 Case "DIN 1045-1", "DIN 1045-1 (2006)"
-                    Call drawReinforcementTextDIN(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.Thrust_1) '.Bearing_1
-                    Call drawReinforcementTextDIN(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.Thrust_2) '.Carrying_2
+                    Call drawReinforcementTextDIN(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.mostReinfThorn_Bt1) '.Bearing_1
+                    Call drawReinforcementTextDIN(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.mostReinfThorn_Bt2) '.Carrying_2
                 Case "PL", "ITA", "A", "NL"
-                    Call drawReinforcementTextEC2(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.Thrust_1)
-                    Call drawReinforcementTextEC2(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.Thrust_2)
+                    Call drawReinforcementTextEC2(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.mostReinfThorn_Bt1)
+                    Call drawReinforcementTextEC2(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.mostReinfThorn_Bt2)
             End Select
 
-            Call DrawReinforcementDetails(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.Comparison_4) 'Vergleich
+            Call DrawReinforcementDetails(g, BELNONIA.Graphic.GraphicBase.ThornselectionCases.ThornWithHighestLoad) 'Vergleich
 
         End With
     End Sub
 
     ''' <summary>
     ''' Prints the hanger reinforcement of one component at the most loaded dowel under EC2. A
-    ''' ThornSelCase other than Thrust_1 or Thrust_2 leaves the lists empty, so only the heading
+    ''' ThornSelCase other than mostReinfThorn_Bt1 or _Bt2 leaves the lists empty, so only the heading
     ''' rows print.
     ''' </summary>
     Private Sub drawReinforcementTextEC2(ByVal g As System.Drawing.Graphics, ByVal ThornSelCase As BELNONIA.Graphic.GraphicBase.ThornselectionCases)
@@ -1276,13 +1276,13 @@ Public Class PagePrintingResults
             Dim barList As New BELNONIA.Project.BarList
 
             Select Case ThornSelCase
-                Case GraphicBase.ThornselectionCases.Thrust_1
+                Case GraphicBase.ThornselectionCases.mostReinfThorn_Bt1
                     ' The dowel number is ThornWihtHighestLoad + 1, matching _SelCalcObj whose
                     ' lists are read below.
                     thrust = String.Format(My.Resources.BELNONIAPrintingResx.BearingComp0, (String.Format(My.Resources.BELNONIAPrintingResx.AtDowel0, _Calculation.ThornWihtHighestLoad + 1)))
                     stirrupList = _SelCalcObj.CompValues1.stirrupList
                     barList = _SelCalcObj.CompValues1.barList
-                Case GraphicBase.ThornselectionCases.Thrust_2
+                Case GraphicBase.ThornselectionCases.mostReinfThorn_Bt2
                     thrust = String.Format(My.Resources.BELNONIAPrintingResx.CarryingComp0, (String.Format(My.Resources.BELNONIAPrintingResx.AtDowel0, _Calculation.ThornWihtHighestLoad + 1)))
                     stirrupList = _SelCalcObj.CompValues2.stirrupList
                     barList = _SelCalcObj.CompValues2.barList
@@ -1326,7 +1326,7 @@ Public Class PagePrintingResults
 
     ''' <summary>
     ''' Prints hanger and longitudinal reinforcement of one component at the most loaded dowel
-    ''' under DIN. A ThornSelCase other than Thrust_1 or Thrust_2 leaves both lists empty.
+    ''' under DIN. A ThornSelCase other than mostReinfThorn_Bt1 or _Bt2 leaves both lists empty.
     ''' </summary>
     Private Sub drawReinforcementTextDIN(ByVal g As System.Drawing.Graphics, ByVal ThornSelCase As BELNONIA.Graphic.GraphicBase.ThornselectionCases)
 
@@ -1337,11 +1337,11 @@ Public Class PagePrintingResults
             Dim barList As New BELNONIA.Project.BarList
 
             Select Case ThornSelCase
-                Case GraphicBase.ThornselectionCases.Thrust_1
+                Case GraphicBase.ThornselectionCases.mostReinfThorn_Bt1
                     thrust = String.Format(My.Resources.BELNONIAPrintingResx.BearingComp0, String.Format(My.Resources.BELNONIAPrintingResx.AtDowel0, _Calculation.ThornWihtHighestLoad + 1))
                     stirrupList = _SelCalcObj.CompValues1.stirrupList
                     barList = _SelCalcObj.CompValues1.barList
-                Case GraphicBase.ThornselectionCases.Thrust_2
+                Case GraphicBase.ThornselectionCases.mostReinfThorn_Bt2
                     thrust = String.Format(My.Resources.BELNONIAPrintingResx.CarryingComp0, String.Format(My.Resources.BELNONIAPrintingResx.AtDowel0, _Calculation.ThornWihtHighestLoad + 1))
                     stirrupList = _SelCalcObj.CompValues2.stirrupList
                     barList = _SelCalcObj.CompValues2.barList

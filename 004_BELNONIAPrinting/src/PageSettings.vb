@@ -40,7 +40,7 @@ Public Class PageSettings
 			End With
 		End If
 
-		If dlgPageSetup.ShowDialog() = Windows.Forms.DialogResult.OK Then
+		If dlgPageSetup.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 			' Inverse of the rotation above, using the orientation the user picked in the dialog.
 			If dlgPageSetup.PageSettings.Landscape Then
 				With dlgPageSetup.PageSettings.Margins

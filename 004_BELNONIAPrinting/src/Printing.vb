@@ -154,7 +154,7 @@ Public Class Printing
 			Exit Sub
 		End If
 
-		Dim printDialog As New Windows.Forms.PrintDialog
+		Dim printDialog As New System.Windows.Forms.PrintDialog
 		printDialog.Document = _PrintDocument
 		_PageFrame.Page = 1
 		' MaximumPage still holds the count left by the previous run, or the PrinterSettings
@@ -168,7 +168,7 @@ Public Class Printing
 			End If
 		End With
 
-		If printDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+		If printDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 			If printDialog.AllowSomePages Then
 				' PrintPage numbers pages from this counter, so printing starts at the chosen
 				' first page.
@@ -187,7 +187,7 @@ Public Class Printing
 	''' <summary>
 	''' Shows the page settings dialog for changing the margins of the printing pages. 
 	''' </summary>
-	Public Sub PageSettings()
+	Public Sub PageSettings() Implements IPrinting.PageSettings
 		_PageSettings.ShowDialog()
 	End Sub
 
@@ -199,7 +199,7 @@ Public Class Printing
 	Private Function ShowOptionsDialog(ByVal printDoc As PrintDocument) As Boolean
 		Using dialog As New ResultsPrintOptions(_ResultPrintOptions)
 			dialog.PrintDocument = printDoc
-			Return dialog.ShowDialog = Windows.Forms.DialogResult.OK
+			Return dialog.ShowDialog = System.Windows.Forms.DialogResult.OK
 		End Using
 	End Function
 

@@ -107,8 +107,8 @@ Public Class PartsListy
 			locSinglePositions1 = New PartsListSinglePositions(CType(locSinglePositionsList(0), PartsListSinglePositions))
 			_PartsListSinglePositions.Add(locSinglePositions1)
 
-			' Fire-protection lines are added only for the RateOnRequest rating.
-			If pos.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.RateOnRequest Then
+			' Fire-protection lines are added only for the F120 rating.
+			If pos.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.F120 Then
 				' Up to 3 cm (zero included) gives one -20 per element, 4 cm one -30, 5 cm two
 				' -20, and 6 cm or more one -20 plus one -30.
 				Select Case locWith
