@@ -147,7 +147,7 @@ Public Class PartsListy
 		Dim mathFound As Boolean
 		For locI = 0 To _PartsListSinglePositions.Count - 1
 			mathFound = True
-			For locK = 0 To _PartsListSumOfPositionsList.Count - 1
+			For locK As Integer = 0 To _PartsListSumOfPositionsList.Count - 1
 				If _PartsListSumOfPositionsList(locK).Equals(_PartsListSinglePositions(locI)) Then
 					CType(_PartsListSumOfPositionsList(locK), PartsListSumOfPositions).Add(_PartsListSinglePositions(locI))
 					mathFound = False
