@@ -37,7 +37,7 @@ Public Class PartsListSinglePositions
 		_Position = pos.Position
 		' "HSD BELNONIA 124" becomes "HSD-F - BELNONIA 124", and with description "20" the line reads
 		' "HSD-F - BELNONIA 124 - 20". The stock number is passed in, not looked up from this text.
-		Dim locDesc = pos.Description.Replace("D C", "D-F - C")
+		Dim locDesc = pos.Description.Replace("D B", "D-F - B")
 		_Description = String.Format("{0} - {1}", locDesc, description)
 		_StockNo = stockNo
 		_NumberOfUnitJoints = pos.NumberOfUnitJoints

@@ -36,4 +36,17 @@ Public Class PartsListTests
         Assert.That(list.PartsListSumOfPositionsList.Select(Function(s) $"{s.No} {s.Description}: {s.QuantitySum}"),
                     Iz.EqualTo({"1 HSD BELNONIA 124: 26"}))
     End Sub
+
+    <Test>
+    Public Sub FireResistantJointOfSixCentimetresAddsBothFireCollarsPerDowel()
+        Dim pos As BELNONIAPosition = NewPosition("Pos F", 2, 3, PositionStatus.CERTIFIED)
+        pos.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.F120
+        pos.Geometry.UnitJoint.Width(SellaVia.Measurement.Linear.mm) = 60
+        Dim list As New PartsListy
+        list.AddPosition(pos)
+        Assert.That(list.PartsListSinglePositionsList.Select(Function(p) $"{p.Description}: {p.ElementsCount} x {p.NumberOfUnitJoints}, {p.StockNo}"),
+                    Iz.EqualTo({"HSD BELNONIA 124: 3 x 2, 730.010-00002",
+                                "HSD-F - BELNONIA 124 - 20: 3 x 2, 730.320-00003",
+                                "HSD-F - BELNONIA 124 - 30: 3 x 2, 730.320-00004"}))
+    End Sub
 End Class
