@@ -82,6 +82,21 @@ Public Class ThrustThornList
         OnPropertyChanged("Add")
     End Sub
 
+    ''' <summary>
+    ''' Adds the dowel of a calculated solution: its designation, its resistance as the determining
+    ''' load, the load on it, its place (mm) and the fire-protection cuffs for the joint width (cm).
+    ''' </summary>
+    Public Sub Add(calcObject As BELNONIA.Interfaces.ICalculationObject, UJ_width As Integer, is_FireProtectionCuff As Boolean)
+        Dim newThrustThorn As New ThrustThorn
+        newThrustThorn.Designation = calcObject.th_name
+        newThrustThorn.DeterminingLoad(Pointload.kN) = calcObject.Vrd_trag.Value(Pointload.kN)
+        newThrustThorn.ExistingLoad(Pointload.kN) = calcObject.V_existing.Value(Pointload.kN)
+        newThrustThorn.PlaceXDirection(Linear.mm) = calcObject.th_pl_X_dir
+        newThrustThorn.PlaceYDirection(Linear.mm) = calcObject.th_pl_Y_dir
+        newThrustThorn.set_FireProtectionCuff(UJ_width, is_FireProtectionCuff)
+        Add(newThrustThorn)
+    End Sub
+
     Public Sub RemoveAt(index As Integer)
         ' Remove event.
         RemoveHandler _List(index).PropertyChanged, AddressOf ThrustThorn_PropertyChanged

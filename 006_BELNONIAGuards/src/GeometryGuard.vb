@@ -652,12 +652,12 @@ Partial Public Class GeometryGuard
     ''' <summary>
     ''' Limits by kind: Bar (the beam; its three repeated branches were Lintel, Thorn and Column
     ''' of an older UnitKind) is flagged above 4, WallFace (the wall) below 2 and WallSide (the wall
-    ''' console) below 4; Free is the undefined kind. A zero height gives Infinity, or NaN if the
+    ''' console) below 4. A zero height gives Infinity, or NaN if the
     ''' length is also zero, and both count as above a max limit.
     ''' </summary>
     Public Sub BT1_examineLengthToHight()
         Select Case _BT1_Kind
-            Case UnitKind.Free
+            Case UnitKind.Undefined
             Case UnitKind.Bar
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
             ' A Slab with a ratio above 2 and up to 4 is reclassified as Beam in the model, with
@@ -689,7 +689,7 @@ Partial Public Class GeometryGuard
     Public Sub BT2_examineLengthToHight()
 
         Select Case _BT2_Kind
-            Case UnitKind.Free
+            Case UnitKind.Undefined
             Case UnitKind.Bar
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
             Case UnitKind.Slab
@@ -719,7 +719,7 @@ Partial Public Class GeometryGuard
     Public Sub BT1_examineWidthToHight()
 
         Select Case _BT1_Kind
-            Case UnitKind.Free
+            Case UnitKind.Undefined
             Case UnitKind.Bar
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
             Case UnitKind.Slab
@@ -744,7 +744,7 @@ Partial Public Class GeometryGuard
     End Sub
     Public Sub BT2_examineWidthToHight()
         Select Case _BT2_Kind
-            Case UnitKind.Free
+            Case UnitKind.Undefined
             Case UnitKind.Bar
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
             Case UnitKind.Slab

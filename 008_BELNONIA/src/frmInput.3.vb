@@ -264,10 +264,10 @@ Implements IView.ModelPropertyChanged
 
         ' Any other mode leaves both radio buttons as they were.
         Select Case _locPos.GeneralStatements.UnitJointCalcMode
-            Case GeneralStatements.UnitJointCalcType.Generally
+            Case GeneralStatements.UnitJointCalcType.manual
                 GeoUnitCalcModeManButton.Checked = True
 
-            Case GeneralStatements.UnitJointCalcType.Auto
+            Case GeneralStatements.UnitJointCalcType.automatic
                 GeoUnitCalcModAutoButton.Checked = True
         End Select
         CheckUnitJointMode()
@@ -409,7 +409,7 @@ Implements IView.ModelPropertyChanged
         billettIdentInstance = _locPos.Geometry.UnitJoint.FireResistance
 
         Dim isPrimary As Boolean
-        If billettIdentInstance = UnitJoint.FireResistanceType.notRequired Then
+        If billettIdentInstance = UnitJoint.FireResistanceType.ohne Then
             isPrimary = True
         Else
             isPrimary = True

@@ -40,11 +40,11 @@ Partial Public Class frmInput
     ''' True means each radio button writes just its own mode.
     ''' </summary>
     Private Sub GeoUnitCalcModeManButton_CheckedChanged(sender As Object, e As System.EventArgs) Handles GeoUnitCalcModeManButton.CheckedChanged
-        If Me.GeoUnitCalcModeManButton.Checked = True Then _locPos.GeneralStatements.UnitJointCalcMode = BELNONIA.Project.GeneralStatements.UnitJointCalcType.UnitJointCalcManual
+        If Me.GeoUnitCalcModeManButton.Checked = True Then _locPos.GeneralStatements.UnitJointCalcMode = BELNONIA.Project.GeneralStatements.UnitJointCalcType.manual
 
     End Sub
     Private Sub GeoUnitCalcModAutoButton_CheckedChanged(sender As Object, e As System.EventArgs) Handles GeoUnitCalcModAutoButton.CheckedChanged
-        If Me.GeoUnitCalcModAutoButton.Checked = True Then _locPos.GeneralStatements.UnitJointCalcMode = BELNONIA.Project.GeneralStatements.UnitJointCalcType.UnitJointCalcAutomatic
+        If Me.GeoUnitCalcModAutoButton.Checked = True Then _locPos.GeneralStatements.UnitJointCalcMode = BELNONIA.Project.GeneralStatements.UnitJointCalcType.automatic
     End Sub
 #End Region
 

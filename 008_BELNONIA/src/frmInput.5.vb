@@ -629,7 +629,7 @@ Partial Public Class frmInput
         End If
         ' When there is no selection, for example after Items.Clear, the model is set to NoSet.
         If GeoUniFireResComboBox.SelectedItem Is Nothing Then
-            _locPos.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.NoSet
+            _locPos.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.ohne
             Exit Sub
         End If
 

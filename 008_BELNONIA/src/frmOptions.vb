@@ -123,12 +123,12 @@ Public Class frmOptions
                 cbx_ThornType.Enabled = True
                 cBx_OptimationMode.Enabled = True
                 rBtn_manual.Checked = False
-            Case CalculationModeType.ThrustThorns
+            Case CalculationModeType.manual
                 rBtn_automatic.Checked = False
                 rBtn_manual.Checked = True
                 cbx_ThornType.Enabled = False
                 cBx_OptimationMode.Enabled = False
-            Case CalculationModeType.SpecialThrustThorn
+            Case CalculationModeType.halfautomatic
                 ' SpecialThrustThorn is only kept while the edge distance is checked; both
                 ' automatic modes show the automatic radio button.
                 If Me.ckBx_EdgeDist.Checked = False Then _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
@@ -265,7 +265,7 @@ Public Class frmOptions
             End If
 
             ' Manual mode is set whether or not dowels were copied.
-            _locPos.GeneralStatements.CalculatinMode = CalculationModeType.ThrustThorns
+            _locPos.GeneralStatements.CalculatinMode = CalculationModeType.manual
 
             rBtn_automatic.Checked = False
             SetEnabled(gbx_automatic, False)
@@ -589,7 +589,7 @@ Public Class frmOptions
         If Not _isDataRestore Then
             _locPos.Geometry.BounderyConditions.EdgeDistanceChecked = ckBx_EdgeDist.Checked
             If ckBx_EdgeDist.Checked Then
-                _locPos.GeneralStatements.CalculatinMode = CalculationModeType.SpecialThrustThorn
+                _locPos.GeneralStatements.CalculatinMode = CalculationModeType.halfautomatic
                 _locPos.Geometry.BounderyConditions.EdgeDistance(_locMeasureUnit.MainLinearUnit) = nEd_EdgeDist.GetValue(Of Double)()
             Else
                 _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic

@@ -58,4 +58,12 @@ Public Enum UnitKind
     WebColumn
     ' Named by 002's detail cuts (the anchorage line of metric members).
     Metric
+    ' Named by the input form 008 frmInput (kinds of another generation of the component list).
+    Undefined
+    NotAssigned
+    Columns
+    Bridge
+    UnitBand
+    PrecastWalls
+    Buttressing
 End Enum
