@@ -71,36 +71,37 @@ Partial Public Class frmInput
         ' Only runs after a user edit has started, so values written by RefreshLineLoadTable are
         ' not pushed back into the model.
         If _LineLoadBeginEdit = False Then Return
+        ' The edited text is read, not Value: Mono stores the typed value only after CellValidated.
         Dim ldload As LinearLoad = _locPos.Loads.LinearLoadList(e.RowIndex)
         Select Case LoadLinDataGridView.Columns(e.ColumnIndex).Name
             Case "LoadStart"
                 ' A start typed beyond the current end swaps the two, so start stays at or below
                 ' end. For example, with end 2000 a typed start of 3000 gives start 2000 and end
                 ' 3000.
-                If ldload.LoadEnd(_locMeasureUnit.MainLinearUnit) < CDbl(LoadLinDataGridView.CurrentCell.Value) Then
-                    Dim locStart As Double = LoadLinDataGridView.CurrentCell.Value
+                If ldload.LoadEnd(_locMeasureUnit.MainLinearUnit) < CDbl(LoadLinDataGridView.CurrentCell.EditedFormattedValue) Then
+                    Dim locStart As Double = LoadLinDataGridView.CurrentCell.EditedFormattedValue
                     Dim locEnd As Double = ldload.LoadEnd(_locMeasureUnit.MainLinearUnit)
                     ldload.LoadEnd(_locMeasureUnit.MainLinearUnit) = locStart
                     ldload.LoadStart(_locMeasureUnit.MainLinearUnit) = locEnd
                 Else
-                    ldload.LoadStart(_locMeasureUnit.MainLinearUnit) = LoadLinDataGridView.CurrentCell.Value
+                    ldload.LoadStart(_locMeasureUnit.MainLinearUnit) = LoadLinDataGridView.CurrentCell.EditedFormattedValue
 
                 End If
             Case "LoadEnd"
                 ' An end typed below the current start is swapped the same way.
-                If ldload.LoadStart(_locMeasureUnit.MainLinearUnit) > CDbl(LoadLinDataGridView.CurrentCell.Value) Then
-                    Dim locStart As Double = LoadLinDataGridView.CurrentCell.Value
+                If ldload.LoadStart(_locMeasureUnit.MainLinearUnit) > CDbl(LoadLinDataGridView.CurrentCell.EditedFormattedValue) Then
+                    Dim locStart As Double = LoadLinDataGridView.CurrentCell.EditedFormattedValue
                     Dim locEnd As Double = ldload.LoadStart(_locMeasureUnit.MainLinearUnit)
                     ldload.LoadEnd(_locMeasureUnit.MainLinearUnit) = locEnd
                     ldload.LoadStart(_locMeasureUnit.MainLinearUnit) = locStart
                 Else
-                    ldload.LoadEnd(_locMeasureUnit.MainLinearUnit) = LoadLinDataGridView.CurrentCell.Value
+                    ldload.LoadEnd(_locMeasureUnit.MainLinearUnit) = LoadLinDataGridView.CurrentCell.EditedFormattedValue
                 End If
 
             Case "LoadAtStart"
-                ldload.LoadAtStart(_locMeasureUnit.LineloadUnit) = LoadLinDataGridView.CurrentCell.Value
+                ldload.LoadAtStart(_locMeasureUnit.LineloadUnit) = LoadLinDataGridView.CurrentCell.EditedFormattedValue
             Case "LoadAtEnd"
-                ldload.LoadAtEnd(_locMeasureUnit.LineloadUnit) = LoadLinDataGridView.CurrentCell.Value
+                ldload.LoadAtEnd(_locMeasureUnit.LineloadUnit) = LoadLinDataGridView.CurrentCell.EditedFormattedValue
 
         End Select
         ' Rewrites the table so swapped and reformatted values show in the grid.
@@ -194,14 +195,15 @@ Partial Public Class frmInput
     End Sub
     Private Sub LoadPointDataGridView_CellValidated(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles LoadPointDataGridView.CellValidated
         If _PointLoadBeginEdit = False Then Return
+        ' The edited text is read, not Value: Mono stores the typed value only after CellValidated.
         ' Unlike line loads, there is no ordering rule and no table refresh after the value is
         ' stored.
         Dim load As BELNONIAPointLoad = _locPos.Loads.IndividualLoadList(e.RowIndex)
         Select Case LoadPointDataGridView.Columns(e.ColumnIndex).Name
             Case "LoadPoint"
-                load.LoadPoint(_locMeasureUnit.MainLinearUnit) = LoadPointDataGridView.CurrentCell.Value
+                load.LoadPoint(_locMeasureUnit.MainLinearUnit) = LoadPointDataGridView.CurrentCell.EditedFormattedValue
             Case "LoadAtPoint"
-                load.LoadAtPoint(_locMeasureUnit.PointloadUnit) = LoadPointDataGridView.CurrentCell.Value
+                load.LoadAtPoint(_locMeasureUnit.PointloadUnit) = LoadPointDataGridView.CurrentCell.EditedFormattedValue
         End Select
 
     End Sub

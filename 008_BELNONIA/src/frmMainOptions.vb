@@ -27,6 +27,9 @@ Public Class frmMainOptions
     ''' </summary>
     Private Sub btn_OK_Click(sender As Object, e As EventArgs) Handles btn_OK.Click
         SetOptions()
+        ' Ends the dialog as the Cancel button's DialogResult does: Mono leaves the main window
+        ' disabled when a dialog is only hidden.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

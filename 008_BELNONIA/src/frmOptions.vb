@@ -313,6 +313,7 @@ Public Class frmOptions
 
     Private Sub dgv_ThornManu_CellValidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_ThornManu.CellValidated
         If _TrustThornBeginEdit Then
+            ' The edited text is read, not Value: Mono stores the typed value only after CellValidated.
             ' Grid row index equals list index. The list is re-sorted and the grid rewritten after
             ' every edit, add and delete to keep them aligned.
             Dim actThrustThorn As ThrustThorn = _locPos.Geometry.BounderyConditions.ThrustThornList.Item(e.RowIndex)
@@ -320,11 +321,11 @@ Public Class frmOptions
                 Case "placeYDirection"
                     ' Table entries are in the main linear unit, whereas dowels copied from
                     ' calculation results are set in millimetres.
-                    actThrustThorn.PlaceYDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.Value)
+                    actThrustThorn.PlaceYDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.EditedFormattedValue)
                 Case "placeXDirection"
-                    actThrustThorn.PlaceXDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.Value)
+                    actThrustThorn.PlaceXDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.EditedFormattedValue)
                 Case "Designation"
-                    actThrustThorn.Designation = CStr(dgv_ThornManu.CurrentCell.Value)
+                    actThrustThorn.Designation = CStr(dgv_ThornManu.CurrentCell.EditedFormattedValue)
                 Case Else
             End Select
         End If

@@ -24,7 +24,7 @@ namespace SellaVia.Data
         private const int NewPositionImage = 1;
         private const int DeleteImage = 2;
 
-        private readonly TreeView _tree = new TreeView();
+        private readonly FocusTree _tree = new FocusTree();
         private readonly ToolStrip _toolStrip = new ToolStrip();
         private readonly ToolStripButton _newComponentButton;
         private readonly ToolStripButton _newPositionButton;
@@ -78,7 +78,10 @@ namespace SellaVia.Data
             set { _showStatusInIcon = value; RebuildTree(); }
         }
 
-        /// <summary>Shows <paramref name="data"/> and follows its selection and changes from now on.</summary>
+        /// <summary>
+        /// Shows the explorer with <paramref name="data"/> and follows its selection and changes
+        /// from now on.
+        /// </summary>
         public void Display(StructureData data)
         {
             if (_data != null)
@@ -93,6 +96,7 @@ namespace SellaVia.Data
                 _data.StructureChanged += Data_StructureChanged;
             }
             RebuildTree();
+            Show();
         }
 
         /// <summary>Selects the project.</summary>
@@ -205,6 +209,12 @@ namespace SellaVia.Data
         private void Tree_AfterSelect(object sender, TreeViewEventArgs e)
         {
             if (_updating || _data == null || e.Node == null) return;
+            // Not the user's choice: put the tree back to the data's selection.
+            if (_tree.GettingFocus)
+            {
+                SelectNode();
+                return;
+            }
             _data.SelectedElement = (DataElement)e.Node.Tag;
         }
 
@@ -225,6 +235,22 @@ namespace SellaVia.Data
             if (MessageBox.Show(this, "\"" + element.Text + "\" löschen?", Text, MessageBoxButtons.YesNo,
                                 MessageBoxIcon.Question) == DialogResult.Yes)
                 _data.RemoveElement(element);
+        }
+
+        /// <summary>
+        /// A tree without a selected node selects its top node itself when it gets the focus (Mono
+        /// does so already while the main window loads); GettingFocus tells such a selection.
+        /// </summary>
+        private class FocusTree : TreeView
+        {
+            public bool GettingFocus { get; private set; }
+
+            protected override void OnGotFocus(EventArgs e)
+            {
+                GettingFocus = true;
+                try { base.OnGotFocus(e); }
+                finally { GettingFocus = false; }
+            }
         }
     }
 }
