@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Security;
 using System.Windows.Forms;
 using System.Xml;
@@ -154,6 +155,23 @@ namespace SellaVia.Tests
                 data.AddElement(new TestPosition { Text = "2" });
                 Assert.That(tree.SelectedNode.Text, Is.EqualTo("2"));
                 Assert.That(tree.SelectedNode.Parent.Text, Is.EqualTo("Bauteil 1"));
+            }
+        }
+
+        [Test]
+        public void ExplorerTreeGettingTheFocusSelectsNothing()
+        {
+            StructureData data = NewData();
+            using (var explorer = new frmProjectExplorer { ShowInTaskbar = false })
+            {
+                explorer.Show();
+                explorer.Display(data);
+                TreeView tree = explorer.Controls.OfType<TreeView>().Single();
+                // A tree without a selection selects its top node itself when it gets the focus.
+                typeof(Control).GetMethod("OnGotFocus", BindingFlags.NonPublic | BindingFlags.Instance)
+                               .Invoke(tree, new object[] { EventArgs.Empty });
+                Assert.That(data.SelectedElement, Is.Null);
+                Assert.That(tree.SelectedNode, Is.Null);
             }
         }
     }
