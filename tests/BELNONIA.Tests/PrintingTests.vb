@@ -1,0 +1,143 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Reflection.Emit
+Imports BELNONIA.Interfaces
+Imports BELNONIA.Printing
+Imports BELNONIA.Project
+Imports SellaVia
+Imports SellaVia.Common
+Imports SellaVia.Measurement
+
+''' <summary>
+''' The printed pages. No printer exists under Mono (PrintDocument with a PreviewPrintController
+''' throws), so each page is drawn as Printing's PrintPage draws it, through the subject's own
+''' PagePrintingBase.Draw, on a bitmap of an A4 page.
+''' </summary>
+Public Class PrintingTests
+
+    Private Const PixelsPerMm As Single = 96.0F / 25.4F
+
+    ''' <summary>
+    ''' The report prints the program's version, which it reads from the entry assembly's
+    ''' description. The test domain has no entry assembly, so an empty program with a description
+    ''' is run once, as BELNONIA.exe would be.
+    ''' </summary>
+    Private Shared Sub ProvideEntryAssembly()
+        If Assembly.GetEntryAssembly() IsNot Nothing Then Return
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")
+        IO.Directory.CreateDirectory(dir)
+        Dim program As AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("BELNONIA.TestEntry"), AssemblyBuilderAccess.Save, dir)
+        program.SetCustomAttribute(New CustomAttributeBuilder(GetType(AssemblyDescriptionAttribute).GetConstructor({GetType(String)}), {"9.9.9"}))
+        Dim programType As TypeBuilder = program.DefineDynamicModule("BELNONIA.TestEntry.exe", "BELNONIA.TestEntry.exe").DefineType("Program", TypeAttributes.Public Or TypeAttributes.Abstract Or TypeAttributes.Sealed)
+        Dim main As MethodBuilder = programType.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, Nothing, Type.EmptyTypes)
+        main.GetILGenerator().Emit(OpCodes.Ret)
+        programType.CreateType()
+        program.SetEntryPoint(main)
+        program.Save("BELNONIA.TestEntry.exe")
+        AppDomain.CurrentDomain.ExecuteAssembly(IO.Path.Combine(dir, "BELNONIA.TestEntry.exe"))
+    End Sub
+
+    ''' <summary>Two 40 cm slabs joined over 2 m, 40 kN/m along the joint, calculated under DIN.</summary>
+    Private Shared Sub CalculatePosition()
+        Dim services As ApplicationServices = ApplicationServices.GetInstance
+        CType(services.GetService(GetType(IDesignCodeService)), IDesignCodeService).SetCodeAsString("DIN 1045-1")
+        Dim pos As New BELNONIAPosition("DIN 1045-1") With {.Position = "Pos 1"}
+        For Each comp As Component In {pos.Geometry.Component1, pos.Geometry.Component2}
+            comp.ConstrUnitKind = UnitKind.Slab
+            comp.SetComponentDefaultValues()
+            comp.len(Linear.mm) = 2000
+            comp.Hight(Linear.mm) = 400
+        Next
+        pos.Geometry.UnitJoint.Length(Linear.mm) = 2000
+        pos.Geometry.UnitJoint.Width(Linear.mm) = 20
+        pos.Geometry.UnitJoint.Hight(Linear.mm) = 400
+        Dim load As New LinearLoad
+        load.LoadEnd(Linear.mm) = 2000
+        load.LoadAtStart(Lineload.kN_m) = 40
+        load.LoadAtEnd(Lineload.kN_m) = 40
+        pos.Loads.LinearLoadList.Add(load)
+        CType(services.GetService(GetType(IViewController)), IViewController).Model = pos
+
+        Dim calculation = CType(services.GetService(GetType(ICalculation)), ICalculation)
+        calculation.start()
+        Assert.That(calculation.IsSuccessful, String.Join(" | ", calculation.status.ErrorList.Select(Function(e) e.Message)))
+    End Sub
+
+    ''' <summary>Draws page <paramref name="page"/>: the frame, then the subject's rows on it.</summary>
+    Private Shared Function Render(frame As PageFrame, subject As PagePrintingBase, page As Integer) As Bitmap
+        Dim bitmap As New Bitmap(CInt(210 * PixelsPerMm), CInt(297 * PixelsPerMm))
+        Using g As Graphics = Graphics.FromImage(bitmap)
+            g.Clear(Color.White)
+            frame.Page = page
+            frame.Draw(g, page.ToString, "Pos 1")
+            subject.Draw(g, page)
+        End Using
+        Return bitmap
+    End Function
+
+
+    ''' <summary>The dark pixels of a row of the client area, as one string to compare.</summary>
+    Private Shared Function Row(bitmap As Bitmap, frame As PageFrame, index As Integer) As String
+        Dim top As Single = frame.ClientBound.Top + index * frame.HeightRow
+        Dim pixels As New System.Text.StringBuilder
+        For y As Integer = CInt(top * PixelsPerMm) To CInt((top + frame.HeightRow) * PixelsPerMm) - 1
+            For x As Integer = CInt(frame.ClientBound.Left * PixelsPerMm) To CInt(frame.ClientBound.Right * PixelsPerMm) - 1
+                pixels.Append(If(bitmap.GetPixel(x, y).GetBrightness() < 0.5F, "#"c, "."c))
+            Next
+        Next
+        Return pixels.ToString
+    End Function
+
+    ''' <summary>The page's first row with writing on it: its index and its pixels.</summary>
+    Private Shared Function FirstWrittenRow(bitmap As Bitmap, frame As PageFrame) As KeyValuePair(Of Integer, String)
+        Dim index As Integer = 0
+        While index < frame.ClientBound.Height / frame.HeightRow - 1 AndAlso Not Row(bitmap, frame, index).Contains("#")
+            index += 1
+        End While
+        Return New KeyValuePair(Of Integer, String)(index, Row(bitmap, frame, index))
+    End Function
+
+    ''' <summary>Row <paramref name="index"/> of a page on which only <paramref name="write"/> has written, there.</summary>
+    Private Shared Function Written(index As Integer, write As Action(Of PageFrame, Graphics)) As KeyValuePair(Of Integer, String)
+        Dim frame As New PageFrame
+        frame.Init(New Print_PHYSICAL, New Font("Arial", 9))
+        frame.Row = index
+        Using bitmap As New Bitmap(CInt(210 * PixelsPerMm), CInt(297 * PixelsPerMm))
+            Using g As Graphics = Graphics.FromImage(bitmap)
+                g.Clear(Color.White)
+                write(frame, g)
+            End Using
+            Return New KeyValuePair(Of Integer, String)(index, Row(bitmap, frame, index))
+        End Using
+    End Function
+
+    <Test>
+    Public Sub ResultsOfACalculatedPositionRunOverSeveralPagesFromTheHeaderToTheResults()
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
+        ProvideEntryAssembly()
+        CalculatePosition()
+
+        Dim printer As New Print_PHYSICAL
+        Dim frame As New PageFrame
+        frame.Init(printer, New Font("Arial", 9))
+        Dim subject As New PagePrintingResults(printer, frame, New ResultPrintOption With {.Reinforcement = False})
+        Dim pages As New List(Of KeyValuePair(Of Integer, String))
+        Dim page As Integer = 1
+        Do
+            Using bitmap As Bitmap = Render(frame, subject, page)
+                pages.Add(FirstWrittenRow(bitmap, frame))
+            End Using
+            page += 1
+        Loop While page <= subject.PageCount AndAlso page <= 10
+
+        ' The input fills page 1 from its heading on, the loads go on where it ran past the page
+        ' end, and the results start a page of their own.
+        Assert.That(pages.Count, Iz.EqualTo(3))
+        Assert.That(pages(0), Iz.EqualTo(Written(0, Sub(f, g) f.OutTextRow(g, "DALNONO Schubdornsystem HSD, Zulassungs-Nr. Z-15.7-253 - DIN EN 1992"))), "page 1")
+        Assert.That(pages(1), Iz.EqualTo(Written(pages(1).Key, Sub(f, g)
+                                                                   f.OutTextRowf(g, "</UNL/Lasten/>", False)
+                                                                   f.OutTextRowf(g, "</TAB[50]/>Linienlasten")
+                                                               End Sub)), "page 2")
+        Assert.That(pages(2), Iz.EqualTo(Written(0, Sub(f, g) f.OutTextRowf(g, "</UNL/Bemessung/>"))), "page 3")
+    End Sub
+End Class
