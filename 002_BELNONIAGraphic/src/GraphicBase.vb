@@ -68,10 +68,6 @@ Public MustInherit Class GraphicBase
         <SellaVia.Description("Dorn mit der meisten Bewehrung im Bauteil 2")> mostReinfThorn_Bt2
         <SellaVia.Description("ausgelastetster Dorn")> ThornWithHighestLoadDegree
         <SellaVia.Description("meist belasteter Dorn")> ThornWithHighestLoad
-        ' Names of the printed report: the thorns of component 1 and 2, and the comparison cut.
-        Thrust_1 = mostReinfThorn_Bt1
-        Thrust_2 = mostReinfThorn_Bt2
-        Comparison_4 = ThornWithHighestLoad
     End Enum
 
 #Region "Kontruktor"
