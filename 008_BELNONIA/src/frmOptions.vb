@@ -123,12 +123,12 @@ Public Class frmOptions
                 cbx_ThornType.Enabled = True
                 cBx_OptimationMode.Enabled = True
                 rBtn_manual.Checked = False
-            Case CalculationModeType.ThrustThorns
+            Case CalculationModeType.manual
                 rBtn_automatic.Checked = False
                 rBtn_manual.Checked = True
                 cbx_ThornType.Enabled = False
                 cBx_OptimationMode.Enabled = False
-            Case CalculationModeType.SpecialThrustThorn
+            Case CalculationModeType.halfautomatic
                 ' SpecialThrustThorn is only kept while the edge distance is checked; both
                 ' automatic modes show the automatic radio button.
                 If Me.ckBx_EdgeDist.Checked = False Then _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
@@ -265,7 +265,7 @@ Public Class frmOptions
             End If
 
             ' Manual mode is set whether or not dowels were copied.
-            _locPos.GeneralStatements.CalculatinMode = CalculationModeType.ThrustThorns
+            _locPos.GeneralStatements.CalculatinMode = CalculationModeType.manual
 
             rBtn_automatic.Checked = False
             SetEnabled(gbx_automatic, False)
@@ -313,6 +313,7 @@ Public Class frmOptions
 
     Private Sub dgv_ThornManu_CellValidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv_ThornManu.CellValidated
         If _TrustThornBeginEdit Then
+            ' The edited text is read, not Value: Mono stores the typed value only after CellValidated.
             ' Grid row index equals list index. The list is re-sorted and the grid rewritten after
             ' every edit, add and delete to keep them aligned.
             Dim actThrustThorn As ThrustThorn = _locPos.Geometry.BounderyConditions.ThrustThornList.Item(e.RowIndex)
@@ -320,11 +321,11 @@ Public Class frmOptions
                 Case "placeYDirection"
                     ' Table entries are in the main linear unit, whereas dowels copied from
                     ' calculation results are set in millimetres.
-                    actThrustThorn.PlaceYDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.Value)
+                    actThrustThorn.PlaceYDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.EditedFormattedValue)
                 Case "placeXDirection"
-                    actThrustThorn.PlaceXDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.Value)
+                    actThrustThorn.PlaceXDirection(_locMeasureUnit.MainLinearUnit) = CDbl(dgv_ThornManu.CurrentCell.EditedFormattedValue)
                 Case "Designation"
-                    actThrustThorn.Designation = CStr(dgv_ThornManu.CurrentCell.Value)
+                    actThrustThorn.Designation = CStr(dgv_ThornManu.CurrentCell.EditedFormattedValue)
                 Case Else
             End Select
         End If
@@ -589,7 +590,7 @@ Public Class frmOptions
         If Not _isDataRestore Then
             _locPos.Geometry.BounderyConditions.EdgeDistanceChecked = ckBx_EdgeDist.Checked
             If ckBx_EdgeDist.Checked Then
-                _locPos.GeneralStatements.CalculatinMode = CalculationModeType.SpecialThrustThorn
+                _locPos.GeneralStatements.CalculatinMode = CalculationModeType.halfautomatic
                 _locPos.Geometry.BounderyConditions.EdgeDistance(_locMeasureUnit.MainLinearUnit) = nEd_EdgeDist.GetValue(Of Double)()
             Else
                 _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
