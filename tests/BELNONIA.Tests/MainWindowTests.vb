@@ -64,7 +64,7 @@ Public Class MainWindowTests
     ''' description (BELNONIAGlobal.Version); a test domain has no entry assembly. An empty program
     ''' with BELNONIA.exe's description is run in this domain, which makes it the entry assembly.
     ''' </summary>
-    Private Shared Sub RunAsProgram(folder As String)
+    Friend Shared Sub RunAsProgram(folder As String)
         If Assembly.GetEntryAssembly() IsNot Nothing Then Return
         Dim name As New AssemblyName("BELNONIA.TestProgram")
         Dim builder = AppDomain.CurrentDomain.DefineDynamicAssembly(name, AssemblyBuilderAccess.Save, folder)

@@ -1,6 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
-Imports System.Reflection.Emit
 Imports BELNONIA.Interfaces
 Imports BELNONIA.Printing
 Imports BELNONIA.Project
@@ -16,26 +14,6 @@ Imports SellaVia.Measurement
 Public Class PrintingTests
 
     Private Const PixelsPerMm As Single = 96.0F / 25.4F
-
-    ''' <summary>
-    ''' The report prints the program's version, which it reads from the entry assembly's
-    ''' description. The test domain has no entry assembly, so an empty program with a description
-    ''' is run once, as BELNONIA.exe would be.
-    ''' </summary>
-    Private Shared Sub ProvideEntryAssembly()
-        If Assembly.GetEntryAssembly() IsNot Nothing Then Return
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")
-        IO.Directory.CreateDirectory(dir)
-        Dim program As AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("BELNONIA.TestEntry"), AssemblyBuilderAccess.Save, dir)
-        program.SetCustomAttribute(New CustomAttributeBuilder(GetType(AssemblyDescriptionAttribute).GetConstructor({GetType(String)}), {"9.9.9"}))
-        Dim programType As TypeBuilder = program.DefineDynamicModule("BELNONIA.TestEntry.exe", "BELNONIA.TestEntry.exe").DefineType("Program", TypeAttributes.Public Or TypeAttributes.Abstract Or TypeAttributes.Sealed)
-        Dim main As MethodBuilder = programType.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, Nothing, Type.EmptyTypes)
-        main.GetILGenerator().Emit(OpCodes.Ret)
-        programType.CreateType()
-        program.SetEntryPoint(main)
-        program.Save("BELNONIA.TestEntry.exe")
-        AppDomain.CurrentDomain.ExecuteAssembly(IO.Path.Combine(dir, "BELNONIA.TestEntry.exe"))
-    End Sub
 
     ''' <summary>Two 40 cm slabs joined over 2 m, 40 kN/m along the joint, calculated under DIN.</summary>
     Private Shared Sub CalculatePosition()
@@ -114,7 +92,8 @@ Public Class PrintingTests
     <Test>
     Public Sub ResultsOfACalculatedPositionRunOverSeveralPagesFromTheHeaderToTheResults()
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
-        ProvideEntryAssembly()
+        ' The report prints the program's version from the entry assembly's description.
+        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
         CalculatePosition()
 
         Dim printer As New Print_PHYSICAL
