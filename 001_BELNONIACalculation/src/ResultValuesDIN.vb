@@ -163,10 +163,10 @@ Imports BELNONIA.DetCalcValuePL
                 ' This kind ignores V_Rrd_ct, so it is zeroed after being computed, and both
                 ' the report and the Vrd_ct property show 0.
                 _V_Rrd_ct = 0.0
-            Case UnitKind.Slab
+            Case UnitKind.Slab, UnitKind.Support
                 _Vrd_Trag = Min(_V_Rrd_c, _V_Rrd_ct)
                 _Vrd_Trag = Min(_V_Rrd_s, _Vrd_Trag)
-            Case UnitKind.WallSide, UnitKind.WallFace, UnitKind.JoistSide, UnitKind.Support
+            Case UnitKind.WallSide, UnitKind.WallFace, UnitKind.JoistSide
                 ' When V_Rrd_c0 exceeds V_Rrd_s, steel governs outright; e.g. c0 = 50, s = 40
                 ' gives 40 whatever V_Rrd_c is.
                 If _V_Rrd_c0 > _V_Rrd_s Then

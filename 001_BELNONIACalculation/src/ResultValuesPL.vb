@@ -205,10 +205,10 @@ Public Class ResultValuesPL
         ' The governing capacity is the smallest resistance, starting with F_Rd_1 and F_Rd_2.
         _Vrd_Trag = Math.Min(_V_F_Rd_1, _V_F_Rd_2)
 
-        ' For WallSide and WallFace, the concrete and stirrup resistances are set to 1E+10 so
+        ' For WallSide, WallFace, JoistSide and Free, the concrete and stirrup resistances are set to 1E+10 so
         ' they never govern. Only the other kinds include them in the minimum.
         Select Case _Component.ConstrUnitKind
-            Case UnitKind.WallSide, UnitKind.WallFace
+            Case UnitKind.WallSide, UnitKind.WallFace, UnitKind.JoistSide, UnitKind.Free
                 _V_F_Rd_c = 1.0E+10
                 _V_F_Rd_s = 1.0E+10
             Case Else
@@ -216,11 +216,11 @@ Public Class ResultValuesPL
                 _Vrd_Trag = Math.Min(_Vrd_Trag, _V_F_Rd_s)
         End Select
 
-        ' Computed for every component kind. Only Slab uses it below.
+        ' Computed for every component kind. Only Slab and Support use it below.
         _minHeight = getMinHight(thorn)
 
         Select Case _Component.ConstrUnitKind
-            Case UnitKind.Slab
+            Case UnitKind.Slab, UnitKind.Support
                 ' The capacity is divided by the factor before the factor is reset below. The
                 ' factor starts at 1.
                 _V_a_D_min = _a_D_min.det_a_D_min(_thorn, _Vrd_Trag / _Factor_a_D_min, compValues, _stirrupList)

@@ -668,9 +668,9 @@ Public Class DetailCutAA
     ''' </summary>
     Private Sub paintB_Max_line_Bt1PL()
         Dim locY As Double
-        ' Only metric members get the line and its labels; any other unit kind leaves this call
+        ' Only slabs get the line and its labels; any other unit kind leaves this call
         ' without drawing.
-        If _Pos.Geometry.Component1.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Metric Then
+        If _Pos.Geometry.Component1.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Slab Then
             ' All anchorage and width dimensions sit in one row, 200 below the member's bottom
             ' edge.
             locY = _Comp1pRightDown.Y - 200
@@ -930,7 +930,7 @@ Public Class DetailCutAA
     End Sub
     Private Sub paintB_Max_line_Bt2PL()
 
-        If _Pos.Geometry.Component2.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Metric Then
+        If _Pos.Geometry.Component2.ConstrUnitKind = BELNONIA.Interfaces.UnitKind.Slab Then
             Dim locY = _Comp2pRightDown.Y - 200
             _b_max_line = New vp_Line
             _locPicture.Add(_b_max_line)

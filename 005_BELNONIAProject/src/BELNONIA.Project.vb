@@ -553,7 +553,7 @@ Public Class UnitKindFilter
             _List.Add(v)
         Next
 
-        _defaultValue = UnitKind.Element
+        _defaultValue = UnitKind.Slab
     End Sub
 
     Public Shared Shadows Function GetInstance() As UnitKindFilter
@@ -581,33 +581,33 @@ Public Class UnitKindFilter
         ' and Insert are always offered; Bar is left out when the component is a Bar or an
         ' Element; Slab is added only for an Insert.
         Select Case pos.Geometry.Component1.ConstrUnitKind
-            Case UnitKind.Bar
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
-            Case UnitKind.Element
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
-            Case UnitKind.Slab
-                _List.Add(UnitKind.Bar)
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
-            Case UnitKind.Sheeting
-                _List.Add(UnitKind.Bar)
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
-            Case UnitKind.Rib
-                _List.Add(UnitKind.Bar)
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
-            Case UnitKind.Insert
-                _List.Add(UnitKind.Bar)
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
+            Case UnitKind.JoistSide
                 _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
+            Case UnitKind.Slab
+                _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
+            Case UnitKind.Support
+                _List.Add(UnitKind.JoistSide)
+                _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
+            Case UnitKind.WallSide
+                _List.Add(UnitKind.JoistSide)
+                _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
+            Case UnitKind.Free
+                _List.Add(UnitKind.JoistSide)
+                _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
+            Case UnitKind.WallFace
+                _List.Add(UnitKind.JoistSide)
+                _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
+                _List.Add(UnitKind.Support)
             Case Else
-                _List.Add(UnitKind.Bar)
-                _List.Add(UnitKind.Element)
-                _List.Add(UnitKind.Insert)
+                _List.Add(UnitKind.JoistSide)
+                _List.Add(UnitKind.Slab)
+                _List.Add(UnitKind.WallFace)
         End Select
 
         Return _List

@@ -30,26 +30,26 @@ Public Class Component
         _ConcreteCoveringDown(Linear.mm) = 25
         _ConcreteCoveringUp(Linear.mm) = (25)
         Select Case _ConstrUnitKind
-            Case Interfaces.UnitKind.BottomFlangeConnection
+            Case Interfaces.UnitKind.JoistSide
                 _len(Linear.mm) = 2000
                 _hight(Linear.mm) = 300
                 _Width(Linear.mm) = 300
-            Case Interfaces.UnitKind.MiddleConnection
+            Case Interfaces.UnitKind.Slab
                 _len(Linear.mm) = 2000
                 _hight(Linear.mm) = 200
                 _Width(Linear.mm) = 2000
 
-            Case Interfaces.UnitKind.TopFlange
+            Case Interfaces.UnitKind.Support
                 _len(Linear.mm) = 300
                 _hight(Linear.mm) = 2000
                 _Width(Linear.mm) = 300
 
-            Case Interfaces.UnitKind.Web
+            Case Interfaces.UnitKind.WallSide
                 _len(Linear.mm) = 200
                 _hight(Linear.mm) = 2000
                 _Width(Linear.mm) = 2000
 
-            Case Interfaces.UnitKind.WebColumn
+            Case Interfaces.UnitKind.WallFace
                 _len(Linear.mm) = 2000
                 _hight(Linear.mm) = 2000
                 _Width(Linear.mm) = 200
@@ -230,7 +230,7 @@ Public Class Component
             ' The kind is assigned to the field after the dimensions. Going through ConstrUnitKind
             ' would rerun SetComponentDefaultValues and overwrite the dimensions and covers just
             ' loaded.
-            _ConstrUnitKind = XML.ParseEnum(Of Interfaces.UnitKind)(xmlNode.SelectSingleNode("ConstrUnitKind"), "value", Interfaces.UnitKind.MiddleConnection)
+            _ConstrUnitKind = XML.ParseEnum(Of Interfaces.UnitKind)(xmlNode.SelectSingleNode("ConstrUnitKind"), "value", Interfaces.UnitKind.Slab)
 
             ' The armouring list is only reloaded when an Armouring element exists. Otherwise it
             ' keeps its current entries.

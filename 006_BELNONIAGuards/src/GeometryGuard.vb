@@ -650,29 +650,29 @@ Partial Public Class GeometryGuard
         GuardInfoListManager(locTestWorkOrder, minErrorExaminer(_minlength, _BT1_length))
     End Sub
     ''' <summary>
-    ''' Limits by kind: Bar (the beam; its three repeated branches were Lintel, Thorn and Column
-    ''' of an older UnitKind) is flagged above 4, WallFace (the wall) below 2 and WallSide (the wall
-    ''' console) below 4. A zero height gives Infinity, or NaN if the
-    ''' length is also zero, and both count as above a max limit.
+    ''' Limits by kind: JoistSide (the beam) and Support (the column) are flagged above 4, WallFace
+    ''' (the wall) below 2 and WallSide (the wall console) below 4; Free has no limit. A zero
+    ''' height gives Infinity, or NaN if the length is also zero, and both count as above a max
+    ''' limit.
     ''' </summary>
     Public Sub BT1_examineLengthToHight()
         Select Case _BT1_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Bar
+            Case UnitKind.Free
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            ' A Slab with a ratio above 2 and up to 4 is reclassified as Beam in the model, with
+            ' A Slab with a ratio above 2 and up to 4 is reclassified as JoistSide in the model, with
             ' no entry added. _BT1_Kind keeps Slab until setComponentData runs again.
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT1_length / _BT1_hight) Then
                     If maxErrorExaminer(4, _BT1_length / _BT1_hight) Then
-                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.Bar
+                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.JoistSide
                     End If
                 End If
-            Case UnitKind.Bar
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Free
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Support
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
             Case UnitKind.WallFace
                 GuardInfoListManager(_BT1_lengthToHightLowTWO, minErrorExaminer(2, _BT1_length / _BT1_hight))
@@ -689,20 +689,20 @@ Partial Public Class GeometryGuard
     Public Sub BT2_examineLengthToHight()
 
         Select Case _BT2_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Bar
+            Case UnitKind.Free
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT2_Length / _BT2_hight) Then
                     If maxErrorExaminer(4, _BT2_Length / _BT2_hight) Then
-                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.Bar
+                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.JoistSide
                     End If
                 End If
-            Case UnitKind.Bar
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Free
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Support
                 GuardInfoListManager(_BT2_lengthToHightBigTWO, maxErrorExaminer(4, _BT2_Length / _BT2_hight))
             Case UnitKind.WallFace
             Case UnitKind.WallSide
@@ -719,20 +719,20 @@ Partial Public Class GeometryGuard
     Public Sub BT1_examineWidthToHight()
 
         Select Case _BT1_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Bar
+            Case UnitKind.Free
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT1_width / _BT1_hight) Then
                     If maxErrorExaminer(4, _BT1_width / _BT1_hight) Then
-                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.Bar
+                        _locPosition.Geometry.Component1.ConstrUnitKind = UnitKind.JoistSide
                     End If
                 End If
-            Case UnitKind.Bar
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Free
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Support
                 GuardInfoListManager(_BT1_WidthBigToHightTWO, maxErrorExaminer(4, _BT1_width / _BT1_hight))
             Case UnitKind.WallFace
             Case UnitKind.WallSide
@@ -744,20 +744,20 @@ Partial Public Class GeometryGuard
     End Sub
     Public Sub BT2_examineWidthToHight()
         Select Case _BT2_Kind
-            Case UnitKind.Undefined
-            Case UnitKind.Bar
+            Case UnitKind.Free
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT2_width / _BT2_hight) Then
                     If maxErrorExaminer(4, _BT2_width / _BT2_hight) Then
-                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.Bar
+                        _locPosition.Geometry.Component2.ConstrUnitKind = UnitKind.JoistSide
                     End If
                 End If
-            Case UnitKind.Bar
+            Case UnitKind.JoistSide
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Free
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
-            Case UnitKind.Bar
+            Case UnitKind.Support
                 GuardInfoListManager(_BT2_WidthToHightBigTWO, maxErrorExaminer(4, _BT2_width / _BT2_hight))
             Case UnitKind.WallFace
             Case UnitKind.WallSide

@@ -140,20 +140,20 @@ Implements IView.ModelPropertyChanged
 
     Private Sub PutComponentDependentData()
         ' Only the Component2 kind decides what happens to loads. Kinds not listed, such as
-        ' Buttressing, leave loads and line-load controls as they are.
+        ' WallSide, leave loads and line-load controls as they are.
         Select Case _locPos.Geometry.Component2.ConstrUnitKind
-            Case UnitKind.Columns
+            Case UnitKind.Slab
                 deleteLoads()
                 enableLineLoads(True)
-            Case UnitKind.Bridge
+            Case UnitKind.WallFace
                 deleteLoads()
                 enableLineLoads(True)
-            Case UnitKind.UnitBand
-                ' A unit band has no line loads, so they are cleared without asking and their
+            Case UnitKind.Support
+                ' A support carries no line loads, so they are cleared without asking and their
                 ' controls are hidden.
                 deleteLineLoadsStrictly()
                 enableLineLoads(False)
-            Case UnitKind.PrecastWalls, UnitKind.Undefined
+            Case UnitKind.JoistSide, UnitKind.Free
                 deleteLoads()
                 enableLineLoads(True)
         End Select
@@ -480,26 +480,26 @@ Implements IView.ModelPropertyChanged
     End Sub
 
     Public Sub SetComUnitJointModeVisibleMan()
-        ' Columns and Buttressing hide the width, and UnitBand and Bridge hide the height.
-        ' Undefined and any other kind show all three and disable the joint length box.
+        ' Slab and WallSide hide the width, and Support and WallFace hide the height.
+        ' Free and any other kind show all three and disable the joint length box.
         Select Case _locPos.Geometry.Component1.ConstrUnitKind
-            Case UnitKind.PrecastWalls
+            Case UnitKind.JoistSide
                 GeoCo1HightNumEdit.Visible = True
                 GeoCo1LenNumEdit.Visible = True
                 GeoCo1WidthNumEdit.Visible = True
-            Case UnitKind.Columns
+            Case UnitKind.Slab
                 GeoCo1HightNumEdit.Visible = True
                 GeoCo1LenNumEdit.Visible = True
                 GeoCo1WidthNumEdit.Visible = False
-            Case UnitKind.UnitBand
+            Case UnitKind.Support
                 GeoCo1HightNumEdit.Visible = False
                 GeoCo1LenNumEdit.Visible = True
                 GeoCo1WidthNumEdit.Visible = True
-            Case UnitKind.Buttressing
+            Case UnitKind.WallSide
                 GeoCo1HightNumEdit.Visible = True
                 GeoCo1LenNumEdit.Visible = True
                 GeoCo1WidthNumEdit.Visible = False
-            Case UnitKind.Bridge
+            Case UnitKind.WallFace
                 GeoCo1HightNumEdit.Visible = False
                 GeoCo1LenNumEdit.Visible = True
                 GeoCo1WidthNumEdit.Visible = True
@@ -512,23 +512,23 @@ Implements IView.ModelPropertyChanged
         End Select
 
         Select Case _locPos.Geometry.Component2.ConstrUnitKind
-            Case UnitKind.PrecastWalls
+            Case UnitKind.JoistSide
                 GeoCom2HightNumEdit.Visible = True
                 GeoCo2LenNumEdit.Visible = True
                 GeoCo2WidthNumEdit.Visible = True
-            Case UnitKind.Columns
+            Case UnitKind.Slab
                 GeoCom2HightNumEdit.Visible = True
                 GeoCo2LenNumEdit.Visible = True
                 GeoCo2WidthNumEdit.Visible = False
-            Case UnitKind.UnitBand
+            Case UnitKind.Support
                 GeoCom2HightNumEdit.Visible = False
                 GeoCo2LenNumEdit.Visible = True
                 GeoCo2WidthNumEdit.Visible = True
-            Case UnitKind.Buttressing
+            Case UnitKind.WallSide
                 GeoCom2HightNumEdit.Visible = True
                 GeoCo2LenNumEdit.Visible = True
                 GeoCo2WidthNumEdit.Visible = False
-            Case UnitKind.Bridge
+            Case UnitKind.WallFace
                 GeoCom2HightNumEdit.Visible = False
                 GeoCo2LenNumEdit.Visible = True
                 GeoCo2WidthNumEdit.Visible = True
@@ -542,8 +542,8 @@ Implements IView.ModelPropertyChanged
 
         ' The joint length box is shown as soon as one component has a defined kind. Its
         ' Enabled state is not reset here, so it keeps whatever a Case Else branch set.
-        If Not (_locPos.Geometry.Component2.ConstrUnitKind = UnitKind.Undefined And
-           _locPos.Geometry.Component1.ConstrUnitKind = UnitKind.Undefined) Then
+        If Not (_locPos.Geometry.Component2.ConstrUnitKind = UnitKind.Free And
+           _locPos.Geometry.Component1.ConstrUnitKind = UnitKind.Free) Then
             GeoUniLenIndexLabel.Visible = True
             GeoUniLenNumEdit.Visible = True
         End If

@@ -201,7 +201,7 @@ Partial Public Class frmInput
         End If
     End Sub
     ''' <summary>
-    ''' Lists every UnitKind except NotAssigned and selects the component's current kind.
+    ''' Lists every UnitKind except Free and selects the component's current kind.
     ''' </summary>
     Private Sub FillGeoCom1UnitKindComboBox()
         Dim myItem As SellaVia.ValueListItem
@@ -211,9 +211,9 @@ Partial Public Class frmInput
         Dim myIndex As Integer
         With GeoCom1UnitKindComboBox
             For Each mycode As BELNONIA.Interfaces.UnitKind In System.Enum.GetValues(GetType(UnitKind))
-                ' NotAssigned is skipped, so myIndex counts only added items and matches the
+                ' Free is skipped, so myIndex counts only added items and matches the
                 ' item's position in the combo box.
-                If mycode <> UnitKind.NotAssigned Then
+                If mycode <> UnitKind.Free Then
                     myItem = New SellaVia.ValueListItem
                     myItem.Text = My.Resources.ResourceManager.GetString(DescriptionAttribute.GetDescription(mycode))
                     myItem.Value = mycode
@@ -316,7 +316,7 @@ Partial Public Class frmInput
         Dim unitKindListHandler As UnitKindFilter = UnitKindFilter.GetInstance()
         With GeoCom2UnitKindComboBox
             For Each mycode As BELNONIA.Interfaces.UnitKind In unitKindListHandler.GetList
-                If mycode <> UnitKind.NotAssigned Then
+                If mycode <> UnitKind.Free Then
                     myItem = New SellaVia.ValueListItem
                     myItem.Text = My.Resources.ResourceManager.GetString(DescriptionAttribute.GetDescription(mycode))
                     myItem.Value = mycode

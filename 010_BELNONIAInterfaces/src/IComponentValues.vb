@@ -46,24 +46,4 @@ Public Enum UnitKind
     <SellaVia.Description("JoistSideEnum")> JoistSide = 3
     <SellaVia.Description("SupportEnum")> Support = 4
     <SellaVia.Description("FreeEnum")> Free = 5
-    Element
-    Insert
-    Bar
-    Sheeting
-    Rib
-    BottomFlangeConnection
-    MiddleConnection
-    TopFlange
-    Web
-    WebColumn
-    ' Named by 002's detail cuts (the anchorage line of metric members).
-    Metric
-    ' Named by the input form 008 frmInput (kinds of another generation of the component list).
-    Undefined
-    NotAssigned
-    Columns
-    Bridge
-    UnitBand
-    PrecastWalls
-    Buttressing
 End Enum

@@ -233,6 +233,56 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' A new position: the kinds chosen in the Geometrie tab's combo boxes (each listing only
+    ''' UnitKind's kinds, with their texts), a line load typed in, and the calculation under DIN and
+    ''' under PL (ITB) gives dowels that carry it.
+    ''' </summary>
+    <Test>
+    Public Sub ComponentKinds_ChosenInTheGeometryTab_CalculateToDowelsThatCarryTheLineLoad()
+        Menu("EditPositionToolStripMenuItem").PerformClick()
+        ShowTab("tp_geometry")
+        Dim kind1 = Find(Of ComboBox)("GeoCom1UnitKindComboBox"), kind2 = Find(Of ComboBox)("GeoCom2UnitKindComboBox")
+        ' A changed kind asks whether to delete the loads already there: yes.
+        Answering(DialogResult.Yes,
+                  Sub()
+                      kind1.SelectedItem = kind1.Items.Cast(Of SellaVia.ValueListItem)().Single(Function(i) i.Text = "Wand")
+                      kind2.SelectedItem = kind2.Items.Cast(Of SellaVia.ValueListItem)().Single(Function(i) i.Text = "Balken (Seite)")
+                  End Sub)
+        Assert.That(kind2.Items.Cast(Of SellaVia.ValueListItem)().Select(Function(i) CType(i.Value, UnitKind)), Iz.SubsetOf([Enum].GetValues(GetType(UnitKind))))
+        Assert.That(Model.Geometry.Component1.ConstrUnitKind & "/" & Model.Geometry.Component2.ConstrUnitKind, Iz.EqualTo(UnitKind.WallFace & "/" & UnitKind.JoistSide))
+        ShowTab("tp_loads")
+        Find(Of Button)("LoadLinAddButton").PerformClick()
+        TypeInCell(Find(Of DataGridView)("LoadLinDataGridView"), 0, 2, "30")
+
+        Dim codes = Find(Of ComboBox)("DesignCodeComboBox")
+        For Each code In {"PL", "DIN 1045-1"}
+            codes.SelectedItem = codes.Items.Cast(Of ImageComboItem)().Single(Function(i) i.Tag.ToString() = code)
+            Find(Of Button)("btn_calculate").PerformClick()
+            Dim calc = CType(Services.GetService(GetType(ICalculation)), ICalculation)
+            Assert.That(calc.IsSuccessful, Iz.True, code)
+            For Each dowel In calc.ResultList(calc.selectedIndex).CalcList
+                Assert.That(dowel.Vrd_trag.Value(Pointload.kN), Iz.GreaterThan(0), code)
+                Assert.That(dowel.V_existing.Value(Pointload.kN) / dowel.Vrd_trag.Value(Pointload.kN), Iz.LessThanOrEqualTo(1), code)
+            Next
+        Next
+        Assert.That(Model.Geometry.Component1.ConstrUnitKind & "/" & Model.Geometry.Component2.ConstrUnitKind, Iz.EqualTo(UnitKind.WallFace & "/" & UnitKind.JoistSide))
+    End Sub
+
+    ''' <summary>Runs the action while a timer gives the answer to each message box it shows.</summary>
+    Private Shared Sub Answering(answer As DialogResult, action As Action)
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim box = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+                    If box IsNot Nothing Then box.DialogResult = answer
+                End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
     Private ReadOnly Property Model As BELNONIAPosition
         Get
             Return CType(CType(Services.GetService(GetType(IViewController)), IViewController).Model, BELNONIAPosition)

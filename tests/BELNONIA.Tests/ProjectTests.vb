@@ -26,7 +26,7 @@ Public Class ProjectTests
         pos.Count = 3
         pos.GeneralStatements.CalculatinMode = GeneralStatements.CalculationModeType.manual
         With pos.Geometry
-            .Component1.ConstrUnitKind = UnitKind.Bar
+            .Component1.ConstrUnitKind = UnitKind.JoistSide
             .Component1.len(Linear.mm) = 1200
             .Component1.Hight(Linear.mm) = 320
             .Component2.Width(Linear.mm) = 450
@@ -66,7 +66,7 @@ Public Class ProjectTests
 
         Assert.That(loaded.GetXMLValues(), Iz.EqualTo(saved))
         Assert.That(loaded.Comment, Iz.EqualTo(pos.Comment))
-        Assert.That(loaded.Geometry.Component1.ConstrUnitKind, Iz.EqualTo(UnitKind.Bar))
+        Assert.That(loaded.Geometry.Component1.ConstrUnitKind, Iz.EqualTo(UnitKind.JoistSide))
         Assert.That(loaded.Geometry.Component1.Armouring.UserReinforcementchecked, Iz.True)
         Assert.That(loaded.Geometry.Component1.Armouring(1).Diameter(Linear.mm), Iz.EqualTo(10))
         Assert.That(loaded.Geometry.BounderyConditions.ThrustThornList(0).PlaceYDirection(Linear.mm), Iz.EqualTo(160))
