@@ -566,8 +566,11 @@ Public Class frmResults
         Select Case workplace
             Case "GraphicResultsWinHorizontal"
 
-                splCt_ResultGraphic.Orientation = Orientation.Horizontal
+                ' The inner split turns first: turned after the outer one, its width-based distance
+                ' exceeds its new height, the lower pane shrinks to height 0, and Mono overflows its
+                ' stack showing that pane again when it grows.
                 splCt_CarryUnitJointDetail.Orientation = Orientation.Horizontal
+                splCt_ResultGraphic.Orientation = Orientation.Horizontal
                 ' The outer pane gets a third of the height minus the splitter, and the inner
                 ' split halves its own height. For example, 604 px high with a 4 px splitter gives
                 ' (604 - 4) / 3 = 200 px. CInt rounds the fraction to the nearest integer.

@@ -208,6 +208,26 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
+    Public Sub ResultView_WindowsStackedAndSideBySide_LayOutTheThreePanes()
+        Calculation_StartedFromTheInput_EnablesTheResultItems()
+        Dim panes = {"frmBearingComp", "frmCarryingComp", "frmUnitJointDetail"}.Select(Function(n) Find(Of Form)(n)).ToArray()
+        ' The calculation maximised the bearing pane; its toggle restores it.
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(panes(0).Controls.Find("DockMinMaxControl1", True)(0), {EventArgs.Empty})
+        Dim layout = CType(Find(Of Form)("frmResultsControlThorn").Controls.Find("WindowOrientationToolStrip", True)(0), ToolStrip).Items
+        layout("WindowsVerticalToolStripButton").PerformClick()
+        layout("WindowsHorizontalToolStripButton").PerformClick()
+        Dim r = panes.Select(Function(p) p.RectangleToScreen(p.ClientRectangle)).ToArray()
+        Assert.That(panes.All(Function(p) p.Visible AndAlso p.Height > 0), Iz.True)
+        Assert.That(r(1).Top >= r(0).Bottom AndAlso r(2).Top >= r(1).Bottom AndAlso r(0).Left = r(2).Left, Iz.True, String.Join(" ", r))
+
+        layout("WindowsVerticalToolStripButton").PerformClick()
+        r = panes.Select(Function(p) p.RectangleToScreen(p.ClientRectangle)).ToArray()
+        Assert.That(r(1).Left >= r(0).Right AndAlso r(2).Left >= r(1).Right AndAlso r(0).Top = r(2).Top, Iz.True, String.Join(" ", r))
+        ' No calculated position for the next test: Open right after a calculation fails in frmInput.
+        Menu("NewToolStripMenuItem").PerformClick()
+    End Sub
+
+    <Test>
     Public Sub OptionsDialog_OkHidesTheCalculateButtonAndLeavesTheMainWindowUsable()
         Menu("EditPositionToolStripMenuItem").PerformClick()
         Dim options = CType(Services.GetService(GetType(IMainOptions)), MainOptions)
