@@ -83,6 +83,36 @@ Public Class CalculationTests
         Assert.That(calc.EvaluationList(calc.selectedIndex).cost_index, Iz.EqualTo(certified.Min(Function(ev) ev.cost_index)))
     End Sub
 
+    ''' <summary>
+    ''' DIN by the kind of component 1: a support takes the least of V_Rd,c, V_Rd,ct and V_Rd,s, as a
+    ''' slab does; a wall face leaves V_Rd,ct out (0) and is bounded by V_Rd,c and V_Rd,s.
+    ''' </summary>
+    <Test>
+    Public Sub DinComponentKindsPickTheirResistances()
+        For Each kind In {UnitKind.Support, UnitKind.WallFace}
+            Dim pos = SlabPosition("DIN 1045-1", 50)
+            With pos.Geometry.Component1
+                .ConstrUnitKind = kind
+                .len(Linear.mm) = 2000
+                .Hight(Linear.mm) = 250
+                .Width(Linear.mm) = 1000
+            End With
+            Dim calc = Calculate(pos)
+            Assert.That(calc.ResultList, Has.Count.GreaterThan(0), kind.ToString())
+            For Each dowel In Selected(calc).CalcList
+                Dim v = CType(dowel.CompValues1.resultvalues, IResultValuesDIN)
+                Dim c = v.Vrd_c.Value(Pointload.kN), ct = v.Vrd_ct.Value(Pointload.kN), s = v.Vrd_s.Value(Pointload.kN)
+                If kind = UnitKind.Support Then
+                    Assert.That(ct, Iz.GreaterThan(0))
+                    Assert.That(v.Vrd_trag.Value(Pointload.kN), Iz.EqualTo({c, ct, s}.Min()).Within(0.001))
+                Else
+                    Assert.That(ct, Iz.EqualTo(0))
+                    Assert.That(v.Vrd_trag.Value(Pointload.kN), Iz.GreaterThan(0).And.LessThanOrEqualTo(s + 0.001))
+                End If
+            Next
+        Next
+    End Sub
+
     <Test>
     Public Sub ALargerLoadNeedsAtLeastAsManyDowels()
         Dim fewer = Selected(Calculate(SlabPosition("DIN 1045-1", 50))).CalcList.Count
