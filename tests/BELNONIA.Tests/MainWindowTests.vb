@@ -287,6 +287,14 @@ Public Class MainWindowTests
                 Assert.That(dowel.V_existing.Value(Pointload.kN) / dowel.Vrd_trag.Value(Pointload.kN), Iz.LessThanOrEqualTo(1), code)
             Next
         Next
+        ' Opened from its file, the position keeps the kinds the form lists for it.
+        Answering(DialogResult.Yes, AddressOf Find(Of Button)("ReceivePositionButton").PerformClick)
+        _files.FileName_ = Path.Combine(_folder, "kinds.cre")
+        Menu("SaveAsToolStripMenuItem").PerformClick()
+        _files.Answer = DialogResult.No
+        Menu("NewToolStripMenuItem").PerformClick()
+        Menu("OpenToolStripMenuItem").PerformClick()
+        AppData.SelectedElement = PositionNamed("1")
         Assert.That(Model.Geometry.Component1.ConstrUnitKind & "/" & Model.Geometry.Component2.ConstrUnitKind, Iz.EqualTo(UnitKind.WallFace & "/" & UnitKind.JoistSide))
     End Sub
 
