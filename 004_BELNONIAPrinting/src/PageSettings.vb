@@ -21,22 +21,25 @@ Public Class PageSettings
 	Public Sub ShowDialog()
 		Dim dlgPageSetup As New PageSetupDialog
 		dlgPageSetup.Document = _PrintDocument
+		' Hundredths of an inch go in and come out, shown in mm on a metric system: Mono's dialog
+		' converts so, and .NET's with EnableMetric.
+		dlgPageSetup.EnableMetric = True
 
 		' In landscape the page is turned, so stored Top shows as dialog Left, Bottom as Right,
 		' Right as Top and Left as Bottom.
 		If Not _PrintDocument.DefaultPageSettings.Landscape Then
 			With dlgPageSetup.PageSettings.Margins
-				.Left = _Printer.Margins.Left * 10
-				.Right = _Printer.Margins.Right * 10
-				.Top = _Printer.Margins.Top * 10
-				.Bottom = _Printer.Margins.Bottom * 10
+				.Left = ToDialog(_Printer.Margins.Left)
+				.Right = ToDialog(_Printer.Margins.Right)
+				.Top = ToDialog(_Printer.Margins.Top)
+				.Bottom = ToDialog(_Printer.Margins.Bottom)
 			End With
 		Else
 			With dlgPageSetup.PageSettings.Margins
-				.Left = _Printer.Margins.Top * 10
-				.Right = _Printer.Margins.Bottom * 10
-				.Top = _Printer.Margins.Right * 10
-				.Bottom = _Printer.Margins.Left * 10
+				.Left = ToDialog(_Printer.Margins.Top)
+				.Right = ToDialog(_Printer.Margins.Bottom)
+				.Top = ToDialog(_Printer.Margins.Right)
+				.Bottom = ToDialog(_Printer.Margins.Left)
 			End With
 		End If
 
@@ -44,17 +47,17 @@ Public Class PageSettings
 			' Inverse of the rotation above, using the orientation the user picked in the dialog.
 			If dlgPageSetup.PageSettings.Landscape Then
 				With dlgPageSetup.PageSettings.Margins
-					_Printer.Margins.Left = CInt(.Bottom / 3.9)
-					_Printer.Margins.Right = CInt(.Top / 3.9)
-					_Printer.Margins.Top = CInt(.Left / 3.9)
-					_Printer.Margins.Bottom = CInt(.Right / 3.9)
+					_Printer.Margins.Left = FromDialog(.Bottom)
+					_Printer.Margins.Right = FromDialog(.Top)
+					_Printer.Margins.Top = FromDialog(.Left)
+					_Printer.Margins.Bottom = FromDialog(.Right)
 				End With
 			Else
 				With dlgPageSetup.PageSettings.Margins
-					_Printer.Margins.Left = CInt(.Left / 3.9)
-					_Printer.Margins.Right = CInt(.Right / 3.9)
-					_Printer.Margins.Top = CInt(.Top / 3.9)
-					_Printer.Margins.Bottom = CInt(.Bottom / 3.9)
+					_Printer.Margins.Left = FromDialog(.Left)
+					_Printer.Margins.Right = FromDialog(.Right)
+					_Printer.Margins.Top = FromDialog(.Top)
+					_Printer.Margins.Bottom = FromDialog(.Bottom)
 				End With
 			End If
 			' Nothing changes on Cancel. On OK the document bounds are applied, the values are
@@ -70,6 +73,19 @@ Public Class PageSettings
 		_PrintDocument = printDoc
 		_PageFrame = pageFrame
 	End Sub
+
+	''' <summary>One hundredth of an inch, the unit of the page setup dialog's margins, in mm.</summary>
+	Private Const MmPerHundredthInch As Double = 0.254
+
+	''' <summary>A margin in mm as the page setup dialog takes it, in hundredths of an inch.</summary>
+	Friend Shared Function ToDialog(mm As Integer) As Integer
+		Return CInt(mm / MmPerHundredthInch)
+	End Function
+
+	''' <summary>A margin of the page setup dialog, in hundredths of an inch, in mm.</summary>
+	Friend Shared Function FromDialog(hundredths As Integer) As Integer
+		Return CInt(hundredths * MmPerHundredthInch)
+	End Function
 
 	''' <summary>
 	''' These keys are read back as defaults when Printing is constructed.

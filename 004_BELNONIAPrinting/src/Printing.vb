@@ -150,9 +150,13 @@ Public Class Printing
 	''' </summary>
 	Public Sub Print(ByVal subject As String) Implements IPrinting.Print
 		_PrintSubject = subject.ToUpper
+		' The options dialog previews the document with a preview controller; .NET puts the former
+		' controller back afterwards, Mono leaves its own, so it is put back here for the print.
+		Dim controller As PrintController = _PrintDocument.PrintController
 		If Not ShowOptionsDialog(_PrintDocument) Then
 			Exit Sub
 		End If
+		_PrintDocument.PrintController = controller
 
 		Dim printDialog As New System.Windows.Forms.PrintDialog
 		printDialog.Document = _PrintDocument

@@ -267,10 +267,8 @@ namespace SellaVia
         {
             if (!WaterMarkVisible || string.IsNullOrEmpty(WaterMarkText)) return;
             Millimeter(g);
-            float kx = g.DpiX / 25.4f;
-            float ky = g.DpiY / 25.4f;
             double diagonal = System.Math.Sqrt(_client.Width * _client.Width + _client.Height * _client.Height);
-            float angle = (float)(System.Math.Atan2(_client.Height * ky, _client.Width * kx) * 180 / System.Math.PI);
+            float angle = (float)(System.Math.Atan2(_client.Height * g.DpiY, _client.Width * g.DpiX) * 180 / System.Math.PI);
             float size;
             using (var probe = new Font(_font.FontFamily, 40f, FontStyle.Bold))
             {
@@ -278,14 +276,17 @@ namespace SellaVia
             }
             Color color = ColorBlackWhite ? Color.FromArgb(70, Color.Gray) : Color.FromArgb(70, Color.Red);
             using (var center = new StringFormat { Alignment = StringAlignment.Center, LineAlignment = StringAlignment.Center })
-            using (var font = new Font(_font.FontFamily, size, FontStyle.Bold))
+            using (var large = new Font(_font.FontFamily, size, FontStyle.Bold))
             using (var brush = new SolidBrush(color))
             {
                 var state = g.Save();
-                g.PageUnit = GraphicsUnit.Pixel;
-                g.TranslateTransform((_client.Left + _client.Width / 2) * kx, (_client.Top + _client.Height / 2) * ky);
-                g.RotateTransform(-angle);
-                g.DrawString(WaterMarkText, font, brush, 0f, 0f, center);
+                SizeF k;
+                using (Font font = TextFont(g, large, out k))
+                {
+                    g.TranslateTransform((_client.Left + _client.Width / 2) * k.Width, (_client.Top + _client.Height / 2) * k.Height);
+                    g.RotateTransform(-angle);
+                    g.DrawString(WaterMarkText, font, brush, 0f, 0f, center);
+                }
                 g.Restore(state);
                 Millimeter(g);
             }
@@ -299,26 +300,52 @@ namespace SellaVia
         }
 
         /// <summary>
-        /// Draws text into a box given in mm. The text is laid out in device pixels, because
-        /// libgdiplus (Mono) takes text positions, boxes and sizes as pixels whatever the page
-        /// unit; GDI+ gives the same result this way.
+        /// Draws text into a box given in mm. The text is laid out in device units (see
+        /// <see cref="TextFont"/>), because libgdiplus (Mono) takes text positions, boxes and
+        /// sizes as device units whatever the page unit; GDI+ gives the same result this way.
         /// </summary>
         internal static void DrawText(Graphics g, string text, Font font, Brush brush, RectangleF box, StringFormat format)
         {
-            float kx = g.DpiX / 25.4f;
-            float ky = g.DpiY / 25.4f;
-            g.PageUnit = GraphicsUnit.Pixel;
-            g.DrawString(text, font, brush, new RectangleF(box.X * kx, box.Y * ky, box.Width * kx, box.Height * ky), format);
+            SizeF k;
+            using (Font f = TextFont(g, font, out k))
+            {
+                g.DrawString(text, f, brush, new RectangleF(box.X * k.Width, box.Y * k.Height, box.Width * k.Width, box.Height * k.Height), format);
+            }
             Millimeter(g);
         }
 
-        /// <summary>The width of text in mm, measured in device pixels like <see cref="DrawText"/>.</summary>
+        /// <summary>The width of text in mm, measured in the units of <see cref="DrawText"/>.</summary>
         internal static float TextWidth(Graphics g, string text, Font font, StringFormat format)
         {
+            SizeF k;
+            using (Font f = TextFont(g, font, out k))
+            {
+                float width = g.MeasureString(text, f, PointF.Empty, format).Width;
+                Millimeter(g);
+                return width / k.Width;
+            }
+        }
+
+        /// <summary>
+        /// Sets the graphics to lay text out in the device's units, and gives how many of them make
+        /// a mm and a copy of the font to draw in them. These are pixels (DpiX, DpiY) on a bitmap,
+        /// a preview and a printer under GDI+. Mono's printer surface (libgdiplus PostScript, the
+        /// one surface without a visible clip) reports the printer's DpiX, but its unit is the
+        /// point of 1/72 inch: it takes text positions as points, clips text boxes in the page
+        /// unit (so text is drawn with the page unit Point) and sizes fonts at 96 dpi as on a
+        /// bitmap (so the font is made 72/96 as large).
+        /// </summary>
+        private static Font TextFont(Graphics g, Font font, out SizeF unitsPerMm)
+        {
             g.PageUnit = GraphicsUnit.Pixel;
-            float width = g.MeasureString(text, font, PointF.Empty, format).Width;
-            Millimeter(g);
-            return width * 25.4f / g.DpiX;
+            if (!g.IsVisibleClipEmpty)
+            {
+                unitsPerMm = new SizeF(g.DpiX / 25.4f, g.DpiY / 25.4f);
+                return (Font)font.Clone();
+            }
+            g.PageUnit = GraphicsUnit.Point;
+            unitsPerMm = new SizeF(72f / 25.4f, 72f / 25.4f);
+            return new Font(font.FontFamily, font.Size * 72f / 96f, font.Style, font.Unit);
         }
 
         private int FirstRow(int page)
