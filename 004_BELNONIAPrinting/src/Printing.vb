@@ -151,12 +151,12 @@ Public Class Printing
 	Public Sub Print(ByVal subject As String) Implements IPrinting.Print
 		_PrintSubject = subject.ToUpper
 		' The options dialog previews the document with a preview controller; .NET puts the former
-		' controller back afterwards, Mono leaves its own, so it is put back here for the print.
+		' controller back afterwards, Mono leaves its own (and Mono's print dialog wraps it), so the
+		' former one is put back for the print.
 		Dim controller As PrintController = _PrintDocument.PrintController
 		If Not ShowOptionsDialog(_PrintDocument) Then
 			Exit Sub
 		End If
-		_PrintDocument.PrintController = controller
 
 		Dim printDialog As New System.Windows.Forms.PrintDialog
 		printDialog.Document = _PrintDocument
@@ -178,6 +178,7 @@ Public Class Printing
 				' first page.
 				_PageFrame.Page = printDialog.PrinterSettings.FromPage
 			End If
+			_PrintDocument.PrintController = controller
 			_PrintDocument.Print()
 
 			' Resets the range so the next dialog opens with all pages.

@@ -1,4 +1,6 @@
 Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.Windows.Forms
 Imports BELNONIA.Interfaces
 Imports BELNONIA.Printing
 Imports BELNONIA.Project
@@ -88,6 +90,57 @@ Public Class PrintingTests
             Return New KeyValuePair(Of Integer, String)(index, Row(bitmap, frame, index))
         End Using
     End Function
+
+    ''' <summary>
+    ''' Printing the results with OK in the options dialog, which previews the document, and in the
+    ''' print dialog. Without a printer the preview stops after its start and never closes the
+    ''' options dialog, as its end does; then the dialog is closed in its place. The print itself
+    ''' stops where it starts, so it needs no printer.
+    ''' </summary>
+    <Test>
+    Public Sub Print_AfterTheOptionsPreview_GoesThroughAPrintingController()
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
+        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
+        CalculatePosition()
+        Dim printing As New Printing.Printing
+        Dim document = CType(GetType(Printing.Printing).GetField("_PrintDocument", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(printing), PrintDocument)
+        Dim previews As New List(Of Boolean)
+        AddHandler document.BeginPrint, Sub(sender, e)
+                                            previews.Add(document.PrintController.IsPreview)
+                                            e.Cancel = Not document.PrintController.IsPreview
+                                        End Sub
+        Dim optionsOk As Boolean
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim options = Application.OpenForms.OfType(Of ResultsPrintOptions)().FirstOrDefault(Function(f) f.Visible)
+                    If options IsNot Nothing AndAlso Not optionsOk Then
+                        optionsOk = True
+                        options.AcceptButton.PerformClick()
+                    ElseIf options IsNot Nothing AndAlso previews.Count > 0 Then
+                        options.DialogResult = DialogResult.OK
+                    End If
+                    For Each dialog In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Visible AndAlso f IsNot options AndAlso f.AcceptButton IsNot Nothing).ToList()
+                        dialog.AcceptButton.PerformClick()
+                    Next
+                End Sub
+            timer.Start()
+            printing.Print("Results")
+        End Using
+        Assert.That(previews, Iz.EqualTo({True, False}))
+    End Sub
+
+    ''' <summary>
+    ''' The default margins (mm) into the page setup dialog and out of it, twice, as two OKs without a
+    ''' change convert them. Without a printer the dialog itself cannot open under Mono.
+    ''' </summary>
+    <Test>
+    Public Sub PageSettings_TwoOksWithoutAChange_KeepTheMargins()
+        For Each mm In {25, 10, 20}
+            Dim once = Printing.PageSettings.FromDialog(Printing.PageSettings.ToDialog(mm))
+            Assert.That(Printing.PageSettings.FromDialog(Printing.PageSettings.ToDialog(once)), Iz.EqualTo(mm))
+        Next
+    End Sub
 
     <Test>
     Public Sub ResultsOfACalculatedPositionRunOverSeveralPagesFromTheHeaderToTheResults()
