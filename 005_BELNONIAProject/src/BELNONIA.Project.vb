@@ -546,7 +546,7 @@ Public Class UnitKindFilter
 
     ''' <summary>
     ''' Only GetInstance creates the filter. The starting list holds every UnitKind value, with
-    ''' Element as the default.
+    ''' Slab as the default.
     ''' </summary>
     Protected Sub New()
         For Each v As Integer In System.Enum.GetValues(GetType(UnitKind))
@@ -577,9 +577,9 @@ Public Class UnitKindFilter
         ' The list is rebuilt on every call and the same list object is returned, so a list
         ' obtained earlier changes with each new call.
         _List.Clear()
-        ' The offered kinds depend on the first component's construction unit kind. Element
-        ' and Insert are always offered; Bar is left out when the component is a Bar or an
-        ' Element; Slab is added only for an Insert.
+        ' The offered kinds depend on the first component's construction unit kind. Slab
+        ' and WallFace are always offered; JoistSide is left out when the component is a
+        ' JoistSide or a Slab; Support is added only for a WallFace.
         Select Case pos.Geometry.Component1.ConstrUnitKind
             Case UnitKind.JoistSide
                 _List.Add(UnitKind.Slab)

@@ -227,7 +227,7 @@ Partial Public Class GeometryGuard
     ''' written.
     ''' </summary>
     Public Sub CheckAll(MainBelnoniaGuardPosition As BELNONIAPosition)
-        ' The Slab branches, the BT2 Wall branches and Undefined never remove their ratio entries.
+        ' The Slab branches, the BT2 WallFace branches and Free never remove their ratio entries.
         ' Clearing here is what drops them when the kind changes.
         _InfoList.Clear() ' unbedingt notwendig!
         _locPosition = MainBelnoniaGuardPosition

@@ -253,7 +253,6 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-
     ''' <summary>
     ''' A new position: the kinds chosen in the Geometrie tab's combo boxes (each listing only
     ''' UnitKind's kinds, with their texts), a line load typed in, and the calculation under DIN and
