@@ -414,7 +414,7 @@ Public MustInherit Class StrategyBaseComp
         If _UJ_length < _Comp_minWidth Then
 
             OnError(111510, String.Format(My.Resources.BelnoniaCalculationRessources.UnitJointLengthMustBe0IncreaseTheConstructionUnitLengthOrReduceTheDisalignment,
-                                          _Comp_minWidth / 10), "Checkkomponents")
+                                          _Comp_minWidth), "Checkkomponents")
             Return False
 
         End If

@@ -175,6 +175,23 @@ Public Class CalculationTests
         Assert.That(calc.status.ErrorList.Select(Function(e) e.Message), Has.Some.Contains("Dorn 1 muss nach"))
     End Sub
 
+    ''' <summary>
+    ''' A joint too short for a dowel names the least joint length in mm: the dowel's least component
+    ''' width (350 mm for the 140), or twice the edge distance (0.75 × its least height each for a slab).
+    ''' </summary>
+    <Test>
+    Public Sub AShortJointNamesTheLeastJointLengthInMm()
+        Dim pos = SlabPosition("DIN 1045-1", 50)
+        For Each c In {pos.Geometry.Component1, pos.Geometry.Component2}
+            c.len(Linear.mm) = 200
+        Next
+        pos.Geometry.UnitJoint.Length(Linear.mm) = 250
+        pos.Loads.LinearLoadList(0).LoadEnd(Linear.mm) = 250
+        Dim messages = Calculate(pos).status.ErrorList.Select(Function(e) e.Message).ToList()
+        Assert.That(messages, Has.Some.Contains("BELNONIA 140").And.Contains("größer als 350 mm"), String.Join(" | ", messages))
+        Assert.That(messages, Has.Some.Contains("BELNONIA 122").And.Contains("größer als 270 mm"), String.Join(" | ", messages))
+    End Sub
+
     <Test>
     Public Sub InvalidGeometryStopsAtTheGuard()
         Dim pos = SlabPosition("DIN 1045-1", 50)

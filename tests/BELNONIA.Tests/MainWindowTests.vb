@@ -214,15 +214,20 @@ Public Class MainWindowTests
         ' The calculation maximised the bearing pane; its toggle restores it.
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(panes(0).Controls.Find("DockMinMaxControl1", True)(0), {EventArgs.Empty})
         Dim layout = CType(Find(Of Form)("frmResultsControlThorn").Controls.Find("WindowOrientationToolStrip", True)(0), ToolStrip).Items
-        layout("WindowsVerticalToolStripButton").PerformClick()
-        layout("WindowsHorizontalToolStripButton").PerformClick()
-        Dim r = panes.Select(Function(p) p.RectangleToScreen(p.ClientRectangle)).ToArray()
-        Assert.That(panes.All(Function(p) p.Visible AndAlso p.Height > 0), Iz.True)
-        Assert.That(r(1).Top >= r(0).Bottom AndAlso r(2).Top >= r(1).Bottom AndAlso r(0).Left = r(2).Left, Iz.True, String.Join(" ", r))
+        ' The view starts as its checked button says: stacked ("untereinander").
+        Assert.That(CType(layout("WindowsHorizontalToolStripButton"), ToolStripButton).Checked, Iz.True)
+        Dim assertStacked = Sub()
+                                Dim s = panes.Select(Function(p) p.RectangleToScreen(p.ClientRectangle)).ToArray()
+                                Assert.That(panes.All(Function(p) p.Visible AndAlso p.Height > 0), Iz.True)
+                                Assert.That(s(1).Top >= s(0).Bottom AndAlso s(2).Top >= s(1).Bottom AndAlso s(0).Left = s(2).Left, Iz.True, String.Join(" ", s))
+                            End Sub
+        assertStacked()
 
         layout("WindowsVerticalToolStripButton").PerformClick()
-        r = panes.Select(Function(p) p.RectangleToScreen(p.ClientRectangle)).ToArray()
+        Dim r = panes.Select(Function(p) p.RectangleToScreen(p.ClientRectangle)).ToArray()
         Assert.That(r(1).Left >= r(0).Right AndAlso r(2).Left >= r(1).Right AndAlso r(0).Top = r(2).Top, Iz.True, String.Join(" ", r))
+        layout("WindowsHorizontalToolStripButton").PerformClick()
+        assertStacked()
         ' No calculated position for the next test: Open right after a calculation fails in frmInput.
         Menu("NewToolStripMenuItem").PerformClick()
     End Sub

@@ -172,4 +172,30 @@ Public Class PrintingTests
                                                                End Sub)), "page 2")
         Assert.That(pages(2), Iz.EqualTo(Written(0, Sub(f, g) f.OutTextRowf(g, "</UNL/Bemessung/>"))), "page 3")
     End Sub
+
+    ''' <summary>
+    ''' Each component drawing is placed on the row of its heading: printed, it leaves the heading
+    ''' written there whole.
+    ''' </summary>
+    <Test>
+    Public Sub ResultDrawings_LeaveTheHeadingsOnTheirRowWhole()
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
+        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
+        CalculatePosition()
+        Dim printer As New Print_PHYSICAL
+        Dim frame As New PageFrame
+        frame.Init(printer, New Font("Arial", 9))
+        Dim subject As New PagePrintingResults(printer, frame, New ResultPrintOption With {.Reinforcement = False})
+        Using bitmap As Bitmap = Render(frame, subject, 1)
+            Dim rows = Enumerable.Range(0, CInt(frame.ClientBound.Height / frame.HeightRow) - 1).Select(Function(i) Row(bitmap, frame, i)).ToList()
+            For Each heading In {"Aufnahmebauteil", "Tragbauteil"}
+                Dim whole = Enumerable.Range(0, rows.Count).Any(
+                    Function(i)
+                        Dim text = Written(i, Sub(f, g) f.OutTextRowf(g, "</UNL/" & heading & "/>", False)).Value
+                        Return Enumerable.Range(0, text.Length).All(Function(k) text(k) <> "#"c OrElse rows(i)(k) = "#"c)
+                    End Function)
+                Assert.That(whole, heading)
+            Next
+        End Using
+    End Sub
 End Class

@@ -26,7 +26,10 @@ namespace SellaVia.ViewGraphic
 
         public vp_MeasureDistance MeasureDistance { get; }
 
-        /// <summary>Fills the device rectangle before drawing; alpha 0 leaves it as it is.</summary>
+        /// <summary>
+        /// Fills the device rectangle before drawing on screen; alpha 0 leaves it as it is. A print
+        /// leaves the page under the drawing as it is, so headings and frame lines beside it stay.
+        /// </summary>
         public Color BackColor { get; set; } = Color.Transparent;
 
         /// <summary>World bounds (mm) of all elements.</summary>
@@ -85,7 +88,7 @@ namespace SellaVia.ViewGraphic
 
         internal void Draw(Graphics g, bool printing)
         {
-            if (BackColor.A != 0)
+            if (!printing && BackColor.A != 0)
                 using (var b = new SolidBrush(BackColor)) g.FillRectangle(b, Viewport.Rect);
             var painter = new Painter(g, Viewport, printing);
             foreach (var item in _items.OrderBy(i => i.ZKey).ToList()) item.Draw(painter);
