@@ -17,8 +17,13 @@ Public Class PrintingTests
 
     Private Const PixelsPerMm As Single = 96.0F / 25.4F
 
-    ''' <summary>Two 40 cm slabs joined over 2 m, 40 kN/m along the joint, calculated under DIN.</summary>
+    ''' <summary>
+    ''' Two 40 cm slabs joined over 2 m, 40 kN/m along the joint, calculated under DIN, in German, with
+    ''' the program as entry assembly (the report prints its version from the assembly's description).
+    ''' </summary>
     Private Shared Sub CalculatePosition()
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
+        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
         Dim services As ApplicationServices = ApplicationServices.GetInstance
         CType(services.GetService(GetType(IDesignCodeService)), IDesignCodeService).SetCodeAsString("DIN 1045-1")
         Dim pos As New BELNONIAPosition("DIN 1045-1") With {.Position = "Pos 1"}
@@ -42,6 +47,13 @@ Public Class PrintingTests
         calculation.start()
         Assert.That(calculation.IsSuccessful, String.Join(" | ", calculation.status.ErrorList.Select(Function(e) e.Message)))
     End Sub
+
+    ''' <summary>The results report of the calculated position, without reinforcement, laid out on <paramref name="frame"/>.</summary>
+    Private Shared Function ResultsWithoutReinforcement(frame As PageFrame) As PagePrintingResults
+        Dim printer As New Print_PHYSICAL
+        frame.Init(printer, New Font("Arial", 9))
+        Return New PagePrintingResults(printer, frame, New ResultPrintOption With {.Reinforcement = False})
+    End Function
 
     ''' <summary>Draws page <paramref name="page"/>: the frame, then the subject's rows on it.</summary>
     Private Shared Function Render(frame As PageFrame, subject As PagePrintingBase, page As Integer) As Bitmap
@@ -99,8 +111,6 @@ Public Class PrintingTests
     ''' </summary>
     <Test>
     Public Sub Print_AfterTheOptionsPreview_GoesThroughAPrintingController()
-        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
-        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
         CalculatePosition()
         Dim printing As New Printing.Printing
         Dim document = CType(GetType(Printing.Printing).GetField("_PrintDocument", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(printing), PrintDocument)
@@ -144,15 +154,10 @@ Public Class PrintingTests
 
     <Test>
     Public Sub ResultsOfACalculatedPositionRunOverSeveralPagesFromTheHeaderToTheResults()
-        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
-        ' The report prints the program's version from the entry assembly's description.
-        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
         CalculatePosition()
 
-        Dim printer As New Print_PHYSICAL
         Dim frame As New PageFrame
-        frame.Init(printer, New Font("Arial", 9))
-        Dim subject As New PagePrintingResults(printer, frame, New ResultPrintOption With {.Reinforcement = False})
+        Dim subject = ResultsWithoutReinforcement(frame)
         Dim pages As New List(Of KeyValuePair(Of Integer, String))
         Dim page As Integer = 1
         Do
@@ -179,13 +184,9 @@ Public Class PrintingTests
     ''' </summary>
     <Test>
     Public Sub ResultDrawings_LeaveTheHeadingsOnTheirRowWhole()
-        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
-        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
         CalculatePosition()
-        Dim printer As New Print_PHYSICAL
         Dim frame As New PageFrame
-        frame.Init(printer, New Font("Arial", 9))
-        Dim subject As New PagePrintingResults(printer, frame, New ResultPrintOption With {.Reinforcement = False})
+        Dim subject = ResultsWithoutReinforcement(frame)
         Using bitmap As Bitmap = Render(frame, subject, 1)
             Dim rows = Enumerable.Range(0, CInt(frame.ClientBound.Height / frame.HeightRow) - 1).Select(Function(i) Row(bitmap, frame, i)).ToList()
             For Each heading In {"Aufnahmebauteil", "Tragbauteil"}
