@@ -16,7 +16,7 @@ Public Class CalculationTests
     Private Const JointWidth As Double = 20
 
     ''' <summary>Two slabs (2000 × 250 × 1000 mm, C20/25) at a 2000 mm joint, line load q over the whole joint.</summary>
-    Private Shared Function SlabPosition(designCode As String, q As Double) As BELNONIAPosition
+    Friend Shared Function SlabPosition(designCode As String, q As Double) As BELNONIAPosition
         Dim pos As New BELNONIAPosition(designCode)
         For Each c In {pos.Geometry.Component1, pos.Geometry.Component2}
             c.ConstrUnitKind = UnitKind.Slab
@@ -36,7 +36,7 @@ Public Class CalculationTests
     End Function
 
     ''' <summary>Makes pos the edited position (as selecting it in the tree does) and starts the calculation.</summary>
-    Private Shared Function Calculate(pos As BELNONIAPosition) As ICalculation
+    Friend Shared Function Calculate(pos As BELNONIAPosition) As ICalculation
         CType(Services.GetService(GetType(SellaVia.Common.IDesignCodeService)), SellaVia.Common.IDesignCodeService).SetCodeAsString(pos.GeneralStatements.DesignCode)
         CType(Services.GetService(GetType(SellaVia.Common.IViewController)), SellaVia.Common.IViewController).Model = pos
         Dim calc = CType(Services.GetService(GetType(ICalculation)), ICalculation)

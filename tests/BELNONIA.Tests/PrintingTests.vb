@@ -1,12 +1,8 @@
 Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.Windows.Forms
-Imports BELNONIA.Interfaces
 Imports BELNONIA.Printing
-Imports BELNONIA.Project
 Imports SellaVia
-Imports SellaVia.Common
-Imports SellaVia.Measurement
 
 ''' <summary>
 ''' The printed pages. No printer exists under Mono (PrintDocument with a PreviewPrintController
@@ -18,33 +14,13 @@ Public Class PrintingTests
     Private Const PixelsPerMm As Single = 96.0F / 25.4F
 
     ''' <summary>
-    ''' Two 40 cm slabs joined over 2 m, 40 kN/m along the joint, calculated under DIN, in German, with
+    ''' The slab position of CalculationTests, 40 kN/m along the joint, calculated under DIN in German, with
     ''' the program as entry assembly (the report prints its version from the assembly's description).
     ''' </summary>
     Private Shared Sub CalculatePosition()
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
         MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
-        Dim services As ApplicationServices = ApplicationServices.GetInstance
-        CType(services.GetService(GetType(IDesignCodeService)), IDesignCodeService).SetCodeAsString("DIN 1045-1")
-        Dim pos As New BELNONIAPosition("DIN 1045-1") With {.Position = "Pos 1"}
-        For Each comp As Component In {pos.Geometry.Component1, pos.Geometry.Component2}
-            comp.ConstrUnitKind = UnitKind.Slab
-            comp.SetComponentDefaultValues()
-            comp.len(Linear.mm) = 2000
-            comp.Hight(Linear.mm) = 400
-        Next
-        pos.Geometry.UnitJoint.Length(Linear.mm) = 2000
-        pos.Geometry.UnitJoint.Width(Linear.mm) = 20
-        pos.Geometry.UnitJoint.Hight(Linear.mm) = 400
-        Dim load As New LinearLoad
-        load.LoadEnd(Linear.mm) = 2000
-        load.LoadAtStart(Lineload.kN_m) = 40
-        load.LoadAtEnd(Lineload.kN_m) = 40
-        pos.Loads.LinearLoadList.Add(load)
-        CType(services.GetService(GetType(IViewController)), IViewController).Model = pos
-
-        Dim calculation = CType(services.GetService(GetType(ICalculation)), ICalculation)
-        calculation.start()
+        Dim calculation = CalculationTests.Calculate(CalculationTests.SlabPosition("DIN 1045-1", 40))
         Assert.That(calculation.IsSuccessful, String.Join(" | ", calculation.status.ErrorList.Select(Function(e) e.Message)))
     End Sub
 
@@ -66,7 +42,6 @@ Public Class PrintingTests
         End Using
         Return bitmap
     End Function
-
 
     ''' <summary>The dark pixels of a row of the client area, as one string to compare.</summary>
     Private Shared Function Row(bitmap As Bitmap, frame As PageFrame, index As Integer) As String
