@@ -627,7 +627,7 @@ Partial Public Class frmInput
         If GeoUniFireResComboBox Is Nothing Then
             Exit Sub
         End If
-        ' When there is no selection, for example after Items.Clear, the model is set to NoSet.
+        ' When there is no selection, for example after Items.Clear, the model is set to ohne.
         If GeoUniFireResComboBox.SelectedItem Is Nothing Then
             _locPos.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.ohne
             Exit Sub

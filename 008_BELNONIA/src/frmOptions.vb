@@ -129,7 +129,7 @@ Public Class frmOptions
                 cbx_ThornType.Enabled = False
                 cBx_OptimationMode.Enabled = False
             Case CalculationModeType.halfautomatic
-                ' SpecialThrustThorn is only kept while the edge distance is checked; both
+                ' halfautomatic is only kept while the edge distance is checked; both
                 ' automatic modes show the automatic radio button.
                 If Me.ckBx_EdgeDist.Checked = False Then _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
 
@@ -583,7 +583,7 @@ Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' Checking edge distance switches to SpecialThrustThorn and stores the current editor value;
+    ''' Checking edge distance switches to halfautomatic and stores the current editor value;
     ''' unchecking returns to Automatic.
     ''' </summary>
     Private Sub ckBx_EdgeDist_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckBx_EdgeDist.CheckedChanged
