@@ -178,6 +178,7 @@ namespace BELNONIA.Graphic3D
             // One notification can name several properties joined by '|', and each part is handled
             // in turn.
             string[] propertys = e.PropertyName.Split('|');
+            bool changed = false;
             for (int i = 0; i <= propertys.Length - 1; i++)
             {
                 switch (propertys[i])
@@ -190,6 +191,7 @@ namespace BELNONIA.Graphic3D
 
                         Component1.Refresh();
                         Component2.Refresh();
+                        changed = true;
 
                         break;
                     case "Component.ConstrUnitKind":
@@ -203,13 +205,17 @@ namespace BELNONIA.Graphic3D
                     case "UnitJoint.JointDisalignmentY":
                         Component1.Refresh();
                         Component2.Refresh();
+                        changed = true;
                         break;
                     default:
-                        // Any unknown name ends the whole handler at once, so later names in the
-                        // same list are skipped and bounds and redraw do not happen.
-                        return;
+                        // An unknown name is ignored; later names in the same list are still
+                        // handled.
+                        break;
                 }
             }
+
+            if (!changed)
+                return;
 
             if (m_MeshList.Count > 0)
             {

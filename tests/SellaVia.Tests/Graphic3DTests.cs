@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.ComponentModel;
 using System.Drawing;
 using System.Linq;
 using System.Reflection;
@@ -48,6 +49,26 @@ namespace SellaVia.Tests
                 onClick.Invoke(button, new object[] { EventArgs.Empty });
                 Assert.That(states, Is.EqualTo(new[] { DockingEvent.LayoutNormal, DockingEvent.LayoutMaximized }));
                 Assert.That(button.DockState, Is.EqualTo(DockingEvent.LayoutMaximized));
+            }
+        }
+
+        [Test]
+        public void TheSceneIsRefittedWhenAnyNameOfAMergedNotificationConcernsTheGeometry()
+        {
+            DXGraphicObjects scene = DXGraphicObjects.GetInstance();
+            int refits = 0;
+            EventHandler count = (s, e) => refits++;
+            scene.BoundingBoxChanged += count;
+            try
+            {
+                scene.ModelPropertyChanged(null, new PropertyChangedEventArgs("UnitJoint.Width"));
+                Assert.That(refits, Is.EqualTo(0));
+                scene.ModelPropertyChanged(null, new PropertyChangedEventArgs("UnitJoint.Width|Component.Width"));
+                Assert.That(refits, Is.EqualTo(1));
+            }
+            finally
+            {
+                scene.BoundingBoxChanged -= count;
             }
         }
     }
