@@ -84,6 +84,11 @@ namespace BELNONIA.Graphic3D
 
         protected override void Dispose(bool disposing)
         {
+            if (disposing)
+            {
+                m_oD3D.BackroundColorChanged -= new EventHandler(m_oD3D_BackroundColorChanged);
+                if (m_oD3D.D3DDevice != null) m_oD3D.D3DDevice.DeviceReset -= new EventHandler(D3DDevice_DeviceReset);
+            }
             if (disposing && (components != null))
             {
                 components.Dispose();
