@@ -28,8 +28,8 @@ namespace BELNONIA.Graphic3D
             _transformGroup.Children.Add(_rotationTransformZ);
             _model.Transform = _transformGroup;
 
-            // The visual and its model share one transform group.
-            Transform = _model.Transform;
+            // Only the model carries the transform group; the visual itself stays untransformed.
+            Transform = Transform3D.Identity;
             Content = _model;
         }
         protected Model3DGroup Model
