@@ -2,6 +2,7 @@ using System;
 using System.Reflection;
 using System.Collections.Generic;
 using System.Text.RegularExpressions;
+using System.Globalization;
 
 namespace SellaVia.Measurement
 {
@@ -133,7 +134,7 @@ namespace SellaVia.Measurement
             try
             {
                 // Wert = Zahl (+ Nachkommastellen + Trennzeichen + Nachkommastellen)
-                var reg = new System.Text.RegularExpressions.Regex(@"\d+(,|\.)?\d*");
+                var reg = new System.Text.RegularExpressions.Regex(@"-?\d+(,|\.)?\d*");
 
                 // Falls vorhanden Leerzeichen entfernen
                 text = text.Trim();
@@ -152,7 +153,7 @@ namespace SellaVia.Measurement
                 TMeasureType ret = new TMeasureType();
 
                 // Rückgabewert ermitteln
-                ret.ValueSI = GetUnit(unit).ToBaseunit(double.Parse(value));
+                ret.ValueSI = GetUnit(unit).ToBaseunit(double.Parse(value.Replace(',', '.'), CultureInfo.InvariantCulture));
 
                 return ret;
 
