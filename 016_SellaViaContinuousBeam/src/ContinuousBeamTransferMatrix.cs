@@ -216,7 +216,7 @@ namespace SellaVia.ContinuousBeam
                 }
                 if (max_M3 != 0)
                 {
-                    decimal M3_end = _M3[_N] / max_M3;
+                    decimal M3_end = Math.Abs(_M3[_N]) / max_M3;
                     if (M3_end * 100 > 1)
                     {
                         throw new Exception("Durchlaufträger nummerisch instabil!");
