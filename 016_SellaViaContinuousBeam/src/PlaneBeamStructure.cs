@@ -278,6 +278,7 @@ namespace SellaVia.ContinuousBeam
         private void DegreeOfFreedom()
         {
             int ix;
+            _F = 0;
 
             for (int j = 0; j < _NS; j++) // beams
             {
