@@ -32,8 +32,8 @@ namespace SellaVia.ContinuousBeam
             // With a=L/2 both shears are p·L/4, half the total load p·L/2 each.
             _Q0[0] = (1+Zeta2)/6*_p*L;
             _Q0[1] = -(1 + Zeta)/6*_p*L;
-            _M0[0] = -(1+Zeta2+Zeta2*Zeta2-0.15M*Zeta2*Zeta2*Zeta2)*_p*L*L/30;
-            _M0[1] = -(1 + Zeta + Zeta * Zeta - 0.15M * Zeta * Zeta * Zeta) * _p * L * L / 30;
+            _M0[0] = -(1+Zeta2+Zeta2*Zeta2-1.5M*Zeta2*Zeta2*Zeta2)*_p*L*L/30;
+            _M0[1] = -(1 + Zeta + Zeta * Zeta - 1.5M * Zeta * Zeta * Zeta) * _p * L * L / 30;
         }
 
         public override decimal Mx(decimal fieldLength, double x)
