@@ -130,10 +130,10 @@ Public Class Str4_max_wReal
 	End Sub
 	
 	Private Function GetMaxVrdThorn() As Double
-		Dim btktl As New BELNONIADet_Vrd_s_DB(_UJ.Width(Linear.mm), _th_name)
+		Dim Vrd_s As New BELNONIADet_Vrd_s_DB(_UJ.Width(Linear.mm), _th_name)
 		
 		Dim minVal As Double = 0.0
-		Dim maxVal As Double = 1.05 * btktl.det_vrd_s 
+		Dim maxVal As Double = 1.05 * Vrd_s.det_vrd_s 
 		Dim actVal As Double = (minVal + maxVal) / 2
 		
 		Dim MaxVrdCalcList As ICalculationList = CreateMaxVrdTragCalculationList()
