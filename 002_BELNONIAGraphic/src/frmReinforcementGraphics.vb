@@ -67,7 +67,7 @@ Public Class frmReinforcementGraphics
     End Sub
 
     Private Sub DockWindow_DockChanging(ByVal sender As Object, ByVal e As SellaVia.Windows.Contracts.DockingMinMaxEventArg)
-        With CType(CType(sender, IDockingMinMax), IDockingMinMax)
+        With CType(sender, IDockingMinMax)
             Select Case e.Docking
                 Case DockingEvent.Undock
                     .DockInControl(.DockControl)
