@@ -120,7 +120,9 @@ Public Class CalcKernel1
                                 readoutError()
                             End If
                         Else
-                            readoutError()
+                            If _ResultList.Count < 1 Then
+                                _KernelStatus.SetOk() = False
+                            End If
                         End If
                     Next i
                 End If
@@ -177,14 +179,14 @@ Public Class CalcKernel1
                         End If
                     Else
                         _CalcKernelException = New CalcException(113300, My.Resources.BelnoniaCalculationRessources.ThrustThornListIsEmpty)
-                        errlist.Add(_CalcKernelException)
+                        _locErrorList.Add(_CalcKernelException)
                         _StratCount += 1
                         Return False
                     End If
                 Else
                     'Exception Nothing was found
                     _CalcKernelException = New CalcException(113100, My.Resources.BelnoniaCalculationRessources.ThrustThornListIsNothing)
-                    errlist.Add(_CalcKernelException)
+                    _locErrorList.Add(_CalcKernelException)
                     _StratCount += 1
                     Return False
                 End If

@@ -175,6 +175,16 @@ Public Class CalculationTests
         Assert.That(calc.status.ErrorList.Select(Function(e) e.Message), Has.Some.Contains("Dorn 1 muss nach"))
     End Sub
 
+    <Test>
+    Public Sub ManualModeWithoutDowelsReportsTheEmptyDowelList()
+        Dim pos = SlabPosition("DIN 1045-1", 50)
+        pos.GeneralStatements.CalculatinMode = GeneralStatements.CalculationModeType.manual
+        Dim calc = Calculate(pos)
+
+        Assert.That(calc.status.IsOK, Iz.False)
+        Assert.That(calc.status.ErrorList.Select(Function(e) e.ID), Has.Member(113300))
+    End Sub
+
     ''' <summary>
     ''' A joint too short for a dowel names the least joint length in mm: the dowel's least component
     ''' width (350 mm for the 140), or twice the edge distance (0.75 × its least height each for a slab).
