@@ -124,7 +124,7 @@ Public Class CalcManager
                     ' The previous result is passed back so the strategy can derive the next
                     ' layout, and Nothing ends the search. Continue Do jumps to the Loop While
                     ' test, so a failed step keeps searching while _locResult is set. An exception
-                    ' here leaves _locResult unchanged.
+                    ' here ends the search.
                     _locResult = _currentStrategy.GetResult(_locResult)
                     If _currentStrategy.StrategyErrorList.Count > 0 Then
                         readOutError(_currentStrategy.StrategyErrorList)
@@ -132,6 +132,7 @@ Public Class CalcManager
                     End If
                 Catch ex As Exception
                     onError("Strategy", ex)
+                    _locResult = Nothing
                     Continue Do
                 End Try
                 'In statischer Berechnung ist noch ein Error geschossen worden der nicht erfasst wird. Nothing als result muss er=beendet werden.
