@@ -253,6 +253,10 @@ Public Class Calculation
 
                     ' Warning 1038 is checked only for the highest-loaded dowel of the selected
                     ' result, and only when its capacities are IResultValuesPL.
+                    _calcMessage = New CalcMessage
+                    _calcMessage.ID = 1038
+                    _calcMessage.Message = BelnoniaCalculationRessources.TheShearResistanceOfTheSlabWithoutShearReinforcement
+                    _CalculationStatus.StatusWarningListManager(_calcMessage, False)
                     With _locCurrentResult.CalcList.Item(ThornWihtHighestLoad)
                         If TypeOf (.detLoadCarryingCapacities) Is BELNONIA.Interfaces.IResultValuesPL Then
                             If CType(.detLoadCarryingCapacities, BELNONIA.Interfaces.IResultValuesPL).Is_aDminUndercut Then
@@ -431,7 +435,8 @@ Public Class Calculation
                 End If
             End If
 
-            If _ResultList.Count < 1 Then
+            If _ResultList Is Nothing OrElse _ResultList.Count < 1 Then
+                OnIsCalculated()
                 Exit Sub
             End If
             For i = 0 To _ResultList.Count - 1
@@ -447,6 +452,7 @@ Public Class Calculation
                 End If
             Next
 
+            Dim evaluationsOK As Boolean = _CalculationStatus.IsOK
             'entweder beste Lösung wählen, oder vorbelegte Lösung anzeigen
             If _locPos.Results.ThrustThornList.Count = 0 Then
                 setBestSolution()
@@ -456,7 +462,7 @@ Public Class Calculation
                 setMostReinforcedThorn()
 
 
-                _CalculationStatus.SetOK = True
+                _CalculationStatus.SetOK = evaluationsOK
             Else
                 setChoosedSolution()
                 ' setChoosedSolution leaves -1 when no result's first dowel matches the stored
@@ -468,7 +474,7 @@ Public Class Calculation
                     setHighestDegreeOfLoad()
                     setMostReinforcedThorn()
 
-                    _CalculationStatus.SetOK = True
+                    _CalculationStatus.SetOK = evaluationsOK
                 End If
             End If
 
@@ -532,7 +538,7 @@ Public Class Calculation
                     low_Load_Degree = _evaluationList.Item(i).Load_degree_max
                 End If
                 If _evaluationList.Item(i).Load_degree_max <= 1.0 Then
-                    If low_cost >= _evaluationList.Item(i).cost_index Then
+                    If low_pos1 < 0 OrElse low_cost >= _evaluationList.Item(i).cost_index Then
                         low_pos1 = i
                         low_cost = _evaluationList.Item(i).cost_index
                     End If
