@@ -84,7 +84,7 @@ Public Class CalcListComparer : Implements IComparer(Of ICalculationList)
     Public Function Compare(x As ICalculationList, y As ICalculationList) As Integer Implements IComparer(Of ICalculationList).Compare
         'wenn ich aufsteigend sortieren will verwende ich x.compareTo(y)
         'wenn ich x Falsch herum sortieren will verwende ich b.compareTo(a)
-        If Not (TypeOf (x) Is ICalculationObject) Or Not (TypeOf (y) Is CalculationObject) Then
+        If Not (TypeOf (x) Is ICalculationObject) Or Not (TypeOf (y) Is ICalculationObject) Then
             Throw New InvalidCastException(My.Resources.BelnoniaCalculationRessources.CompareClassCalculationListCanOnlyCompareObjectsOfCalculationObjectType)
         Else
             Dim x_locCalObj As ICalculationObject = x
