@@ -31,11 +31,11 @@ Public Class CalculationObject
 		_CompValues1 = New ComponentResult(_Pos, True)
 		_CompValues2 = New ComponentResult(_Pos, False)
 
-		detVrdTrag()
-		
 		th_name = "HSD BELNONIA 122"
 		V_existing.Value(Pointload.kN) = 0
 		_Vrd_trag.Value(Pointload.kN) = 0
+		
+		detVrdTrag()
 	End Sub
 
 	Property th_name() As String Implements ICalculationObject.th_name
@@ -125,9 +125,9 @@ Public Class CalculationObject
 	End Sub
 	
 	Public Overrides Function ToString() As String
-		' Utilisation is the permissible load over the existing load times 100, so 50 kN against
-		' 40 kN reads 125%.
-		Return _th_name & My.Resources.BelnoniaCalculationRessources.XDistance & _th_pl_X_dir & My.Resources.BelnoniaCalculationRessources.LocationOfInstallation & _th_pl_Y_dir & My.Resources.BelnoniaCalculationRessources.ExistingLoad & _V_existing.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.PermissibleLoad & _Vrd_trag.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.LoadDegree & Vrd_trag / V_existing * 100 & "%"
+		' Utilisation is the existing load over the permissible load times 100, so 40 kN against
+		' 50 kN reads 80%.
+		Return _th_name & My.Resources.BelnoniaCalculationRessources.XDistance & _th_pl_X_dir & My.Resources.BelnoniaCalculationRessources.LocationOfInstallation & _th_pl_Y_dir & My.Resources.BelnoniaCalculationRessources.ExistingLoad & _V_existing.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.PermissibleLoad & _Vrd_trag.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.LoadDegree & V_existing / Vrd_trag * 100 & "%"
 	End Function
 	
 	''' <summary>
