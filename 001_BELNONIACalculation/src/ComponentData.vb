@@ -567,9 +567,17 @@ Public Class ComponentData
                         ' comparison matches entries that already hold it.
                         If _locResult.CalcList(i).CompValues1.stirrupList(0).Diameter(Measurement.Linear.mm) <> _biggestSteal1 Then
                             CType(_ReinfData1, ReinforcementDataPL).init(1, _CompValues1, _locResult.CalcList(i), _biggestSteal1)
-                            _locResult.CalcList(i).CompValues1.barList = _ReinfData1.barList.Clone()
-                            _locResult.CalcList(i).CompValues1.stirrupList = _ReinfData1.stirrupList.Clone()
-                            _locResult.CalcList(i).CompValues1.infl_depht = _ReinfData1.infl_depht
+                            If Not _ReinfData1.status.IsOK Then
+                                Dim errMsg As String = String.Empty
+                                For u As Integer = 0 To _ReinfData1.status.ErrorList.Count - 1
+                                    errMsg = errMsg & _ReinfData1.status.ErrorList(u).Message
+                                Next
+                                OnError(errMsg)
+                            Else
+                                _locResult.CalcList(i).CompValues1.barList = _ReinfData1.barList.Clone()
+                                _locResult.CalcList(i).CompValues1.stirrupList = _ReinfData1.stirrupList.Clone()
+                                _locResult.CalcList(i).CompValues1.infl_depht = _ReinfData1.infl_depht
+                            End If
                         End If
                     End If
                 End If
@@ -578,9 +586,17 @@ Public Class ComponentData
                         If _locResult.CalcList(i).CompValues2.stirrupList(0).Diameter(Measurement.Linear.mm) <> _biggestSteal2 Then
                             With CType(_ReinfData2, ReinforcementDataPL)
                                 .init(2, _CompValues2, _locResult.CalcList(i), _biggestSteal2)
-                                _locResult.CalcList(i).CompValues2.barList = .barList.Clone()
-                                _locResult.CalcList(i).CompValues2.stirrupList = .stirrupList.Clone()
-                                _locResult.CalcList(i).CompValues2.infl_depht = .infl_depht
+                                If Not .status.IsOK Then
+                                    Dim errMsg As String = String.Empty
+                                    For u As Integer = 0 To .status.ErrorList.Count - 1
+                                        errMsg = errMsg & .status.ErrorList(u).Message
+                                    Next
+                                    OnError(errMsg)
+                                Else
+                                    _locResult.CalcList(i).CompValues2.barList = .barList.Clone()
+                                    _locResult.CalcList(i).CompValues2.stirrupList = .stirrupList.Clone()
+                                    _locResult.CalcList(i).CompValues2.infl_depht = .infl_depht
+                                End If
                             End With
                         End If
                     End If
@@ -608,9 +624,17 @@ Public Class ComponentData
                     If _locResult.CalcList(i).CompValues1.stirrupList.Count > 0 Then
                         If _locResult.CalcList(i).CompValues1.stirrupList(0).Diameter(Measurement.Linear.mm) <> _biggestSteal1 Then
                             CType(_ReinfData1, ReinforcementDataDIN).init(1, _CompValues1, _locResult.CalcList(i), _biggestSteal1)
-                            _locResult.CalcList(i).CompValues1.barList = _ReinfData1.barList.Clone()
-                            _locResult.CalcList(i).CompValues1.stirrupList = _ReinfData1.stirrupList.Clone()
-                            _locResult.CalcList(i).CompValues1.infl_depht = _ReinfData1.infl_depht
+                            If Not _ReinfData1.status.IsOK Then
+                                Dim errMsg As String = String.Empty
+                                For u As Integer = 0 To _ReinfData1.status.ErrorList.Count - 1
+                                    errMsg = errMsg & _ReinfData1.status.ErrorList(u).Message
+                                Next
+                                OnError(errMsg)
+                            Else
+                                _locResult.CalcList(i).CompValues1.barList = _ReinfData1.barList.Clone()
+                                _locResult.CalcList(i).CompValues1.stirrupList = _ReinfData1.stirrupList.Clone()
+                                _locResult.CalcList(i).CompValues1.infl_depht = _ReinfData1.infl_depht
+                            End If
                         End If
                     End If
                 End If
@@ -619,9 +643,17 @@ Public Class ComponentData
                         If _locResult.CalcList(i).CompValues2.stirrupList(0).Diameter(Measurement.Linear.mm) <> _biggestSteal2 Then
                             With CType(_ReinfData2, ReinforcementDataDIN)
                                 .init(2, _CompValues2, _locResult.CalcList(i), _biggestSteal2)
-                                _locResult.CalcList(i).CompValues2.barList = .barList.Clone()
-                                _locResult.CalcList(i).CompValues2.stirrupList = .stirrupList.Clone()
-                                _locResult.CalcList(i).CompValues2.infl_depht = .infl_depht
+                                If Not .status.IsOK Then
+                                    Dim errMsg As String = String.Empty
+                                    For u As Integer = 0 To .status.ErrorList.Count - 1
+                                        errMsg = errMsg & .status.ErrorList(u).Message
+                                    Next
+                                    OnError(errMsg)
+                                Else
+                                    _locResult.CalcList(i).CompValues2.barList = .barList.Clone()
+                                    _locResult.CalcList(i).CompValues2.stirrupList = .stirrupList.Clone()
+                                    _locResult.CalcList(i).CompValues2.infl_depht = .infl_depht
+                                End If
                             End With
                         End If
                     End If
@@ -654,9 +686,17 @@ Public Class ComponentData
                         Case "PL", "ITA", "A", "NL"
                             CType(_ReinfData1, ReinforcementDataPL).init(1, _CompValues1, _locResult.CalcList(i), _biggestSteal1)
                     End Select
-                    _locResult.CalcList(i).CompValues1.barList = _ReinfData1.barList.Clone()
-                    _locResult.CalcList(i).CompValues1.stirrupList = _ReinfData1.stirrupList.Clone()
-                    _locResult.CalcList(i).CompValues1.infl_depht = _ReinfData1.infl_depht
+                    If Not _ReinfData1.status.IsOK Then
+                        Dim errMsg As String = String.Empty
+                        For u As Integer = 0 To _ReinfData1.status.ErrorList.Count - 1
+                            errMsg = errMsg & _ReinfData1.status.ErrorList(u).Message
+                        Next
+                        OnError(errMsg)
+                    Else
+                        _locResult.CalcList(i).CompValues1.barList = _ReinfData1.barList.Clone()
+                        _locResult.CalcList(i).CompValues1.stirrupList = _ReinfData1.stirrupList.Clone()
+                        _locResult.CalcList(i).CompValues1.infl_depht = _ReinfData1.infl_depht
+                    End If
 
                 End If
 
@@ -669,9 +709,17 @@ Public Class ComponentData
                             CType(_ReinfData2, ReinforcementDataPL).init(2, _CompValues2, _locResult.CalcList(i), _biggestSteal2)
                     End Select
 
-                    _locResult.CalcList(i).CompValues2.barList = _ReinfData2.barList.Clone()
-                    _locResult.CalcList(i).CompValues2.stirrupList = _ReinfData2.stirrupList.Clone()
-                    _locResult.CalcList(i).CompValues2.infl_depht = _ReinfData2.infl_depht
+                    If Not _ReinfData2.status.IsOK Then
+                        Dim errMsg As String = String.Empty
+                        For u As Integer = 0 To _ReinfData2.status.ErrorList.Count - 1
+                            errMsg = errMsg & _ReinfData2.status.ErrorList(u).Message
+                        Next
+                        OnError(errMsg)
+                    Else
+                        _locResult.CalcList(i).CompValues2.barList = _ReinfData2.barList.Clone()
+                        _locResult.CalcList(i).CompValues2.stirrupList = _ReinfData2.stirrupList.Clone()
+                        _locResult.CalcList(i).CompValues2.infl_depht = _ReinfData2.infl_depht
+                    End If
 
                 End If
             Next
