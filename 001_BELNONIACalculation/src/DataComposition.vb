@@ -157,6 +157,7 @@ Public Class DataComposition
         Dim locDist_max As Double = 0
         Dim locTh_index_max As Integer = 0
         Dim locTh_index_min As Integer = 40
+        Dim locPrev_X As Double = Double.NaN
 
         ' These returns leave every result at its default and the status not OK.
         If CalcList Is Nothing Then
@@ -207,7 +208,7 @@ Public Class DataComposition
                 End If
 
 
-                If i = 0 Then ' first value of thorn
+                If Double.IsNaN(locPrev_X) Then ' first value of thorn
                     _th_max = CalcList.CalcList.Item(i).th_name
                 End If
                 _th_act = CalcList.CalcList.Item(i).th_name
@@ -231,16 +232,16 @@ Public Class DataComposition
                 End If
 
 
-                If i > 0 Then 'other value of thorn
+                If Not Double.IsNaN(locPrev_X) Then 'other value of thorn
                     ' Spacing is taken from the previous entry, so entries are expected in
                     ' ascending X order. Out of order, a negative difference becomes dist_min.
-                    Dim _Loc_Th_distance As Double = CalcList.CalcList.Item(i - 1).th_pl_X_dir
+                    Dim _Loc_Th_distance As Double = locPrev_X
                     'check min distance of thorns
                     If (_Th_X - _Loc_Th_distance) < locDist_min Then
                         locDist_min = (_Th_X - _Loc_Th_distance)
                     End If
                     'check max distance of thorns
-                    If (_Th_X - CalcList.CalcList.Item(i - 1).th_pl_X_dir) > locDist_max Then
+                    If (_Th_X - _Loc_Th_distance) > locDist_max Then
                         locDist_max = (_Th_X - _Loc_Th_distance)
                     End If
 
@@ -276,6 +277,7 @@ Public Class DataComposition
                 ' Every non-null entry adds to the cost index, including entries whose name is
                 ' already counted.
                 Me.CheckThorn(CalcList.CalcList.Item(i).th_name)
+                locPrev_X = _Th_X
             End If
         Next ' loop for all calculationobjects
 
@@ -302,8 +304,8 @@ Public Class DataComposition
             this_load_degree = 1000000
         End If
 
-        ' Only index 0 seeds the extremes. Later entries only compare against them.
-        If i = 0 Then ' first calculationObject
+        ' Only the first present entry seeds the extremes. Later entries only compare against them.
+        If _V_ex_max Is Nothing Then ' first calculationObject
             _V_ex_max = V_ex
             _Vrd_trag_max = Vrd_trag
             _load_degree_max = this_load_degree
