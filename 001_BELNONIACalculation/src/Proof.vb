@@ -32,6 +32,7 @@ Public Class Proof
     Private Sub initMain(calcList As ICalculationList, comp As IComponentData)
         ' Errors from an earlier init are dropped. SetOk is not reset here.
         _ProofErrorList.Clear()
+        _combinationData = Nothing
         If calcList Is Nothing Then
             _ProofErrorList.Add(New CalcException(999999, My.Resources.BelnoniaCalculationRessources.CalculationListIsEmptyProofInit))
             _ProofStatus.SetOk = False
@@ -44,7 +45,7 @@ Public Class Proof
             _ProofStatus.SetOk = False
             Return
         End If
-        ' Component errors are copied with code 143120. _combinationData is then left unset.
+        ' Component errors are copied with code 143120. _combinationData is then left cleared.
         If comp.status.IsOK = False Then
             For i = 0 To comp.status.ErrorList.Count - 1
                 _errstr = String.Format(My.Resources.BelnoniaCalculationRessources.ErrorInComponentData0, comp.status.ErrorList(i).Message)
@@ -65,6 +66,7 @@ Public Class Proof
 
     Public Sub init(CountryID As String, calcList As ICalculationList, comp As IComponentData, proofThornIndex As Integer)
         initMain(calcList, comp)
+        If calcList Is Nothing Then Return
         ' An out-of-range index marks the status not OK without adding an error entry.
         If proofThornIndex < 0 Or proofThornIndex > _locCalcList.CalcList.Count - 1 Then
             _ProofStatus.SetOk = False
@@ -102,6 +104,12 @@ Public Class Proof
 
             If locThorn1Values.status.IsOK = False Then
                 Me._errstr = "Proof: " & CalcObj.th_name & " failed in Component 1: No thornData"
+                _ProofErrorList.Add(New CalcException(115000, _errstr))
+                _ProofStatus.SetOk = False
+                Return
+            End If
+            If locThorn2Values.status.IsOK = False Then
+                Me._errstr = "Proof: " & CalcObj.th_name & " failed in Component 2: No thornData"
                 _ProofErrorList.Add(New CalcException(115000, _errstr))
                 _ProofStatus.SetOk = False
                 Return
