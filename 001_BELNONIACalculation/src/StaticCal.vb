@@ -133,10 +133,11 @@ Public Class StaticCal
                         _DLT.AddLoad(loadSolitaer)
 
                         ' The moment of the overhang is a uniform part min·a²/2 plus a triangular
-                        ' part (max−min)·a²/6, negative on the left side. For 3 kN/m over 0.4 m
+                        ' part (max−min)·a²/6, or (max−min)·a²/3 when the outer end is larger,
+                        ' negative on the left side. For 3 kN/m over 0.4 m
                         ' this gives −0.24 kNm.
                         Dim lastMoment As Double = -(Math.Min(loadMagStart, dltLoadMagStart) * ((loadStart - fStart) ^ 2)) / 2
-                        lastMoment -= (Math.Max(loadMagStart, dltLoadMagStart) - Math.Min(loadMagStart, dltLoadMagStart)) * (((loadStart - fStart) ^ 2) / 6)
+                        lastMoment -= (Math.Max(loadMagStart, dltLoadMagStart) - Math.Min(loadMagStart, dltLoadMagStart)) * (((loadStart - fStart) ^ 2) / If(loadMagStart > dltLoadMagStart, 3, 6))
                         Dim MomentSolitaer As New SellaVia.ContinuousBeam.MomentLoad(i, lastMoment, 0)
                         _DLT.AddLoad(MomentSolitaer)
                     Else
@@ -180,7 +181,7 @@ Public Class StaticCal
                         _DLT.AddLoad(loadSolitaer)
 
                         Dim lastMoment As Double = (Math.Min(loadMagEnd, dltLoadMagEnd) * ((loadEnd - fEnd) ^ 2)) / 2
-                        lastMoment += (Math.Max(loadMagEnd, dltLoadMagEnd) - Math.Min(loadMagEnd, dltLoadMagEnd)) * (((loadEnd - fEnd) ^ 2) / 6)
+                        lastMoment += (Math.Max(loadMagEnd, dltLoadMagEnd) - Math.Min(loadMagEnd, dltLoadMagEnd)) * (((loadEnd - fEnd) ^ 2) / If(loadMagEnd > dltLoadMagEnd, 3, 6))
                         Dim MomentSolitaer As New SellaVia.ContinuousBeam.MomentLoad(i, lastMoment, _DLT.GetL(i))
                         _DLT.AddLoad(MomentSolitaer)
 

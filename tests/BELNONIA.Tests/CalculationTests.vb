@@ -120,6 +120,23 @@ Public Class CalculationTests
         Assert.That(more, Iz.GreaterThanOrEqualTo(fewer))
     End Sub
 
+    ''' <summary>
+    ''' A line load falling from 200 kN/m to 0 over the 2 m joint: in every layout the dowel loads
+    ''' carry its resultant (200 kN) with its moment about the joint start (200 kN × 2/3 m).
+    ''' </summary>
+    <Test>
+    Public Sub ATrapezoidalLineLoadIsCarriedInEquilibrium()
+        Dim pos = SlabPosition("DIN 1045-1", 0)
+        pos.Loads.LinearLoadList(0).LoadAtStart(Lineload.kN_m) = 200
+        Dim calc = Calculate(pos)
+
+        Assert.That(calc.ResultList, Has.Count.GreaterThan(0))
+        For Each result In calc.ResultList
+            Assert.That(result.CalcList.Sum(Function(o) o.V_existing.Value(Pointload.kN)), Iz.EqualTo(200).Within(0.01))
+            Assert.That(result.CalcList.Sum(Function(o) o.V_existing.Value(Pointload.kN) * o.th_pl_X_dir / 1000), Iz.EqualTo(200 * 2 / 3.0).Within(0.01))
+        Next
+    End Sub
+
     <Test, Timeout(60000)>
     Public Sub OptimisationEndsWithTheLeastUtilisedLayoutWhenNoneIsCertified()
         Dim pos = SlabPosition("DIN 1045-1", 150)
