@@ -172,7 +172,7 @@ Public Class Str1_FirmEdge
                     Dim MessThorn As Integer
                     Dim MinThorns As Integer
                     MessThorn = Math.Truncate(_l_int / _dist_int_min) + 1
-                    MinThorns = Math.Truncate(_l_int / _dist_int_max) + 1
+                    MinThorns = Math.Truncate(_l_int / _dist_int_max) + 2
                     OnError(PropertyOutOfRange_ThornNumberError, String.Format(My.Resources.BelnoniaCalculationRessources.TheNumberOfThornSpecifiedByYouCanBeBetween1And2, _th_name, MinThorns, MessThorn), NameOf(makeCalcList))
                 End If
             End If
