@@ -402,7 +402,7 @@ Public Class Str2_Interpolation
         Dim maxVrd As Double = 1.05 * det.det_vrd_s
         Dim actVrd As Double = (minVrd + maxVrd) / 2
 
-        Dim result As BELNONIA.Interfaces.ICalculationList = CreateCalculationList(1, _UJ_length / 2, 0)
+        Dim result As BELNONIA.Interfaces.ICalculationList = CreateCalculationList(1, _UJ_length / 2 + _UJ_StartX, 0)
         Dim ComponentData As BELNONIA.Interfaces.IComponentData
 
         Do
