@@ -308,7 +308,7 @@ Public Class Str2_InterpolationFaster : Inherits StategyBaseAutoInterpolation
         Reporting.WriteLine($"Einflussbreitenermittlung für Dorn {_th_name}")
         Reporting.WriteLine("(GetBestSolutionCompletely)")
         Reporting.WriteLine("-----------------------------------------")
-        For i As Integer = 2 To _BestSolution.CalcList.Count - 2
+        For i As Integer = 1 To _BestSolution.CalcList.Count - 2
 
             getComp_iw(result, i)
             AddReinforcement(result.CalcList(i))
@@ -392,7 +392,7 @@ Public Class Str2_InterpolationFaster : Inherits StategyBaseAutoInterpolation
 
         Dim k As Double = (k1 + k2) / 2 '[kN]
 
-        Dim calc As ICalculationList = CreateCalculationList(1, _UJ_length / 2, 0)
+        Dim calc As ICalculationList = CreateCalculationList(1, _UJ_StartX + _UJ_length / 2, 0)
         Dim ComponentData As IComponentData
         ' Be careful! When using the Binary-search k1<k2, otherwise use another condition to break. 
         Do
@@ -825,7 +825,7 @@ Public Class Str2_InterpolationFaster : Inherits StategyBaseAutoInterpolation
         End Property
 
         Public Overrides Function ToString() As String
-            Return _th_name & My.Resources.BelnoniaCalculationRessources.XDistance & _th_pl_X_dir & My.Resources.BelnoniaCalculationRessources.LocationOfInstallation & _th_pl_Y_dir & My.Resources.BelnoniaCalculationRessources.ExistingLoad & _V_existing.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.PermissibleLoad & _Vrd_trag.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.LoadDegree & Vrd_trag / V_existing * 100 & "%"
+            Return _th_name & My.Resources.BelnoniaCalculationRessources.XDistance & _th_pl_X_dir & My.Resources.BelnoniaCalculationRessources.LocationOfInstallation & _th_pl_Y_dir & My.Resources.BelnoniaCalculationRessources.ExistingLoad & _V_existing.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.PermissibleLoad & _Vrd_trag.Value(Pointload.kN) & My.Resources.BelnoniaCalculationRessources.LoadDegree & V_existing / Vrd_trag * 100 & "%"
         End Function
 
     End Class

@@ -137,6 +137,21 @@ Public Class CalculationTests
         Next
     End Sub
 
+    ''' <summary>A uniform load on two equal slabs is spread by dowels evenly spaced and centred on the joint.</summary>
+    <Test>
+    Public Sub EvenDistributionSpacesTheDowelsEvenly()
+        Dim calc = Calculate(SlabPosition("DIN 1045-1", 150))
+
+        Assert.That(calc.ResultList.Max(Function(r) r.CalcList.Count), Iz.GreaterThanOrEqualTo(3))
+        For Each result In calc.ResultList
+            Dim x = result.CalcList.Select(Function(o) o.th_pl_X_dir).ToList()
+            Assert.That(x.First() + x.Last(), Iz.EqualTo(2000).Within(0.5), result.CalcList(0).th_name)
+            For i = 1 To x.Count - 1
+                Assert.That(x(i) - x(i - 1), Iz.EqualTo(x(1) - x(0)).Within(0.5), result.CalcList(0).th_name)
+            Next
+        Next
+    End Sub
+
     <Test, Timeout(60000)>
     Public Sub OptimisationEndsWithTheLeastUtilisedLayoutWhenNoneIsCertified()
         Dim pos = SlabPosition("DIN 1045-1", 150)
