@@ -272,6 +272,7 @@ Public Class Str4_Neu
             Dim VmaxMinRatio As Double
             Do
                 If newCalcList.CalcList.Count < 2 Then
+                    If newCalcList.CalcList.Count > 0 Then Exit Do
                     For i As Integer = 0 To Math.Min(thornCount, 2) - 1
                         Dim newThorn As ICalculationObject = New CalculationObject
                         With newThorn
@@ -287,10 +288,12 @@ Public Class Str4_Neu
                     Dim actCompTh As CalculationObject
                     Dim newThPlace As Double
                     Dim neuThorn As ICalculationObject
-                    ' Adds toward the side whose smaller clear width is larger. If that room or
+                    ' Adds toward the side whose smaller clear width is larger; an end dowel adds
+                    ' toward its only neighbour. If that room or
                     ' the load-split distance is below _dist_int_min, the loop stops.
-                    If Math.Min(actTh.CompValues1.iw_l, actTh.CompValues2.iw_l) < _
-                                Math.Min(actTh.CompValues1.iw_r, actTh.CompValues2.iw_r) Then
+                    If _Thornindex = 0 OrElse (_Thornindex < newCalcList.CalcList.Count - 1 AndAlso _
+                                Math.Min(actTh.CompValues1.iw_l, actTh.CompValues2.iw_l) < _
+                                Math.Min(actTh.CompValues1.iw_r, actTh.CompValues2.iw_r)) Then
                         If Math.Min(actTh.CompValues1.iw_r, actTh.CompValues2.iw_r) < _dist_int_min Then
                             Exit Do
                         Else
