@@ -105,8 +105,8 @@ Public MustInherit Class Str4_Optimize
     End Function
 
     ''' <summary>
-    ''' Moves the right neighbour 10 toward the most loaded dowel. The new position stays in the
-    ''' list even when False is returned.
+    ''' Moves the right neighbour 10 toward the most loaded dowel. The layout before the move is put
+    ''' back when False is returned.
     ''' </summary>
     Private Function ShiftToLeft(ByVal shift As Double) As Boolean
 
@@ -114,16 +114,21 @@ Public MustInherit Class Str4_Optimize
         _ThPlace = _actResult.CalcList(MostLoadetThorn).th_pl_X_dir
         _dl = _ThnextPlace - _ThPlace
         If _dl <= _dist_int_min Then Return False
+        Dim oldResult As ICalculationList = CType(_actResult.Clone, ICalculationList)
         _ThnextPlace -= shift
         _actResult.CalcList(MostLoadetThorn + 1).th_pl_X_dir = _ThnextPlace
         ' When that neighbour is the last dowel, it may not move farther from the joint end than
         ' _dist_edge_min + _dist_int_max / 2.
         If MostLoadetThorn = _actResult.CalcList.Count - 2 Then
             If _UJ_StartX + _UJ_length - _ThnextPlace > _dist_edge_min + _dist_int_max / 2.0 Then
+                _actResult = oldResult
                 Return False
             End If
         End If
-        If Not checkList(_actResult, MostLoadetThorn) Then Return False
+        If Not checkList(_actResult, MostLoadetThorn) Then
+            _actResult = oldResult
+            Return False
+        End If
         Return True
 
     End Function
@@ -136,14 +141,19 @@ Public MustInherit Class Str4_Optimize
         _ThPlaceBefore = _actResult.CalcList(MostLoadetThorn - 1).th_pl_X_dir
         _dl = _ThPlace - _ThPlaceBefore
         If _dl <= _dist_int_min Then Return False
+        Dim oldResult As ICalculationList = CType(_actResult.Clone, ICalculationList)
         _ThPlaceBefore += shift
         _actResult.CalcList(MostLoadetThorn - 1).th_pl_X_dir = _ThPlaceBefore
         If MostLoadetThorn = 1 Then
             If _ThPlaceBefore > _UJ_StartX + _dist_edge_min + _dist_int_max / 2.0 Then
+                _actResult = oldResult
                 Return False
             End If
         End If
-        If Not checkList(_actResult, MostLoadetThorn) Then Return False
+        If Not checkList(_actResult, MostLoadetThorn) Then
+            _actResult = oldResult
+            Return False
+        End If
         Return True
     End Function
 
