@@ -35,8 +35,8 @@ Public Class Str4_Optimize01
                             .th_name = _locResult.CalcList(i).th_name
                             .th_pl_Y_dir = _locResult.CalcList(i).th_pl_Y_dir
                         End With
-                        ' Case 0 is tested first, so a one-dowel list takes it and still needs a
-                        ' next dowel.
+                        ' Case 0 is tested first, so a one-dowel list takes it and has no next
+                        ' dowel; the new one then mirrors the first about the joint centre.
                         Select Case i
                             Case 0
                                 If (Not _locPos.Geometry.BounderyConditions.EdgeDistanceChecked And _
@@ -45,8 +45,14 @@ Public Class Str4_Optimize01
                                 End If
                                 ' The new dowel goes halfway to the next one, after the first
                                 ' dowel may have been pulled to _dist_edge_min.
-                                Dim interval As Double = (_locResult.CalcList(i + 1).th_pl_X_dir - _
+                                Dim interval As Double
+                                If _locResult.CalcList.Count > 1 Then
+                                    interval = (_locResult.CalcList(i + 1).th_pl_X_dir - _
                                         _locResult.CalcList(i).th_pl_X_dir) / 2.0
+                                Else
+                                    interval = 2.0 * _UJ.JointDisalignmentX(Linear.mm) + _UJ_length - _
+                                        2.0 * _locResult.CalcList(i).th_pl_X_dir
+                                End If
                                 If interval < _dist_int_min Then
                                     Return Nothing
                                 Else
