@@ -77,7 +77,7 @@ Public Class Str4_OptimizeKleine2maxVrd
 
             _CalculationLists.Clear()
 
-            NewCalculation(_Numb_OfSections + 1, _dist_edge_min, _dist_int)
+            NewCalculation(_Numb_OfSections + 1, _UJ_StartX + _dist_edge_min, _dist_int)
             Dim solution As Double = solutioncheck(_CalculationLists(0))
             If solution < _minLoadDegreeSolution Then _minLoadDegreeSolution = solution
             Dim Schraubennummer As Integer = 0
@@ -145,14 +145,16 @@ Public Class Str4_OptimizeKleine2maxVrd
                                         Continue Do
                                     End If
                             End Select
+                        Else
+                            Exit Do
                         End If
                     End If
                     Calculation(Me_CalcList)
 
                     solution = solutioncheck(Me_CalcList)
                     'wurde noch eine Schraube entfernt aber die Schraubenanzahl ist wieder zu klein, dann Schraube wieder hinzufügen und Eckwert ändern
-                    If solution > 1 Then
-                        ' The removal overloaded a dowel, so the same object goes back at its
+                    If solution > 1 OrElse Me_CalcList.CalcList.Count = 0 Then
+                        ' The removal overloaded a dowel or left none, so the same object goes back at its
                         ' old index and the search moves on. After a kept removal the index
                         ' stays put, because the next dowel has shifted into this slot.
                         Me_CalcList.CalcList.Insert(Schraubennummer, Me_ThornDel)
@@ -240,7 +242,7 @@ Public Class Str4_OptimizeKleine2maxVrd
         Dim success As Double = 1.05 * Vrd_s.det_vrd_s
         Dim MiddleValue As Double = (fail + success) / 2
 
-        Dim Me_CalcList As ICalculationList = CreateCalculationList(1, _UJ_length / 2, 0)
+        Dim Me_CalcList As ICalculationList = CreateCalculationList(1, _UJ_length / 2 + _UJ_StartX, 0)
         Dim Me_CompData As IComponentData
 
         Do
