@@ -64,7 +64,7 @@ Public Class Str4_OptimizeKleine2maxVrdTwoWay
 			_Numb_OfSections = SellaVia.Math.MathPlus.RoundUp(Of Integer)(_l_int / _startDistance)
 			_dist_int = _l_int / _Numb_OfSections
 			_CalculationLists.Clear()
-			NewCalculation(_Numb_OfSections + 1, _dist_edge_min, _dist_int)
+			NewCalculation(_Numb_OfSections + 1, _UJ_StartX + _dist_edge_min, _dist_int)
 			Dim sol As Double = solutioncheck(_CalculationLists(0))
 			If sol < _minLoadDegreeSolution Then _minLoadDegreeSolution = sol
 			Dim CurrentID As Integer = 0
@@ -92,7 +92,7 @@ Public Class Str4_OptimizeKleine2maxVrdTwoWay
 
 					' With this flag set, only the load check decides whether a dowel may be
 					' removed.
-					If _MaxDistance_Ignoring Then
+					If _MaxDistance_Ignoring AndAlso Calculation.CalcList.Count > 1 Then
 						poped = Calculation.CalcList(CurrentID)
 						Calculation.CalcList.RemoveAt(CurrentID)
 					Else
@@ -246,7 +246,7 @@ Public Class Str4_OptimizeKleine2maxVrdTwoWay
 		Dim maxVrd As Double = 1.05 * vrdDb.det_vrd_s
 		Dim Vrd As Double = (minVrd + maxVrd) / 2
 
-		Dim calcList As ICalculationList = CreateCalculationList(1, _UJ_length / 2, 0.0)
+		Dim calcList As ICalculationList = CreateCalculationList(1, _UJ_length / 2 + _UJ_StartX, 0.0)
 		Dim compData As IComponentData
 		Do
 			compData = New ComponentData(_Comp1, _Comp2, _UJ, calcList)
