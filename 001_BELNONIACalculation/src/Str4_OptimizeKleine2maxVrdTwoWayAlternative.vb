@@ -73,7 +73,7 @@ Public Class Str4_OptimizeKleine2maxVrdTwoWayAlternative : Inherits Str4_Optimiz
 
             '\\\first Calc\\\
             _CalculationLists.Clear()
-            NewCalculation(_Numb_OfSections + 1, _dist_edge_min, _dist_int)
+            NewCalculation(_Numb_OfSections + 1, _UJ_StartX + _dist_edge_min, _dist_int)
             Dim Loaddegree As Double = solutioncheck(_CalculationLists(0))
             If Loaddegree < _minLoadDegreeSolution Then _minLoadDegreeSolution = Loaddegree 'allowed Loadegree = 1 ! 
             Dim LoadIndex As Integer = 0
@@ -316,7 +316,7 @@ Public Class Str4_OptimizeKleine2maxVrdTwoWayAlternative : Inherits Str4_Optimiz
         Dim loV As Double = 0
         Dim hiV As Double = (1.05 * vrd.det_vrd_s)
         Dim actV As Double = (loV + hiV) / 2
-        Dim calcList As ICalculationList = CreateCalculationList(1, _UJ_length / 2, 0)
+        Dim calcList As ICalculationList = CreateCalculationList(1, _UJ_length / 2 + _UJ_StartX, 0)
         Dim compData As IComponentData
         Do
             compData = New ComponentData(_Comp1, _Comp2, _UJ, calcList)
