@@ -17,7 +17,7 @@ Public Class Str4_OptimizeSchei1 : Inherits Str4_Optimize
                         ' A failed dowel placement ends the search.
                         If Not SetNewThorn() Then Return Nothing
 
-                        _hasSetNewThorn = True
+                        _hasSetNewThorn = False
                         _MoveThorns = True
                         LastMoveThornsTrue = True
                     Else
