@@ -300,19 +300,19 @@ Public Class Str4_max_w
 
             edgeDistanceLeft = _UJ_length / 2 + _UJ_StartX
 
-        ElseIf CanMoveLeft Then
+        ElseIf CanMoveEnabled AndAlso CanMoveLeft Then
 
-            edgeDistanceLeft = _dist_int_0pt / 2
+            edgeDistanceLeft = _dist_int_0pt / 2 + _UJ_StartX
             thornDistance = _UJ_length - _dist_int_0pt / 2 - _dist_int_max
 
-        ElseIf CanMoveRight Then
+        ElseIf CanMoveEnabled AndAlso CanMoveRight Then
 
-            edgeDistanceLeft = _dist_int_max
+            edgeDistanceLeft = _dist_int_max + _UJ_StartX
             thornDistance = _UJ_length - _dist_int_0pt / 2 - _dist_int_max
 
         Else
 
-            edgeDistanceLeft = _dist_int_0pt / 2
+            edgeDistanceLeft = _dist_int_0pt / 2 + _UJ_StartX
             thornDistance = _UJ_length - _dist_int_0pt
 
         End If
@@ -338,7 +338,7 @@ Public Class Str4_max_w
         For j As Integer = 0 To thornCount - 1
 
             Dim newCalcObject As Interfaces.ICalculationObject = New CalculationObject
-            newCalcObject.th_pl_X_dir = edgeDistanceLeft + j * thornDistance_OlofNormsThorns
+            newCalcObject.th_pl_X_dir = _UJ_StartX + edgeDistanceLeft + j * thornDistance_OlofNormsThorns
             newCalcObject.th_pl_Y_dir = _UJ_StartY + _UJ_hight / 2
             newCalcObject.th_name = _th_name
             newCalculationList.CalcList.Add(newCalcObject)
@@ -413,7 +413,7 @@ Public Class Str4_max_w
             ' Number of dowels still missing to reach _StartThornCount.
             Dim priorCount As Integer = _StartThornCount - newCalculationList.CalcList.Count
 
-            If newCalculationList.CalcList.Count < 2 Then
+            If newCalculationList.CalcList.Count < System.Math.Min(thornCount, 2) Then
 
                 'in erster Reihe werden jetzt schon alle neuen dorne eingesetzt,
                 'da sich die Positionen der anderen Dorne verändern
@@ -430,6 +430,8 @@ Public Class Str4_max_w
                 Next
                 series = 1
             Else
+                ' A single dowel has no deflection line to place a further dowel by.
+                If newCalculationList.CalcList.Count < 2 Then Exit Do
 
                 ' Once maxThIndex has caught up with actThijind, the share per series is
                 ' recomputed. CInt rounds, so 5 missing over series 2 gives 2.
