@@ -149,7 +149,7 @@ Public Class Str4_max_wTot100m
         '*****************************************Dowel check *********************************************************
 
         _StartCalculationList = CreateStartCalculationList(0, 2)
-        ' The start list has one dowel at x = 0 and one at x = _UJ_length, so these are the loads
+        ' The start list has one dowel at each end of the joint, so these are the loads
         ' at the two ends.
         Dim w0 As Double = _StartCalculationList.CalcList.Item(0).V_existing.Value(Pointload.kN)
         Dim wL As Double = _StartCalculationList.CalcList.Item(1).V_existing.Value(Pointload.kN)
@@ -282,11 +282,11 @@ Public Class Str4_max_wTot100m
             edgeDistanceLeft = _dist_edge_min + _dist_int_max / 2
             thornDistance = (_UJ_length - _dist_edge_min - _dist_int_0pt / 2 - _dist_int_max / 2)
         Else
-            edgeDistanceLeft = _dist_int_0pt / 2
+            edgeDistanceLeft = _UJ_StartX + _dist_int_0pt / 2
             ' For two or more dowels the divisor is 1, so the first two dowels sit half of
             ' _dist_int_0pt in from each end. A length of 3000 with _dist_int_0pt of 200 puts them
-            ' at 100 and 2900.
-            thornDistance = (_UJ_length - 2 * edgeDistanceLeft) / (Math.Min(thornCount, 2) - 1)
+            ' at 100 and 2900 from the start of the joint.
+            thornDistance = (_UJ_length - _dist_int_0pt) / (Math.Min(thornCount, 2) - 1)
         End If
         Return CreateCalculationList(thornCount, edgeDistanceLeft, thornDistance)
 
@@ -295,14 +295,14 @@ Public Class Str4_max_wTot100m
 
     Private Function CreateStartCalculationList(edgeDistanceLeft As Double, thornCount As Integer) As ICalculationList
 
-        ' Called with thornCount 2, this puts the dowels at 0 and _UJ_length.
+        ' Called with thornCount 2, this puts the dowels at both ends of the joint.
         Dim thornDistance As Double = (_UJ_length - 2 * edgeDistanceLeft) / (Math.Min(thornCount, 3) - 1)
 
         Dim newCalcList As ICalculationList = New CalculationList
         Dim actThornCount As Integer = 0
         For i As Integer = 0 To thornCount - 1
             Dim CalcObject As ICalculationObject = New CalculationObject
-            CalcObject.th_pl_X_dir = edgeDistanceLeft + i * thornDistance
+            CalcObject.th_pl_X_dir = _UJ_StartX + edgeDistanceLeft + i * thornDistance
             CalcObject.th_pl_Y_dir = _UJ_StartY + _UJ_hight / 2
             CalcObject.th_name = _th_name
             newCalcList.CalcList.Add(CalcObject)
@@ -354,7 +354,7 @@ Public Class Str4_max_wTot100m
 
         Do
             ' The first pass only seeds up to two dowels; each later pass adds exactly one.
-            If newCalcList.CalcList.Count < 2 Then
+            If actThornCount = 0 Then
                 For i As Integer = 0 To Math.Min(thornCount, 2) - 1
 
                     Dim CalcObject As ICalculationObject = New CalculationObject
@@ -365,6 +365,8 @@ Public Class Str4_max_wTot100m
                     actThornCount += 1
                 Next
             Else
+                ' A single dowel has no deflection line to place a further dowel by.
+                If newCalcList.CalcList.Count < 2 Then Exit Do
                 Dim pl As Double
                 Dim thInd As Integer
                 Dim wmax As Double
