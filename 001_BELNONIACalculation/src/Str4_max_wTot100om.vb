@@ -87,7 +87,7 @@ Public Class Str4_max_wTot100om
     End Sub
     Private Sub SumLoadsFirstStatic()
         Dim dow1Load As Double, dow2Load As Double
-        ' Two dowels at edge distance 0 sit at 0 and _UJ_length. Their statically computed
+        ' Two dowels at edge distance 0 sit at both ends of the joint. Their statically computed
         ' loads give the total joint load.
         _StartCalculationList = CreateStartCalculationList(0, 2)
         dow1Load = _StartCalculationList.CalcList(0).V_existing.Value(Pointload.kN)
@@ -208,10 +208,10 @@ Public Class Str4_max_wTot100om
             edgeDistanceLeft = _dist_edge_min + _dist_int_max / 2
             thornDistance = _UJ_length - _dist_edge_min - _dist_int_0pt / 2 - _dist_int_max / 2
         Else
-            edgeDistanceLeft = _dist_int_0pt / 2
+            edgeDistanceLeft = _UJ_StartX + _dist_int_0pt / 2
             ' For two or more dowels this divides by 1, so the second dowel sits at the far
             ' edge distance.
-            thornDistance = (_UJ_length - 2 * edgeDistanceLeft) / (Math.Min(thornCount, 2) - 1)
+            thornDistance = (_UJ_length - _dist_int_0pt) / (Math.Min(thornCount, 2) - 1)
         End If
         Return CreateCalculationList(thornCount, edgeDistanceLeft, thornDistance)
     End Function
@@ -226,7 +226,7 @@ Public Class Str4_max_wTot100om
 
         For i As Integer = 0 To thornCount - 1
             Dim th1 As ICalculationObject = New CalculationObject()
-            th1.th_pl_X_dir = edgeDistanceLeft + i * thornDistance
+            th1.th_pl_X_dir = _UJ_StartX + edgeDistanceLeft + i * thornDistance
             th1.th_pl_Y_dir = _UJ_StartY + _UJ_hight / 2
             th1.th_name = _th_name
             calcList.CalcList.Add(th1)
@@ -266,7 +266,7 @@ Public Class Str4_max_wTot100om
         ' The first pass places at most two dowels. Each later pass adds one dowel at the
         ' point of greatest deflection found by the static calculation.
         Do
-            If calcList.CalcList.Count < 2 Then
+            If calcList.CalcList.Count = 0 Then
                 For i As Integer = 0 To Math.Min(thornCount, 2) - 1
                     Dim th1 As ICalculationObject = New CalculationObject()
                     th1.th_pl_X_dir = edgeDistanceLeft + i * thornDistance
@@ -276,6 +276,8 @@ Public Class Str4_max_wTot100om
                     count += 1
                 Next i
             Else
+                ' A single dowel has no deflection line to place a further dowel by.
+                If calcList.CalcList.Count < 2 Then Exit Do
                 Dim idxMaxW As Integer
                 Dim Pl_new_Thorn As Double
                 Dim X_FL_new_Thorn As Double
