@@ -87,7 +87,7 @@ Public Class Str4_max_wTot1_2maximum
     'Statische Berechnung für den Start durchgeführt, um Lastsumme zu ermitteln 
     'Durchbiegungsrichtung abgeprüft, für spätere Starwert- und Positionsveränderung (Wenn maxVrd versagt)
     Private Sub SumLoadsFirstStatic()
-        ' Two dowels at 0 and _UJ_length, one at each end of the joint. Their V_existing
+        ' Two dowels, one at each end of the joint. Their V_existing
         ' values are summed into _SumLoads.
         _StartCalculationList = CreateStartCalculationList(0, 2)
         Dim startC As Double = _StartCalculationList.CalcList(0).V_existing.Value(kN)
@@ -197,10 +197,11 @@ Public Class Str4_max_wTot1_2maximum
                 tEdgeDistanceLeft = _dist_edge_min + _dist_int_max / 2
                 thornDistance = _UJ_length - _dist_edge_min - _dist_int_0pt / 2 - _dist_int_max / 2
             Else
-                tEdgeDistanceLeft = _dist_int_0pt / 2
+                tEdgeDistanceLeft = _UJ_StartX + _dist_int_0pt / 2
                 ' For two or more dowels the divisor is 1. The first pair goes to both ends,
-                ' for example length 2000 with _dist_int_0pt 200 gives dowels at 100 and 1900.
-                thornDistance = (_UJ_length - 2 * tEdgeDistanceLeft) / (Math.Min(thornCount, 2) - 1)
+                ' for example length 2000 with _dist_int_0pt 200 gives dowels at 100 and 1900
+                ' from the start of the joint.
+                thornDistance = (_UJ_length - _dist_int_0pt) / (Math.Min(thornCount, 2) - 1)
             End If
         End If
         CreateCalculationList = CreateCalculationList(thornCount, tEdgeDistanceLeft, thornDistance)
@@ -213,7 +214,7 @@ Public Class Str4_max_wTot1_2maximum
         Dim tindex As Integer = 0
         For t = 0 To thornCount - 1
             Dim tCalculationObject As ICalculationObject = New CalculationObject
-            tCalculationObject.th_pl_X_dir = edgeDistanceLeft + t * tThornDistance
+            tCalculationObject.th_pl_X_dir = _UJ_StartX + edgeDistanceLeft + t * tThornDistance
             tCalculationObject.th_pl_Y_dir = _UJ_StartY + _UJ_hight / 2
             tCalculationObject.th_name = _th_name
             tCalclist.CalcList.Add(tCalculationObject)
@@ -255,7 +256,7 @@ Public Class Str4_max_wTot1_2maximum
             'Aufzählermaß kleiner mindest Eintrittsabstand
             'Zu 1.: Anzahl der Stäbe (Thornount erreicht wird)
             'Zu 2.: Durchbiegungslinie bei Prooping schreitet aufwärts mit jedem Schritt
-            If tCalclist.CalcList.Count < 2 Then
+            If tCalclist.CalcList.Count = 0 Then
                 ' Seeds the list with the first one or two dowels. Every later pass adds
                 ' exactly one dowel.
                 For t = 0 To Math.Min(thornCount, 2) - 1
@@ -267,6 +268,8 @@ Public Class Str4_max_wTot1_2maximum
                     tActThornCount += 1
                 Next
             Else
+                ' A single dowel has no deflection line to place a further dowel by.
+                If tCalclist.CalcList.Count < 2 Then Exit Do
                 Dim tieflageOfMaxMomentIndex As Integer
                 Dim tieflageOfMaxMomentDistance As Double
                 ' Returns the span index and the distance of the largest deflection. Only
@@ -296,6 +299,7 @@ Public Class Str4_max_wTot1_2maximum
             ' det_dist_int_min and det_dist_int_max treat consecutive entries as neighbours,
             ' and the new dowel was appended at the end. The list must therefore be re-sorted
             ' before gaps are measured.
+            Dim tNewThorn As ICalculationObject = tCalclist.CalcList(tCalclist.CalcList.Count - 1)
             tCalclist.CalcList.Sort()
             ' Runs after sorting, because insertion shifts the indices.
             For i = 0 To tCalclist.CalcList.Count - 1
@@ -307,7 +311,10 @@ Public Class Str4_max_wTot1_2maximum
             distIntMax = det_dist_int_max(tCalclist)
 
             'Abprüfung, ob Mindestbeginnabmessung erreicht ist
-            If _dist_int_min > distIntMin + 0.01 Then Exit Do
+            If _dist_int_min > distIntMin + 0.01 Then
+                If tCalclist.CalcList.Count > 2 Then tCalclist.CalcList.Remove(tNewThorn)
+                Exit Do
+            End If
             OnlyCalculation(tCalclist)
             'Überprüfung ob es sich um die beste Lösung handelt
             slope = solutioncheck(tCalclist)
