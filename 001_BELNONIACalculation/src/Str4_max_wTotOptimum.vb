@@ -115,7 +115,7 @@ Public Class Str4_max_wTotOptimum
     End Sub
 
     Private Sub SumLoadsFirstStatic()
-        ' Edge distance 0 with two dowels places them at x = 0 and x = _UJ_length, so their summed
+        ' Edge distance 0 with two dowels places them at both ends of the joint, so their summed
         ' V_existing is the total joint load.
         _StartCalculationList = CreateStartCalculationList(0, 2)
         Dim FirstValue As Double = _StartCalculationList.CalcList(0).V_existing.Value(Pointload.kN)
@@ -242,11 +242,11 @@ Public Class Str4_max_wTotOptimum
                 edgeDistanceLeft = (_dist_edge_min) + _dist_int_max / 2
                 thornDistance = _UJ_length - _dist_edge_min - _dist_int_0pt / 2 - _dist_int_max / 2
             Else
-                edgeDistanceLeft = _dist_int_0pt / 2
+                edgeDistanceLeft = _UJ_StartX + _dist_int_0pt / 2
 
                 ' Min(thornCount, 2) - 1 is 1 here, so the first pass spans the whole length
                 ' between the two edge dowels.
-                thornDistance = (_UJ_length - 2 * edgeDistanceLeft) / (Min(thornCount, 2) - 1)
+                thornDistance = (_UJ_length - _dist_int_0pt) / (Min(thornCount, 2) - 1)
             End If
         End If
         Return CreateCalculationList(thornCount, edgeDistanceLeft, thornDistance)
@@ -260,7 +260,7 @@ Public Class Str4_max_wTotOptimum
 
             Dim newCalcObj As ICalculationObject = New CalculationObject
 
-            newCalcObj.th_pl_X_dir = edgeDistanceLeft + i * newThornDistance
+            newCalcObj.th_pl_X_dir = _UJ_StartX + edgeDistanceLeft + i * newThornDistance
             newCalcObj.th_pl_Y_dir = _UJ_StartY + _UJ_hight / 2
             newCalcObj.th_name = _th_name
             newCalcList.CalcList.Add(newCalcObj)
@@ -305,9 +305,9 @@ Public Class Str4_max_wTotOptimum
         Dim dist_int_max As Double = 0
         Dim TragV As Double
         Do
-            ' Until two dowels exist, each pass places Min(thornCount, 2) dowels at the base
-            ' positions.
-            If newCalcList.CalcList.Count < 2 Then ' Not max possible
+            ' The first pass places Min(thornCount, 2) dowels at the base positions; later passes
+            ' insert spaced dowels.
+            If newCalcList.CalcList.Count = 0 Then ' Not max possible
                 For i As Integer = 0 To Min(thornCount, 2) - 1
 
                     Dim newCalcObj As ICalculationObject = New CalculationObject
@@ -319,6 +319,8 @@ Public Class Str4_max_wTotOptimum
                     CountThorn = CountThorn + 1
                 Next
             Else
+                ' A single dowel has no deflection line to place a further dowel by.
+                If newCalcList.CalcList.Count < 2 Then Exit Do
                 Dim thornPosition As Integer
                 Dim loadPosition As Double
 
