@@ -167,8 +167,8 @@ Public MustInherit Class StrategyBaseAuto
             locJoint.VTypLeftChecked = False
             locJoint.VTypRightChecked = False
             locJoint.VTypOverallChecked = True
-            ' This length is written to the joint itself, not only to a local value.
-            locJoint.VTypLeftLength(Linear.mm) = 0
+            ' This length is cleared only in the local value, like the right one.
+            V_lenghtLeft_mm.Value(Linear.mm) = 0
             V_lenghtRight_mm.Value(Linear.mm) = 0
             Exit Sub
         End If
@@ -332,6 +332,7 @@ Public MustInherit Class StrategyBaseAuto
 
         Next
 
+        _ThPlace = actResult.CalcList(actResult.CalcList.Count - 1).th_pl_X_dir
         If _ThPlace > (_UJ_StartX + _UJ_length - _dist_edge_min) Then
             Return False
         Else
@@ -360,6 +361,7 @@ Public MustInherit Class StrategyBaseAuto
         Next
 
 
+        _ThPlaceBefore = actResult.CalcList(0).th_pl_X_dir
         If _ThPlaceBefore < _UJ_StartX + _dist_edge_min Then
             Return False
         Else
@@ -392,7 +394,7 @@ Public MustInherit Class StrategyBaseAuto
                     ' also the one used for the grid built below. The loop stops once the
                     ' spacing reaches _dist_int_min.
                     _dist_int -= 100        ' Mindestgröße von 100 wird niemals unterschritten, deshalb momentan kein Übertrag einer Fehlermeldung 
-                    If _dist_int < _dist_int_min Then
+                    If _dist_int <= _dist_int_min Then
                         _dist_int = _dist_int_min
                         a = (_l_int - (numbOfThorn - 1) * _dist_int) / 2 + _dist_edge
                     End If
@@ -432,9 +434,9 @@ Public MustInherit Class StrategyBaseAuto
                 _Numb_OfSections = 0
                 ' dessen x-Postion muss in der positiven Mitte liegen
                 Dim iCalcOb As ICalculationObject = New CalculationObject
-                ' a is never assigned in this branch and is still 0, so the single dowel sits
-                ' at _UJ_StartX + _l_int / 2.
-                iCalcOb.th_pl_X_dir = _UJ_StartX + a + _dist_int
+                ' The single dowel sits at _UJ_StartX + _dist_edge + _l_int / 2, as the
+                ' limit check above assumes.
+                iCalcOb.th_pl_X_dir = _UJ_StartX + _dist_edge + _dist_int
                 iCalcOb.th_pl_Y_dir = _UJ_StartY + _UJ_hight / 2
                 iCalcOb.th_name = _th_name
                 locCalcList.CalcList.Add(iCalcOb)
@@ -542,6 +544,7 @@ Public MustInherit Class StrategyBaseAuto
         If _bestResult IsNot Nothing Then
             _locResult = CType(DirectCast(_bestResult, ICloneable).Clone(), ICalculationList)
         End If
+        findHighestLoadDegree(_locResult)
 
         Return False
     End Function
