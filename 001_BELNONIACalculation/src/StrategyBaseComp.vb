@@ -534,8 +534,8 @@ Public MustInherit Class StrategyBaseComp
 
                 ' This is the midpoint to the previous dowel. For example, with neighbours at 500
                 ' and 1500 and th_x at 1000, the bounds are 750 and 1250, so each side is 250.
-                dist_l_1 = th_x - (th_x - dist_l_1) / 2
                 dist_r_2 = th_x - (th_x - dist_l_1) / 2
+                dist_l_1 = th_x - (th_x - dist_l_1) / 2
 
             End If
 
@@ -548,9 +548,9 @@ Public MustInherit Class StrategyBaseComp
 
             Else
                 dist_r_1 = (locCalcList.CalcList(i + 1).th_pl_X_dir)
-                dist_r_1 = th_x + (dist_r_1 - th_x) / 2
-
                 dist_l_2 = th_x + (dist_r_1 - th_x) / 2
+
+                dist_r_1 = th_x + (dist_r_1 - th_x) / 2
 
             End If
 
@@ -571,12 +571,12 @@ Public MustInherit Class StrategyBaseComp
                 'TEST_WRITER#1_0 BT2.iw_l
                 If _UJ_DX < 0 And i < 1 Then
                     locCalcList.CalcList(i).CompValues2.iw_l = th_x + dist_r_2
-                    Reporting.WriteLine(String.Format("{0} = {1}", "BT2.iw_l", th_x - dist_r_2))
+                    Reporting.WriteLine(String.Format("{0} = {1}", "BT2.iw_l", th_x + dist_r_2))
 
                 Else
                     'at least for i = 0 dist_l_2 = 0 formula below gives negative value
                     locCalcList.CalcList(i).CompValues2.iw_l = th_x - dist_r_2
-                    Reporting.WriteLine(String.Format("{0} = {1}", "BT2.iw_l", th_x - dist_l_2))
+                    Reporting.WriteLine(String.Format("{0} = {1}", "BT2.iw_l", th_x - dist_r_2))
 
                 End If
 

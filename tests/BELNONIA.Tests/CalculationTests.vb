@@ -113,6 +113,21 @@ Public Class CalculationTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' Between two dowels, each dowel's influence width reaches to the midpoint of the gap, for
+    ''' component 2 as for component 1 (the joint has no offset).
+    ''' </summary>
+    <Test>
+    Public Sub BothComponentsReachToTheMidpointBetweenDowels()
+        Dim dowels = Selected(Calculate(SlabPosition("DIN 1045-1", 50))).CalcList
+        Assert.That(dowels.Count, Iz.GreaterThan(1))
+        For i = 0 To dowels.Count - 2
+            Dim halfGap = (dowels(i + 1).th_pl_X_dir - dowels(i).th_pl_X_dir) / 2
+            Assert.That(dowels(i).CompValues2.iw_r, Iz.EqualTo(halfGap).Within(0.001))
+            Assert.That(dowels(i + 1).CompValues2.iw_l, Iz.EqualTo(halfGap).Within(0.001))
+        Next
+    End Sub
+
     <Test>
     Public Sub ALargerLoadNeedsAtLeastAsManyDowels()
         Dim fewer = Selected(Calculate(SlabPosition("DIN 1045-1", 50))).CalcList.Count
@@ -257,7 +272,7 @@ Public Class CalculationTests
 
     <Test>
     Public Sub ChoosingAnotherResultChangesTheSelectedValues()
-        Dim calc = Calculate(SlabPosition("DIN 1045-1", 80))
+        Dim calc = Calculate(SlabPosition("DIN 1045-1", 120))
         Dim changed As Integer = 0
         Dim handler As ICalculation.selectedIndexChangedEventHandler = Sub(s, e) changed += 1
         AddHandler calc.selectedIndexChanged, handler
