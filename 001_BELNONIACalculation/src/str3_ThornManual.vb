@@ -83,7 +83,7 @@ Public Class str3_ThornManual
                         locResult.CalcList.Add(NewPointValue)
                     Else
                         ' Distances are shown in cm, mm divided by 10.
-                        OnError(PropertyOutOfRange_EmptyThornList, String.Format(My.Resources.BelnoniaCalculationRessources.Thorn0MustLieInTheRangeBefore10, i + 1, (_UJ_StartX + _UJ_length - _dist_edge) / 10), NameOf(init))
+                        OnError(PropertyOutOfRange_ThrustThornOutOfBoundery, String.Format(My.Resources.BelnoniaCalculationRessources.Thorn0MustLieInTheRangeBefore10, i + 1, (_UJ_StartX + _UJ_length - _dist_edge) / 10), NameOf(init))
                     End If
                 Else
                     OnError(PropertyOutOfRange_ThrustThornOutOfBoundery, String.Format(My.Resources.BelnoniaCalculationRessources.Thorn0MustLieInTheRangeAfter10, i + 1, (_UJ_StartX + _dist_edge) / 10), NameOf(init))
@@ -114,8 +114,10 @@ Public Class str3_ThornManual
 
             Dim left_Edge As Double
             Dim right_Edge As Double
-            left_Edge = _ThornList(0).PlaceXDirection(Linear.mm) - _UJ_StartX
-            right_Edge = _UJ_length - _ThornList(_ThornList.Count - 1).PlaceXDirection(Linear.mm) + _UJ_StartX
+            If locResult.CalcList.Count > 0 Then
+                left_Edge = locResult.CalcList(0).th_pl_X_dir - _UJ_StartX
+                right_Edge = _UJ_length - locResult.CalcList(locResult.CalcList.Count - 1).th_pl_X_dir + _UJ_StartX
+            End If
             Dim maxEda As Double
             ' The allowed edge distance is distFact·h/2 plus the minimum edge, capped at half the
             ' length. For example, h 200, factor 1 and minimum 50 give 150.
