@@ -77,9 +77,8 @@ Public Class DetailBearingCut
 
         detpaintRangeHight()
         detpaintRangeWidth()
-        ' _comp2det here is still the earlier instance; a new one is created and added after
-        ' the Select.
-        _locPicture.Add(_comp2det)
+        ' _comp2det is created and added after the Select.
+        _comp1det = New DetailRectangle
         _locPicture.Add(_comp1det)
 
         Dim YDimline As vp_Dimensional_Line
@@ -174,7 +173,7 @@ Public Class DetailBearingCut
                                             System.Drawing.Color.YellowGreen)
                         _ReinfLeftAbove.X = _Comp1pLeftAbove.X + _Comp_CCfront1
                         _ReinfLeftAbove.Y = _Comp1pLeftAbove.Y
-                        _ReinfRightDown.X = _Comp1pRightDown.X - _Comp_CCfront1
+                        _ReinfRightDown.X = _Comp1pRightDown.X
                         _ReinfRightDown.Y = _Comp1pRightDown.Y
                         _isreinfO = False
                         _isreinfU = False
