@@ -72,6 +72,7 @@ Public Class DetailCarryCut
         Call detpaintRangeWidth()
 
         ' The outlines enter the picture list before any bars or stirrups.
+        _comp2det = New DetailRectangle
         _locPicture.Add(_comp2det)
         _locPicture.Add(_comp1det)
 
@@ -131,8 +132,7 @@ Public Class DetailCarryCut
                         _isreinfR = True
                 End Select
 
-            ' The right edge of the box stays on the outline in all but the
-            ' risesUpAboveAndDownOut case. No right-side bars are drawn in any of these cases.
+            ' The right edge of the box stays on the outline, and no right-side bars are drawn.
             Case ThornBeingCases.leftHandSide
                 Select Case _Hight2Case
                     Case CompHightCases.risesUpDownOutLit, CompHightCases.isFit, CompHightCases.risesUpAboveOutlit, CompHightCases.risesUpAboveLitAndDownLitOut
@@ -161,7 +161,7 @@ Public Class DetailCarryCut
                         _comp2det.SetValues(15, _Comp2pLeftAbove, _Comp2pRightDown, Color.SteelBlue)
                         _ReinfLeftAbove.X = _Comp2pLeftAbove.X + _Comp_CCfront1
                         _ReinfLeftAbove.Y = _Comp2pLeftAbove.Y
-                        _ReinfRightDown.X = _Comp2pRightDown.X - _Comp_CCfront1
+                        _ReinfRightDown.X = _Comp2pRightDown.X
                         _ReinfRightDown.Y = _Comp2pRightDown.Y
                         _isreinfO = False
                         _isreinfU = False
@@ -500,10 +500,11 @@ Public Class DetailCarryCut
 
     ''' <summary>
     ''' Same as paintStirrups, but a stirrup is kept when it lies within ±_b_max_Bt2 of X = 0
-    ''' instead of within the box edges. There is no guard, so the list must hold at least one
-    ''' stirrup.
+    ''' instead of within the box edges. A Nothing or empty list draws nothing and adds no
+    ''' label.
     ''' </summary>
     Private Sub paintStirrupsWithoutAsx2(StirrupList As StirrupList, LeftAbove As vp_Point, rightDown As vp_Point)
+        If StirrupList Is Nothing OrElse StirrupList.Count < 1 Then Exit Sub
         Dim Bar As vp_Rectangle
         Dim LeftUpper As New vp_Point
         Dim RightLower As New vp_Point
