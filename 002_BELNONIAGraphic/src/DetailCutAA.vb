@@ -101,8 +101,7 @@ Public Class DetailCutAA
             _stirrDat1.Diameter(mm) = _StirrupList1(0).Diameter(mm)
         End If
 
-        _locPicture.Add(_comp1det)
-        Dim compZOrder1 = _locPicture.ZOrder(_comp1det)
+        Dim compZOrder1 As Integer
 
 
         If _StirrupList2.Count > 0 Then
@@ -118,6 +117,7 @@ Public Class DetailCutAA
             End If
             _comp1det = New DetailRectangle
             _locPicture.Add(_comp1det)
+            compZOrder1 = _locPicture.ZOrder(_comp1det)
             _comp2det = New DetailRectangle
             _locPicture.Add(_comp2det)
             Dim actTh = New ThornGraphicSide
@@ -589,7 +589,9 @@ Public Class DetailCutAA
     Private Sub paintBearing_Bt1(ByVal ReinfLeftAbove1 As vp_Point, ByVal ReinfRightDown1 As vp_Point, ByVal ZOrderComp1 As Integer)
 
         Dim locdiameter As Double
-        locdiameter = _ReinfAgExpansion(0).Diameter(mm)
+        If _ReinfAgExpansion IsNot Nothing AndAlso _ReinfAgExpansion.Count > 0 Then
+            locdiameter = _ReinfAgExpansion(0).Diameter(mm)
+        End If
 
 
         Select Case _ReinfCase_Bt1
@@ -1017,6 +1019,7 @@ Public Class DetailCutAA
                      _Comp2pRightDown.X, locY, "")
     End Sub
     Private Sub paintBars1O(ByVal BarList As Project.BarList, ByVal LeftAbove As vp_Point, ByVal rightDown As vp_Point)
+        If (BarList Is Nothing) OrElse (BarList.Count < 1) OrElse (_BarList1.Count < 1) OrElse (_StirrupList1.Count < 1) Then Exit Sub
         Dim locBarPosition As New vp_Point
         ' Centre height is the inner top edge minus the stirrup diameter minus the bar radius. For
         ' example, 500 - 10 - 8 = 492 for a 16 mm bar.
@@ -1060,6 +1063,7 @@ Public Class DetailCutAA
     End Sub
 
     Private Sub paintBars1U(ByVal BarList As Project.BarList, ByVal LeftAbove As vp_Point, ByVal rightDown As vp_Point)
+        If (BarList Is Nothing) OrElse (BarList.Count < 1) OrElse (_BarList1.Count < 1) OrElse (_StirrupList1.Count < 1) Then Exit Sub
         Dim locBarPosition As New vp_Point
         ' Centre height is the inner bottom edge plus the stirrup diameter plus the bar radius.
         locBarPosition.Y = rightDown.Y + _StirrupList1(0).Diameter(mm) + _BarList1(0).Diameter(mm) / 2

@@ -134,6 +134,20 @@ Public Class GraphicTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub DetailCutAA_DrawsComponent1OnlyAtItsCurrentHeight()
+        Dim pos = CType(CType(Services.GetService(GetType(IViewController)), IViewController).Model, BELNONIAPosition)
+        Dim graphic = DetailCutAA.GetInstance()
+        ' Each calculation redraws the cut: 400 high first, then 250, as high as component 2.
+        pos.Geometry.Component1.Hight(Linear.mm) = 400
+        _calc.start()
+        pos.Geometry.Component1.Hight(Linear.mm) = 250
+        _calc.start()
+        Using bmp = Draw(graphic.Picture)
+            Assert.That(Extent(bmp, Color.YellowGreen).Height, Iz.EqualTo(Extent(bmp, Color.SteelBlue).Height).Within(3))
+        End Using
+    End Sub
+
     ''' <summary>Prints the picture into a white 600 × 400 bitmap.</summary>
     Private Shared Function Draw(picture As SellaVia.ViewGraphic.vp_Picture) As Bitmap
         Dim bmp As New Bitmap(600, 400)
