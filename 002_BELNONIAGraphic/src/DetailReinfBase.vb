@@ -454,9 +454,9 @@ Public MustInherit Class DetailReinfBase
                 _Hight2Case = CompHightCases.risesUpAboveOutlit
             End If
         ElseIf _UJ_DY > ThornHight - 300 And _hight2 + _UJ_DY >= ThornHight + 300 Then
-            If _hight2 >= ThornHight + 300 + _RangeOfToleranceDown1 Then
+            If _hight2 + _UJ_DY >= ThornHight + 300 + _RangeOfToleranceDown2 Then
                 _Hight2Case = CompHightCases.risesUpDownOut
-            ElseIf _hight2 < ThornHight + 300 + _RangeOfToleranceDown1 Then
+            ElseIf _hight2 + _UJ_DY < ThornHight + 300 + _RangeOfToleranceDown2 Then
                 _Hight2Case = CompHightCases.risesUpDownOutLit
             End If
         Else
@@ -536,7 +536,7 @@ Public MustInherit Class DetailReinfBase
         Else
             If _length2 - _actThorn.th_pl_X_dir <= 500 Then
                 _length2Case = CompHightCases.risesUpAboveOut
-            ElseIf _length2 - _actThorn.th_pl_X_dir <= 500 + _RangeOfToleranceleft1 Then
+            ElseIf _length2 - _actThorn.th_pl_X_dir <= 500 + _RangeOfToleranceright2 Then
                 _length2Case = CompHightCases.risesUpAboveAndDownlitOut
             Else
                 _length2Case = CompHightCases.risesUpAboveAndDownOut
