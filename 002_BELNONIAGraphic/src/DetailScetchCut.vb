@@ -249,7 +249,7 @@ Public Class DetailScetchCut
             ' all painting for component 1 has to be finished before this point.
             locCompRectangle = New DetailRectangle
             _locPicture.Add(locCompRectangle)
-            If _is2Small = CompWidthCases.isFit Or _is1Small = CompWidthCases.risesOutLit Then
+            If _is2Small = CompWidthCases.isFit Or _is2Small = CompWidthCases.risesOutLit Then
 
                 Select Case _length2Case
                     Case CompHightCases.isFit, CompHightCases.risesUpDownOutLit, CompHightCases.risesUpAboveOutlit, CompHightCases.risesUpAboveLitAndDownLitOut
@@ -665,7 +665,7 @@ Public Class DetailScetchCut
         Dim PosText As ReinfPositionText
 
         Dim positionList As New List(Of vp_Point)
-        If _BarList1.Count > 0 Then
+        If _BarList2.Count > 0 Then
             For i = 0 To BarList.Count - 1
 
 
@@ -711,7 +711,7 @@ Public Class DetailScetchCut
         Dim PosText As ReinfPositionText
 
         Dim positionList As New List(Of vp_Point)
-        If _BarList1.Count > 0 Then
+        If _BarList2.Count > 0 Then
             For i = 0 To BarList.Count - 1
 
 
