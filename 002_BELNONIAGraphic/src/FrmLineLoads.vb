@@ -76,6 +76,12 @@ Public Class frmLineLoads
         End Select
 
     End Sub
+
+    Private Sub frmLineLoads_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
 #End Region
 
 End Class
