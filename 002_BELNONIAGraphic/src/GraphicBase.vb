@@ -118,7 +118,7 @@ Public MustInherit Class GraphicBase
         ' _actCalcList.
         If _Calculation.ResultList Is Nothing Then
             _actCalcList = New BELNONIA.Calculation.CalculationList
-        ElseIf _Calculation.ResultList.Count > 0 Then
+        ElseIf _Calculation.ResultList.Count > 0 AndAlso _Calculation.selectedIndex >= 0 Then
             _actCalcList = _Calculation.ResultList(_Calculation.selectedIndex)
             ' Each call with results adds one more entry; this list is never emptied here.
             _actCalcListList.Add(_actCalcList)
@@ -196,7 +196,7 @@ Public MustInherit Class GraphicBase
     End Sub
 
     Private Sub Calculation_selectedIndexChanged(sender As Object, e As EventArgs)
-        If _Calculation IsNot Nothing AndAlso _Calculation.ResultList.Count > 0 Then
+        If _Calculation IsNot Nothing AndAlso _Calculation.ResultList IsNot Nothing AndAlso _Calculation.ResultList.Count > 0 AndAlso _Calculation.selectedIndex >= 0 Then
             _actCalcList = _Calculation.ResultList(_Calculation.selectedIndex)
         Else
             _actCalcList = Nothing
