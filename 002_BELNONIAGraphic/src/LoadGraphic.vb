@@ -138,17 +138,20 @@ Public Class LineLoadGraphic
                         LineLoadList0.Add(_locLineLoadList.Clone()(i))
                         ZuordnungGefunden = True
                     Else
+                        ZuordnungGefunden = True
                         For CheckInd = 0 To LineLoadList0.Count - 1
-                            ' Fits when an existing load ends at or before this load's
+                            ' Fits when every existing load ends at or before this load's
                             ' start. Touching loads (end = start) can therefore share a
                             ' row.
-                            If Not (LineLoadList0(CheckInd).LoadEnd(Measurement.Linear.mm) > _locLineLoadList(i).LoadStart(Measurement.Linear.mm)) Then
-                                LineLoadList0.Add(_locLineLoadList.Clone()(i))
-                                ZuordnungGefunden = True
+                            If LineLoadList0(CheckInd).LoadEnd(Measurement.Linear.mm) > _locLineLoadList(i).LoadStart(Measurement.Linear.mm) Then
+                                ZuordnungGefunden = False
                                 Exit For
                             End If
                         Next
-                        If ZuordnungGefunden = True Then Exit For
+                        If ZuordnungGefunden = True Then
+                            LineLoadList0.Add(_locLineLoadList.Clone()(i))
+                            Exit For
+                        End If
 
                         ' Only after every existing row has refused the load. The For
                         ' bound was fixed at loop entry, so the row added here is not
@@ -190,7 +193,7 @@ Public Class LineLoadGraphic
                     ' Height is 10 plus up to 200 * _FactComp, in proportion to the
                     ' largest magnitude. Example: Load1Int = 5 kN/m, MaxLoadi = 2.5 and
                     ' _FactComp = 1 give 10 + 200 * 0.5 = 110.
-                    _LL_Graphic.SetValue(ABP, StartY, Lastlaenge, 10.0# + 200.0 * _FactComp * MaxLoadi / Load1Int, 0.0#, "", "", Load1Pl, Load2Pl)
+                    _LL_Graphic.SetValue(ABP, StartY, Lastlaenge, 10.0# + If(Load1Int <> 0.0, 200.0 * _FactComp * MaxLoadi / Load1Int, 0.0#), 0.0#, "", "", Load1Pl, Load2Pl)
                     LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
                     LineLoad.MLFakt = _FactDimLine + 0.7
                     _locPicture.Add(LineLoad)
@@ -327,10 +330,12 @@ Public Class LoadGraphic
                             End If
                         End If
                     Next
-                    If Load1 <> 0.0 Or Load2 = 0.0 Then
+                    If Load1 <> 0.0 Then
                         Fakt = 600.0 / Load1
-                        Factor = 200.0 / Load2
+                    ElseIf Load2 <> 0.0 Then
+                        Fakt = 600.0 / Load2
                     End If
+                    If Load2 <> 0.0 Then Factor = 200.0 / Load2
                     For i = 0 To _PointLoadList.Count - 1
                         Dim EDP As Double = _PointLoadList(i).LoadPoint(Measurement.Linear.mm)
                         Dim LoadAtPoint As Double = _PointLoadList(i).LoadAtPoint(Measurement.Pointload.kN)
@@ -338,7 +343,7 @@ Public Class LoadGraphic
                         ' Example: Load1 = 20 and Load2 = 5 give Fakt = 30. A 20 kN arrow
                         ' is 20 * 30 / 2 = 300 * _FactComp long, while a 5 kN arrow uses
                         ' Factor 30 + 400 * 15 / 15 / 20 = 50, giving 125 * _FactComp.
-                        If Load1 = Load2 Then
+                        If Load1 = Load2 Or Load1 = 0.0 Then
                             Factor = Fakt
                         Else
                             Factor = Fakt + 400.0 * (Load1 - LoadAtPoint) / (Load1 - Load2) / Load1
@@ -404,7 +409,7 @@ Public Class LoadGraphic
                             End If
                         End If
                         ' Same fitting rule as LineLoadGraphic. A load joins the first row
-                        ' holding a load that ends at or before its start, otherwise a new
+                        ' whose loads all end at or before its start, otherwise a new
                         ' row is added.
                         For j = 0 To LineLoadLists.Count - 1
                             LineLoadList0 = LineLoadLists(j)
@@ -412,14 +417,17 @@ Public Class LoadGraphic
                                 LineLoadList0.Add(_locLineLoadList.Clone()(i))
                                 ZuordnungGefunden = True
                             Else
+                                ZuordnungGefunden = True
                                 For CheckInd = 0 To LineLoadList0.Count - 1
-                                    If Not (LineLoadList0(CheckInd).LoadEnd(Measurement.Linear.mm) > _locLineLoadList(i).LoadStart(Measurement.Linear.mm)) Then
-                                        LineLoadList0.Add(_locLineLoadList.Clone()(i))
-                                        ZuordnungGefunden = True
+                                    If LineLoadList0(CheckInd).LoadEnd(Measurement.Linear.mm) > _locLineLoadList(i).LoadStart(Measurement.Linear.mm) Then
+                                        ZuordnungGefunden = False
                                         Exit For
                                     End If
                                 Next
-                                If ZuordnungGefunden = True Then Exit For
+                                If ZuordnungGefunden = True Then
+                                    LineLoadList0.Add(_locLineLoadList.Clone()(i))
+                                    Exit For
+                                End If
 
                                 If j >= LineLoadLists.Count - 1 Then
                                     Dim LineLoadList1 As LinearLoadList = New LinearLoadList
@@ -459,7 +467,7 @@ Public Class LoadGraphic
                             _locPicture.Add(_LL_Graphic)
                             ' Height scales with MaxLoadi / Load1Int, the same as in
                             ' LineLoadGraphic.
-                            _LL_Graphic.SetValue(ABP, StartY, Lastlaenge, 10.0# + 200.0 * _FactComp * MaxLoadi / Load1Int, 0.0#, "", "", Load1Pl, Load2Pl)
+                            _LL_Graphic.SetValue(ABP, StartY, Lastlaenge, 10.0# + If(Load1Int <> 0.0, 200.0 * _FactComp * MaxLoadi / Load1Int, 0.0#), 0.0#, "", "", Load1Pl, Load2Pl)
                             LineLoad = New vp_Dimensional_Line(_locPicture.Viewport)
                             LineLoad.MLFakt = _FactDimLine + 0.7
                             _locPicture.Add(LineLoad)

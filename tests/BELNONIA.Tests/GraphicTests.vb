@@ -148,6 +148,14 @@ Public Class GraphicTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub LineLoads_ALoadOverlappingAnyLoadOfARowIsStackedAboveIt()
+        ' 0-500, 600-1500 and 1500-2000 touch end to start and share one row; a last load from
+        ' 1000 overlaps the second and gets a row of its own above.
+        Dim oneRow = LineLoadsTop(0, 500, 600, 1500, 1500, 2000)
+        Assert.That(LineLoadsTop(0, 500, 600, 1500, 1000, 2000), Iz.GreaterThan(oneRow + 100))
+    End Sub
+
     ''' <summary>Prints the picture into a white 600 × 400 bitmap.</summary>
     Private Shared Function Draw(picture As SellaVia.ViewGraphic.vp_Picture) As Bitmap
         Dim bmp As New Bitmap(600, 400)
@@ -159,6 +167,26 @@ Public Class GraphicTests
             picture.Print(g)
         End Using
         Return bmp
+    End Function
+
+    ''' <summary>
+    ''' Makes the line loads 50 kN/m from each start to the end after it, redraws the line load
+    ''' graphic and gives its top edge.
+    ''' </summary>
+    Private Shared Function LineLoadsTop(ParamArray startsAndEnds As Integer()) As Single
+        Dim pos = CType(CType(Services.GetService(GetType(IViewController)), IViewController).Model, BELNONIAPosition)
+        pos.Loads.LinearLoadList.Clear()
+        For i = 0 To startsAndEnds.Length - 1 Step 2
+            Dim load As New LinearLoad
+            load.LoadStart(Linear.mm) = startsAndEnds(i)
+            load.LoadEnd(Linear.mm) = startsAndEnds(i + 1)
+            load.LoadAtStart(Lineload.kN_m) = 50
+            load.LoadAtEnd(Lineload.kN_m) = 50
+            pos.Loads.LinearLoadList.Add(load)
+        Next
+        Dim graphic = LineLoadGraphic.GetInstance()
+        graphic.Refresh()
+        Return graphic.Picture.Bounds.Bottom
     End Function
 
     ''' <summary>The bounding box of the pixels of one colour.</summary>
