@@ -111,9 +111,11 @@ Public Class PointLoadGraphic : Inherits ResultGraphicBase
                         End If
                     End If
                 Next
-                If (_RealValue <> 0) Or (_DimValue = 0) Then
+                If (_RealValue <> 0) Then
                     DeltaY = 600 / _RealValue
                     DimTemp = 200 / _DimValue
+                ElseIf (_DimValue <> 0) Then
+                    DeltaY = 600 / _DimValue
                 End If
                 For kk = 0 To _PointLoadList.Count - 1
                     LoadPoint = _PointLoadList(kk).LoadPoint(Linear.mm)
@@ -123,7 +125,7 @@ Public Class PointLoadGraphic : Inherits ResultGraphicBase
                     ' 15: the 40 kN arrow gets 300 * _FactComp and the 10 kN arrow gets 10 * 25 /
                     ' 2 = 125 * _FactComp. When all loads are equal, every arrow gets 300 *
                     ' _FactComp.
-                    If (_RealValue = _DimValue) Then
+                    If (_RealValue = _DimValue) Or (_RealValue = 0) Then
                         TempValue = DeltaY
                     Else
                         TempValue = DeltaY + 400 * (_RealValue - LoadValue) / (_RealValue - _DimValue) / _RealValue
