@@ -58,8 +58,7 @@ Public Class ReinfPositionText
 
     Dim _nFactor As Integer
     ''' <summary>
-    ''' Shared by all dimension routines. SortBy is set before each sort; SortAceding is set
-    ''' only by the reverse routines.
+    ''' Shared by all dimension routines. SortBy and SortAceding are set before each sort.
     ''' </summary>
     Dim _vp_pointComparer As New vp_pointComparer
 
@@ -259,6 +258,7 @@ Public Class ReinfPositionText
         Dim ym As Double = 0
         If StartPoints.Count > 0 Then
             Dim xQ As Integer = 0, yQ As Integer = 0
+            _isHorizontal = True
             For i As Integer = 0 To StartPoints.Count - 1
                 If i = 0 Then
                     ym = StartPoints(i).Y
@@ -305,6 +305,7 @@ Public Class ReinfPositionText
     Private Sub SetValueDL_X(ByVal StartPoints As List(Of vp_Point), ByVal vp As vp_Viewport)
 
         _vp_pointComparer.SortBy = vp_pointComparer.Criteria.X
+        _vp_pointComparer.SortAceding = True
         ' List.Sort reorders the caller's list in place, so StartPoints stays ordered by X
         ' after this call. Only the first and last points are used, and with one point the
         ' line's start and end coincide.
@@ -332,6 +333,7 @@ Public Class ReinfPositionText
     Private Sub SetValueDL_Y(ByVal StartPoints As List(Of vp_Point), ByVal vp As vp_Viewport)
 
         _vp_pointComparer.SortBy = vp_pointComparer.Criteria.Y
+        _vp_pointComparer.SortAceding = True
         StartPoints.Sort(_vp_pointComparer)
 
         Dim dlStartPoint As New vp_Point(StartPoints(0).X + StartPoints(0).XDraw * 60, StartPoints(0).Y)
@@ -419,6 +421,7 @@ Public Class ReinfPositionText
     Private Sub SetTextDL_X(ByVal StartPoints As List(Of vp_Point), ByVal vp As vp_Viewport, ByVal textO As String, ByVal textU As String)
 
         _vp_pointComparer.SortBy = vp_pointComparer.Criteria.X
+        _vp_pointComparer.SortAceding = True
         StartPoints.Sort(_vp_pointComparer)
 
         Dim dlStartPoint As New vp_Point(StartPoints(0).X, StartPoints(0).Y + StartPoints(0).YDraw * 60)
@@ -440,6 +443,7 @@ Public Class ReinfPositionText
     Private Sub SetTextDL_Y(ByVal StartPoints As List(Of vp_Point), ByVal vp As vp_Viewport, ByVal textO As String, ByVal textU As String)
 
         _vp_pointComparer.SortBy = vp_pointComparer.Criteria.Y
+        _vp_pointComparer.SortAceding = True
         StartPoints.Sort(_vp_pointComparer)
 
         Dim dlStartPoint As New vp_Point(StartPoints(0).X + StartPoints(0).XDraw * 60, StartPoints(0).Y)
@@ -590,7 +594,7 @@ Public Class ReinfPositionText
         Add(rect)
         If _MiddlePoint.YDraw > 0 Then
             If _isHorizontal Then
-                rect.SetValue(_endPoint.X, _endPoint.Y, _endPoint.Y + d, _endPoint.Y - d)
+                rect.SetValue(_endPoint.X, _endPoint.Y, _endPoint.X + d, _endPoint.Y - d)
             Else
                 If _MiddlePoint.XDraw > 0 Then
                     rect.SetValue(_endPoint.X, _endPoint.Y, d, d)
