@@ -84,7 +84,7 @@ Public MustInherit Class ResultGraphicBase
             m_detLength = Math.Max(_Chight + _U_JDY, _Bhight)
         End If
         Dim m_detHight As Double
-        If _U_JDY < 0 Then
+        If _U_JDX < 0 Then
             m_detHight = Math.Max(_Blength - _U_JDX, _Clength)
         Else
             m_detHight = Math.Max(_Clength + _U_JDX, _Blength)
@@ -129,7 +129,7 @@ Public MustInherit Class ResultGraphicBase
                 _DL.SetValue(_UJ_startX + _UJ_V_AreaLeft, 0, _UJ_startX, 0, "LVL=")
             End If
             If _DatUnitJ1.VTypOverallChecked Then
-                _DL.SetValue(_UJ_V_AreaLeft, 0, _UJ_startX, 0, "LV=")
+                _DL.SetValue(_UJ_startX + _UJ_V_AreaLeft, 0, _UJ_startX, 0, "LV=")
             End If
         End If
     End Sub
