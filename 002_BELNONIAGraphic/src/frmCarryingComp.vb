@@ -45,6 +45,11 @@ Public Class frmCarryingComp
     Private Sub frmCarryingComp_DockChanging(ByVal sender As Object, ByVal e As SellaVia.Windows.Contracts.DockingMinMaxEventArg) Handles Me.DockChanging
         locGraphic.Picture.Viewport.ZoomAll()
     End Sub
+    Private Sub frmCarryingComp_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
     Private Sub WorkPlace_WorkPlaceChanged(sender As Object, e As System.EventArgs)
         ' Only the two results layouts re-zoom; any other layout name is ignored.
         Select Case _WorkPlaceManage.WorkPlace
