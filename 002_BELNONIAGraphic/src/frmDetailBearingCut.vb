@@ -50,4 +50,10 @@ Public Class frmDetailBearingCut
         End Select
 
     End Sub
+
+    Private Sub frmDetailBearingCut_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
 End Class
