@@ -34,6 +34,12 @@ Public Class frmDetailCarryCut
         Me.HeaderLabel.Text = My.Resources.BelnoniaGrafic2D.DetailCutCarryingComponent
     End Sub
 
+    Private Sub frmDetailCarryCut_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     Private Sub paint_koordinatsyst(ByVal sender As Object, _
              ByVal e As System.Windows.Forms.PaintEventArgs)
 
