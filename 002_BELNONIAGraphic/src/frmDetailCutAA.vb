@@ -25,6 +25,12 @@ Public Class frmDetailCutAA
     End Sub
 
 
+    Private Sub frmDetailCutAA_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     Private Sub paint_koordinatsyst(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Koordsyst.Draw(e.Graphics)
     End Sub
