@@ -64,10 +64,10 @@ Public Class frmGeometryControl
 
         ' Header band: rows 0 to 27 in InactiveBorder to match the tool strip. Separator lines are
         ' at rows 27 and 28, followed by a 70-pixel ButtonFace band.
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.InactiveBorder), 0, 0, Me.ClientSize.Width, 28)
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.ButtonFace), 0, 28, Me.ClientSize.Width, 70)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonShadow), 0, 27, Me.ClientSize.Width, 27)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonHighlight), 0, 28, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.InactiveBorder, 0, 0, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.ButtonFace, 0, 28, Me.ClientSize.Width, 70)
+        e.Graphics.DrawLine(SystemPens.ButtonShadow, 0, 27, Me.ClientSize.Width, 27)
+        e.Graphics.DrawLine(SystemPens.ButtonHighlight, 0, 28, Me.ClientSize.Width, 28)
 
     End Sub
 
