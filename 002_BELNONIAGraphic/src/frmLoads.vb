@@ -57,6 +57,12 @@ Public Class frmLoads
 
     End Sub
 
+    Private Sub frmLoads_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     ''' <summary>
     ''' dck_ToControlUnFullScreen docks the chart directly into this form and hides the split
     ''' container, so the other chart is hidden. dck_ToControlFullScreen redocks it into its own
