@@ -47,6 +47,10 @@ Public Class frmPointLoads
         locGraphic.Picture.Viewport.ZoomAll()
     End Sub
 
+    Private Sub frmPointLoads_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If _WorkPlaceManage IsNot Nothing Then RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+    End Sub
+
     Private Sub paint_koordinatsyst(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Me.Koordsyst.Draw(e.Graphics)
     End Sub
