@@ -94,6 +94,14 @@ Public Class frmReinfControl
         setWindow()
     End Sub
 
+    Private Sub frmReinfControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler _Calculation.Cleared, AddressOf Calculation_OnCleared
+        RemoveHandler _Calculation.IsCalculated, AddressOf Calculation_IsCalculated
+        If _PlusService IsNot Nothing Then
+            RemoveHandler _PlusService.PropertyChanged, AddressOf PlusService_PropertyChanged
+        End If
+    End Sub
+
     ''' <summary>
     ''' Does not check HiddenPlusOn, so callers must do that before showing buttons. Called with
     ''' _IsCalculated false, it only hides them.
@@ -121,10 +129,10 @@ Public Class frmReinfControl
     ''' Same banded background as the loads toolbar, with the tool strip in the top 28 pixels.
     ''' </summary>
     Private Sub frmReinfControl_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.InactiveBorder), 0, 0, Me.ClientSize.Width, 28)
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.ButtonFace), 0, 28, Me.ClientSize.Width, 70)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonShadow), 0, 27, Me.ClientSize.Width, 27)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonHighlight), 0, 28, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.InactiveBorder, 0, 0, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.ButtonFace, 0, 28, Me.ClientSize.Width, 70)
+        e.Graphics.DrawLine(SystemPens.ButtonShadow, 0, 27, Me.ClientSize.Width, 27)
+        e.Graphics.DrawLine(SystemPens.ButtonHighlight, 0, 28, Me.ClientSize.Width, 28)
     End Sub
 
 
