@@ -53,6 +53,15 @@ Public Class frmResults
         dgv_simpleSolutions.Rows.Clear()
     End Sub
 
+    Private Sub frmResults_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        RemoveHandler _Calculation.IsCalculated, AddressOf Calculation_IsCalculated
+        RemoveHandler _Calculation.Cleared, AddressOf Calculation_OnCleared
+        RemoveHandler _Calculation.selectedIndexChanged, AddressOf Calculation_selectedIndexChanged
+        If _WorkPlaceManage IsNot Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     Private Sub dgv_simpleSolutions_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_simpleSolutions.CellContentClick
         ' Column 1 is the check box column by the designer's column order. Row index -1 is the
         ' header row and is ignored.
@@ -130,9 +139,9 @@ Public Class frmResults
                         "A",
                         "NL"
                         dgv_simpleSolutions_refresh_AllThornsEC2()
+                    Case Else
+                        dgv_simpleSolutions_refresh_AllThornsDIN()
                 End Select
-
-                dgv_simpleSolutions_refresh_AllThornsDIN()
         End Select
     End Sub
     ''' <summary>
