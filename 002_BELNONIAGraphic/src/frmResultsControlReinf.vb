@@ -74,14 +74,20 @@ Public Class frmResultsControlReinf
     ''' at y=27 and 28.
     ''' </summary>
     Private Sub frmResultsControlReinf_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.InactiveBorder), 0, 0, Me.ClientSize.Width, 28)
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.ButtonFace), 0, 28, Me.ClientSize.Width, 70)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonShadow), 0, 27, Me.ClientSize.Width, 27)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonHighlight), 0, 28, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.InactiveBorder, 0, 0, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.ButtonFace, 0, 28, Me.ClientSize.Width, 70)
+        e.Graphics.DrawLine(SystemPens.ButtonShadow, 0, 27, Me.ClientSize.Width, 27)
+        e.Graphics.DrawLine(SystemPens.ButtonHighlight, 0, 28, Me.ClientSize.Width, 28)
     End Sub
 
     Private Sub frmResultsControlReinf_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         checkPlus()
+    End Sub
+
+    Private Sub frmResultsControlReinf_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If _PlusService IsNot Nothing Then
+            RemoveHandler CType(_PlusService, System.ComponentModel.INotifyPropertyChanged).PropertyChanged, AddressOf PlusService_PropertyChanged
+        End If
     End Sub
 
     ''' <summary>
