@@ -87,15 +87,25 @@ Public Class frmResultsControlThorn
         HideButtons()
     End Sub
 
+    Private Sub frmResultsControlThorn_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        Dim calculation As Interfaces.ICalculation = CType(Project.ApplicationServices.GetInstance.GetService(GetType(Interfaces.ICalculation)), Interfaces.ICalculation)
+        RemoveHandler calculation.Cleared, AddressOf Calculation_OnCleared
+        RemoveHandler calculation.IsCalculated, AddressOf Calculation_IsCalculated
+    End Sub
+
     ''' <summary>
-    ''' Only these three buttons are hidden; the component and section buttons keep their current
-    ''' visibility.
+    ''' All result buttons, including the component and section buttons, and the orientation
+    ''' strip are hidden.
     ''' </summary>
     Private Sub HideButtons()
 
         btn_thorns.Visible = False
         btn_reinforcement.Visible = False
         btn_Details.Visible = False
+        btn_bearingComp.Visible = False
+        btn_carryComp.Visible = False
+        btn_Cut.Visible = False
+        WindowOrientationToolStrip.Visible = False
 
     End Sub
 
@@ -129,9 +139,9 @@ Public Class frmResultsControlThorn
     Private Sub frmResultsControlThorn_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         ' Rows 0 to 27 match the tool strip colour and rows 28 to 97 use the button face, so a
         ' shadow line at 27 and a highlight line at 28 form the separator.
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.InactiveBorder), 0, 0, Me.ClientSize.Width, 28)
-        e.Graphics.FillRectangle(New SolidBrush(SystemColors.ButtonFace), 0, 28, Me.ClientSize.Width, 70)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonShadow), 0, 27, Me.ClientSize.Width, 27)
-        e.Graphics.DrawLine(New Pen(SystemColors.ButtonHighlight), 0, 28, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.InactiveBorder, 0, 0, Me.ClientSize.Width, 28)
+        e.Graphics.FillRectangle(SystemBrushes.ButtonFace, 0, 28, Me.ClientSize.Width, 70)
+        e.Graphics.DrawLine(SystemPens.ButtonShadow, 0, 27, Me.ClientSize.Width, 27)
+        e.Graphics.DrawLine(SystemPens.ButtonHighlight, 0, 28, Me.ClientSize.Width, 28)
     End Sub
 End Class

@@ -233,6 +233,18 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
+    Public Sub ResultButtons_HiddenAgainWhenTheResultsAreCleared()
+        Calculation_StartedFromTheInput_EnablesTheResultItems()
+        Dim bar = Find(Of Form)("frmResultsControlThorn")
+        Dim items = {"btn_thorns", "btn_bearingComp", "btn_carryComp", "btn_Cut", "WindowOrientationToolStrip"}.Select(Function(n) bar.Controls.Find(n, True)(0)).ToArray()
+        Assert.That(items.Where(Function(c) Not c.Visible).Select(Function(c) c.Name), Iz.Empty)
+        ' A change of the model clears the results.
+        Model.Loads.LinearLoadList.RemoveAt(0)
+        Assert.That(items.Where(Function(c) c.Visible).Select(Function(c) c.Name), Iz.Empty)
+        Menu("NewToolStripMenuItem").PerformClick()
+    End Sub
+
+    <Test>
     Public Sub OptionsDialog_OkHidesTheCalculateButtonAndLeavesTheMainWindowUsable()
         Menu("EditPositionToolStripMenuItem").PerformClick()
         Dim options = CType(Services.GetService(GetType(IMainOptions)), MainOptions)
