@@ -23,6 +23,7 @@ Public Class frmResultsReinforcement
         AddHandler _Calculation.selectedIndexChanged, AddressOf Me.Calculation_selectedIndexChanged
         AddHandler _Calculation.selectedThornChanged, AddressOf Me.Calculation_selectedThornChanged
         AddHandler _Calculation.IsCalculated, AddressOf Me.Calculation_IsCalculated
+        AddHandler Me.Disposed, AddressOf Me.Form_Disposed
 
         ' Fill once here so a form opened after a calculation shows the current selection without
         ' waiting for an event.
@@ -32,6 +33,13 @@ Public Class frmResultsReinforcement
 
     Private Sub Calculation_IsCalculated(sender As Object, e As EventArgs)
         RefreshTables()
+    End Sub
+
+    Private Sub Form_Disposed(sender As Object, e As EventArgs)
+        RemoveHandler _Calculation.Cleared, AddressOf Me.Calculation_OnCleared
+        RemoveHandler _Calculation.selectedIndexChanged, AddressOf Me.Calculation_selectedIndexChanged
+        RemoveHandler _Calculation.selectedThornChanged, AddressOf Me.Calculation_selectedThornChanged
+        RemoveHandler _Calculation.IsCalculated, AddressOf Me.Calculation_IsCalculated
     End Sub
 
     Private Sub Calculation_OnCleared(sender As Object, e As EventArgs)
@@ -100,36 +108,34 @@ Public Class frmResultsReinforcement
                             End If
 
 
-                            ' Component 2 is only reached inside the component 1 branch, so its
-                            ' grids stay empty whenever CompValues1 or one of its lists is
-                            ' missing.
-                            If ca.CalcList(_Calculation.selectedThorn).CompValues2 IsNot Nothing Then
-                                Dim stirrupList2 As StirrupList = ca.CalcList(_Calculation.selectedThorn).CompValues2.stirrupList
-                                Dim barList2 As BarList = ca.CalcList(_Calculation.selectedThorn).CompValues2.barList
+                        End If
+                    End If
 
-                                If Not (stirrupList2 Is Nothing Or barList2 Is Nothing) Then
+                    ' Component 2 is filled independently of component 1.
+                    If ca.CalcList(_Calculation.selectedThorn).CompValues2 IsNot Nothing Then
+                        Dim stirrupList2 As StirrupList = ca.CalcList(_Calculation.selectedThorn).CompValues2.stirrupList
+                        Dim barList2 As BarList = ca.CalcList(_Calculation.selectedThorn).CompValues2.barList
 
-                                    If stirrupList2.Count > 0 Then
-                                        dgv_StirrupList_Comp2.Rows.Add(stirrupList2.Count)
-                                        For n As Integer = 0 To stirrupList2.Count - 1
-                                            dgv_StirrupList_Comp2.Rows(n).Cells("SL2Count").Value = n + 1
-                                            dgv_StirrupList_Comp2.Rows(n).Cells("SL2Distance").Value = String.Format("{0:0} mm", stirrupList2.Item(n).AxleBase(Linear.mm))
-                                            dgv_StirrupList_Comp2.Rows(n).Cells("SL2Diameter").Value = String.Format("{0:0} mm", stirrupList2.Item(n).Diameter(Linear.mm))
-                                        Next
-                                    End If
+                        If Not (stirrupList2 Is Nothing Or barList2 Is Nothing) Then
 
-
-                                    If barList2.Count > 0 Then
-                                        dgv_BarList_Comp2.Rows.Add(barList2.Count)
-                                        For n As Integer = 0 To barList2.Count - 1
-                                            dgv_BarList_Comp2.Rows(n).Cells("BL2Count").Value = n + 1
-                                            dgv_BarList_Comp2.Rows(n).Cells("BL2Distance").Value = String.Format("{0:0} mm", barList2.Item(n).StirrupCornerDistance(Linear.mm))
-                                            dgv_BarList_Comp2.Rows(n).Cells("BL2Diameter").Value = String.Format("{0:0} mm", barList2.Item(n).Diameter(Linear.mm))
-                                        Next
-                                    End If
-                                End If
+                            If stirrupList2.Count > 0 Then
+                                dgv_StirrupList_Comp2.Rows.Add(stirrupList2.Count)
+                                For n As Integer = 0 To stirrupList2.Count - 1
+                                    dgv_StirrupList_Comp2.Rows(n).Cells("SL2Count").Value = n + 1
+                                    dgv_StirrupList_Comp2.Rows(n).Cells("SL2Distance").Value = String.Format("{0:0} mm", stirrupList2.Item(n).AxleBase(Linear.mm))
+                                    dgv_StirrupList_Comp2.Rows(n).Cells("SL2Diameter").Value = String.Format("{0:0} mm", stirrupList2.Item(n).Diameter(Linear.mm))
+                                Next
                             End If
 
+
+                            If barList2.Count > 0 Then
+                                dgv_BarList_Comp2.Rows.Add(barList2.Count)
+                                For n As Integer = 0 To barList2.Count - 1
+                                    dgv_BarList_Comp2.Rows(n).Cells("BL2Count").Value = n + 1
+                                    dgv_BarList_Comp2.Rows(n).Cells("BL2Distance").Value = String.Format("{0:0} mm", barList2.Item(n).StirrupCornerDistance(Linear.mm))
+                                    dgv_BarList_Comp2.Rows(n).Cells("BL2Diameter").Value = String.Format("{0:0} mm", barList2.Item(n).Diameter(Linear.mm))
+                                Next
+                            End If
                         End If
                     End If
 
