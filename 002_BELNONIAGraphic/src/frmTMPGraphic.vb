@@ -17,8 +17,9 @@ Public Class frmTMPGraphic
     Private Sub frmTMPGraphic_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         ' TextureBrush repeats the bitmap from the origin, so the logo tiles the whole client area
         ' at any window size.
-        Dim myBrush As New TextureBrush(_BKBitmap)
-        e.Graphics.FillRectangle(myBrush, Me.ClientRectangle)
+        Using myBrush As New TextureBrush(_BKBitmap)
+            e.Graphics.FillRectangle(myBrush, Me.ClientRectangle)
+        End Using
 
 
     End Sub
