@@ -51,6 +51,12 @@ Public Class frmUnitJointDetail
         Me.Koordsyst.Draw(e.Graphics)
     End Sub
 
+    Private Sub frmUnitJointDetail_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not Me._WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     Private Sub WorkPlace_WorkPlaceChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' Only these two workplace names trigger a re-zoom; any other workplace keeps the current
         ' zoom.
