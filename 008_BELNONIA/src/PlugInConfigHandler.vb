@@ -62,7 +62,7 @@ Public Class PlugInConfigHandler
                     ' Incremented before the icon and proxy are built, so a failure there leaves a
                     ' gap in the numbers.
                     ID += 1
-                    ' Substring search where the first hit wins: "Editor.ico" also matches
+                    ' Matches whole trailing name segments: "Editor.ico" does not match
                     ' "MyEditor.ico".
                     Dim ResIconName As String = GetResName(asmbl, String.Format("{0}.{1}", sTypeName, "ico"))
                     If ResIconName.Length > 0 Then
@@ -87,7 +87,7 @@ Public Class PlugInConfigHandler
 		Dim sRes() As String = asmbl.GetManifestResourceNames
 
 		For i As Integer = 0 To sRes.Length - 1
-			If sRes(i).IndexOf(SearchIconResString) >= 0 Then
+			If sRes(i) = SearchIconResString OrElse sRes(i).EndsWith("." & SearchIconResString, StringComparison.Ordinal) Then
 				Return sRes(i)
 			End If
 		Next
