@@ -6,6 +6,11 @@ Public Class Program
     Private Shared ProgressWindow As frmProgressWindow
 
     ''' <summary>
+    ''' Signalled once the progress window has its window handle.
+    ''' </summary>
+    Private Shared ProgressWindowReady As New System.Threading.ManualResetEvent(False)
+
+    ''' <summary>
     ''' The main entry point for the application.
     ''' </summary>
     <STAThread()> _
@@ -23,6 +28,7 @@ Public Class Program
         If Not splash_screen.Aborted() Then
             ' pop up the progress window
             ProgressWindow = New frmProgressWindow
+            AddHandler ProgressWindow.HandleCreated, AddressOf ProgressWindowHandleCreated
 
             ' The progress window runs its own modal loop on a second thread, so it keeps
             ' responding while frmMain loads on this one.
@@ -36,6 +42,10 @@ Public Class Program
         End If
     End Sub
 
+    Private Shared Sub ProgressWindowHandleCreated(ByVal sender As Object, ByVal e As EventArgs)
+        ProgressWindowReady.Set()
+    End Sub
+
     Private Shared Sub ShowProgressWindow()
         ProgressWindow.ShowDialog()
         ProgressWindow.Dispose()
@@ -44,6 +54,7 @@ Public Class Program
     Private Shared Sub InitializationFinalised(ByVal sender As Object, ByVal e As EventArgs)
         ' BeginInvoke runs Close on the thread that owns the progress window. Its ShowDialog then
         ' returns, and Dispose follows on that thread.
+        ProgressWindowReady.WaitOne()
         ProgressWindow.BeginInvoke(New CloseProgressWindowDelegate(AddressOf CloseProgressWindow))
     End Sub
 
