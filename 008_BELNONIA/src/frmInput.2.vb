@@ -51,10 +51,11 @@ Partial Public Class frmInput
         If Not Char.IsControl(e.KeyChar) Then
             Dim _LocTextEvalue As Decimal
 
-            ' The key is rejected when the current text with it appended would not parse as a
-            ' Decimal under the current culture. Control keys such as Backspace are always let
-            ' through.
-            e.Handled = Not Decimal.TryParse(_EditControlTextBox.Text & e.KeyChar, _LocTextEvalue)
+            ' The key is rejected when the current text with it typed at the caret (replacing any
+            ' selection) would not parse as a Decimal under the current culture, except for a lone
+            ' negative sign. Control keys such as Backspace are always let through.
+            Dim _LocText As String = _EditControlTextBox.Text.Remove(_EditControlTextBox.SelectionStart, _EditControlTextBox.SelectionLength).Insert(_EditControlTextBox.SelectionStart, e.KeyChar.ToString())
+            e.Handled = Not (_LocText = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign OrElse Decimal.TryParse(_LocText, _LocTextEvalue))
         End If
     End Sub
 

@@ -245,6 +245,26 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
+    Public Sub LineLoad_TypedWithALeadingMinusIntoTheClearedCell_IsNegative()
+        Menu("EditPositionToolStripMenuItem").PerformClick()
+        ShowTab("tp_loads")
+        Find(Of Button)("LoadLinAddButton").PerformClick()
+        Dim grid = Find(Of DataGridView)("LoadLinDataGridView")
+        Dim row = grid.RowCount - 1
+        grid.CurrentCell = grid(2, row)
+        grid.BeginEdit(True)
+        Dim box = CType(grid.EditingControl, TextBox)
+        box.Text = ""
+        For Each key In "-35"
+            Dim e As New KeyPressEventArgs(key)
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {e})
+            If Not e.Handled Then box.SelectedText = key
+        Next
+        grid.CurrentCell = grid(0, row)
+        Assert.That(Model.Loads.LinearLoadList(row).LoadAtStart(Lineload.kN_m), Iz.EqualTo(-35))
+    End Sub
+
+    <Test>
     Public Sub OptionsDialog_OkHidesTheCalculateButtonAndLeavesTheMainWindowUsable()
         Menu("EditPositionToolStripMenuItem").PerformClick()
         Dim options = CType(Services.GetService(GetType(IMainOptions)), MainOptions)
