@@ -33,6 +33,7 @@ Partial Public Class frmInput
         pnlOptions = locFrm.DockPanel
         pnlOptions.Parent = gBx_Options
         pnlOptions.Location = New Point(3, 10)
+        AddHandler pnlOptions.Disposed, Sub(s As Object, ev As EventArgs) locFrm.Dispose()
 
         'Setting all Input-Field to Default
         SetClearErrorProvider(Me)
