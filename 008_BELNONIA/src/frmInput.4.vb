@@ -502,6 +502,7 @@ Partial Public Class frmInput
 
         Dim doc As BELNONIA.Project.DesignCode = _DesignCode.Code
         For i As Integer = 1 To 6
+            dbGeoReinf = Nothing
             Select Case i
                 Case 1
                     rX1NumberOfBarComboBox = GeoBondReeinfCom1ASX1NbIComboBox1
