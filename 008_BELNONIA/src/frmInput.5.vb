@@ -529,12 +529,15 @@ Partial Public Class frmInput
         Dim strValue As String
         Dim valueDouble As Double
 
-        ' The width is parsed from the shown text, not from the item's Value. That text is rounded
-        ' with "0.##", so in inches 2 cm is stored as 0.79 rather than 0.7874. If the text does
-        ' not parse, the model keeps its old width and no error is shown.
+        ' The width is taken from the selected item's Value, because the shown text is rounded
+        ' with "0.##". Without a selected item the shown text is parsed. If the text does not
+        ' parse, the model keeps its old width and no error is shown.
         strValue = GeoUnitJointWidthComboBox.Text
 
-        If Double.TryParse(strValue, valueDouble) Then
+        If TypeOf GeoUnitJointWidthComboBox.SelectedItem Is ValueListItem Then
+            _locPos.Geometry.UnitJoint.Width(_locMeasureUnit.MainLinearUnit) = _
+            CDbl(DirectCast(GeoUnitJointWidthComboBox.SelectedItem, ValueListItem).Value)
+        ElseIf Double.TryParse(strValue, valueDouble) Then
             _locPos.Geometry.UnitJoint.Width(_locMeasureUnit.MainLinearUnit) = valueDouble
         End If
 
