@@ -156,7 +156,7 @@ Partial Public Class frmInput
         ' Set _EditControlTextBox if and only if the TextBox is where the user is typing.
         ' the TextBox intercepts the events related to the editing of values.
 
-        If _EditControlTextBox Is Nothing AndAlso TypeOf LoadLinDataGridView.EditingControl Is TextBox Then
+        If _EditControlTextBox IsNot LoadLinDataGridView.EditingControl AndAlso TypeOf LoadLinDataGridView.EditingControl Is TextBox Then
             _EditControlTextBox = CType(LoadLinDataGridView.EditingControl, TextBox)
 
             ' Add an event handler to intercept the key press events
@@ -223,7 +223,7 @@ Partial Public Class frmInput
         ' Set _EditControlTextBox if and only if the TextBox is where the user is typing.
         ' the TextBox intercepts the events related to the editing of values.
 
-        If _EditControlTextBox Is Nothing AndAlso TypeOf LoadPointDataGridView.EditingControl Is TextBox Then
+        If _EditControlTextBox IsNot LoadPointDataGridView.EditingControl AndAlso TypeOf LoadPointDataGridView.EditingControl Is TextBox Then
             _EditControlTextBox = CType(LoadPointDataGridView.EditingControl, TextBox)
 
             ' Add an event handler to intercept the key press events
