@@ -19,6 +19,7 @@ Public Class frmMainOptions
     End Sub
 
     Private Sub btn_cancel_Click(sender As Object, e As EventArgs) Handles btn_cancel.Click
+        ckbx_isCalcButton.Checked = sMainoptions.ShowCalcButton
         Me.Hide()
     End Sub
 
