@@ -234,7 +234,7 @@ Partial Class frmOptions
         resources.ApplyResources(Me.nEd_leftV, "nEd_leftV")
         Me.nEd_leftV.Name = "nEd_leftV"
         Me.nEd_leftV.Value = 1.0R
-        Me.nEd_leftV.ValueType = SellaVia.Windows.NumEditNL.EditType.Count
+        Me.nEd_leftV.ValueType = SellaVia.Windows.NumEditNL.EditType.Length
         '
         'cbx_ThornType
         '
