@@ -54,6 +54,7 @@ Public Class frmSplashRegistration
         ' The 2-pixel pen is centred on the outline; insetting by 1 keeps the stroke inside the
         ' client area, e.g. a 400x300 client gives a 398x298 rectangle at 1,1.
         e.Graphics.DrawRectangle(aPen, New Rectangle(1, 1, sz.Width - 2, sz.Height - 2))
+        aPen.Dispose()
     End Sub
 
     Private Sub frmSplashRegistration_Load(sender As Object, e As EventArgs) Handles MyBase.Load
