@@ -185,7 +185,9 @@ Public Class frmSplashScreen
                             tmp_ImageList.Images.Add(tmp_image)
                         Else
                             Dim tmpBMP As New Bitmap(16, 16)
-                            Graphics.FromImage(tmpBMP).Clear(Color.White)
+                            Using tmpGraphics As Graphics = Graphics.FromImage(tmpBMP)
+                                tmpGraphics.Clear(Color.White)
+                            End Using
                             tmp_ImageList.Images.Add(tmpBMP)
                         End If
                         Me.LanguageImageComboBox.Items.Add(New ImageComboItem(tmp_cultures(i).DisplayName, index, tmp_cultures(i).CultureInfo))
@@ -207,7 +209,9 @@ Public Class frmSplashScreen
                     tmp_ImageList.Images.Add(tmp_image)
                 Else
                     Dim tmpBMP As New Bitmap(16, 16)
-                    Graphics.FromImage(tmpBMP).Clear(Color.White)
+                    Using tmpGraphics As Graphics = Graphics.FromImage(tmpBMP)
+                        tmpGraphics.Clear(Color.White)
+                    End Using
                     tmp_ImageList.Images.Add(tmpBMP)
                 End If
                 Me.LanguageImageComboBox.Items.Add(New ImageComboItem(Application.CurrentCulture.NativeName, 0, Application.CurrentCulture))
@@ -277,8 +281,9 @@ Public Class frmSplashScreen
     End Sub
 
     Private Sub Logo_Click(sender As Object, e As EventArgs) Handles Logo.Click
-        Dim about_dialog As frmAbout = New frmAbout()
-        about_dialog.ShowDialog()
+        Using about_dialog As frmAbout = New frmAbout()
+            about_dialog.ShowDialog()
+        End Using
     End Sub
 
 
