@@ -92,8 +92,9 @@ Public Class HiddenPlusService
     ''' </summary>
     Public Sub SetFreeOnOff() Implements Global.BELNONIA.Interfaces.IHiddenplusService.SetFreeOnOff
 
-        Dim locDialog As New frmSetHiddenPlus
-        locDialog.ShowDialog()
+        Using locDialog As New frmSetHiddenPlus
+            locDialog.ShowDialog()
+        End Using
 
     End Sub
 End Class
