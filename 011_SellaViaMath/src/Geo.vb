@@ -445,12 +445,13 @@ Public Class Geo
 	''' <param name="xs">X-Coordinate of the cut point</param>
 	''' <param name="ys">Y-Coordinate of the cut point</param>
 	Public Shared Function IsCutLines_Vector(ByVal X11 As Double, Y11 As Double, X12 As Double, Y12 As Double, X21 As Double, Y21 As Double, X22 As Double, Y22 As Double, ByRef xs As Double, ByRef ys As Double) As Boolean
-		' Uses the same formula as CutLines, with no parallel test and no range check. xs and
-		' ys are always set when True is returned.
+		' Uses the same formula as CutLines, with only an exact parallel test and no range
+		' check. xs and ys are always set when True is returned.
 		Try
 			Dim x21m As Double = X22 - X21
 			Dim y21m As Double = Y22 - Y21
 			Dim fa As Double
+			If x21m * (Y12 - Y11) - y21m * (X12 - X11) = 0 Then Return False
 			fa = (y21m * (X11 - X21) - x21m * (Y11 - Y21)) / (x21m * (Y12 - Y11) - y21m * (X12 - X11))
 			xs = X11 + fa * (X12 - X11)
 			ys = Y11 + fa * (Y12 - Y11)
@@ -491,7 +492,7 @@ Public Class Geo
 			Case Else
 				Dim pq As Double = System.Math.Sqrt(r1 ^ 2 - p ^ 2)
 				cutPoint1 = New PointD(m1.X + p / ab * (m2.X - m1.X) + pq / ab * (-m2.Y + m1.Y), m1.Y + p / ab * (m2.Y - m1.Y) + pq / ab * (m2.X - m1.X))
-				cutPoint2 = New PointD(m1.X + p / ab * (m2.X - m1.X) + pq / ab * (-m2.Y + m1.Y), m1.Y + p / ab * (m2.Y - m1.Y) - pq / ab * (m2.X - m1.X))
+				cutPoint2 = New PointD(m1.X + p / ab * (m2.X - m1.X) - pq / ab * (-m2.Y + m1.Y), m1.Y + p / ab * (m2.Y - m1.Y) - pq / ab * (m2.X - m1.X))
 		End Select
 		Return True
 	End Function
