@@ -16,9 +16,11 @@ Public Class MathPlus
         newValue *= (10 ^ digits)
 
         ' Truncate goes toward zero and a negative value has a negative fraction, so negatives
-        ' are never bumped: RoundUp(-2.7) gives -2.
+        ' are cut back to the truncated value instead: RoundUp(-2.7) gives -2.
         If newValue - System.Math.Truncate(newValue) > 0.0001 Then
             newValue = System.Math.Truncate(newValue) + 1
+        ElseIf newValue - System.Math.Truncate(newValue) < -0.0001 Then
+            newValue = System.Math.Truncate(newValue)
         End If
         ' Negative digits round to tens: RoundUp(1234, -2) scales to 12.34, bumps to 13 and
         ' gives 1300. System.Math.Round throws for more than 15 digits.
