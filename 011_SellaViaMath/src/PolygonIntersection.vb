@@ -120,8 +120,7 @@ Class cIntersectionLayers
         Dim lPunktF1 As New PointF
         Dim lPunktB As New PointF
         Dim lPunktB1 As New PointF
-        ' The inside test uses the base outline with coordinates truncated to whole numbers,
-        ' so (2.9, 3.7) counts as (2, 3). The GraphicsPath keeps full precision and catches
+        ' The inside test uses the base outline at full precision. The GraphicsPath catches
         ' points lying on the outline.
         Dim Poly As cPolygon = GetPolyObjFromSlabLayer(LayerBaseSlab)
         Dim pth As Drawing2D.GraphicsPath = locGraphicsPath(LayerBaseSlab)
@@ -189,6 +188,7 @@ Class cIntersectionLayers
         Loop While cnt < LayerFacingSlab.Count
         'Delete allocated memory space
         Poly.Dispose()
+        pth.Dispose()
         ' Exact duplicates are dropped and the first is kept, as for a vertex that is also a
         ' crossing. The items are copied back into the same list object that FaceSlabListe
         ' returns.
@@ -266,6 +266,7 @@ Class cIntersectionLayers
         Loop While ncnt < LayerBaseSlab.Count
         'Delete allocated memory space
         Poly.Dispose()
+        pth.Dispose()
         faceListe = RemoveDoubleItems(BaseSlabListe)
         BaseSlabListe.Clear()
         For i = 0 To faceListe.Count - 1
@@ -368,6 +369,7 @@ Class cIntersectionLayers
                 ' lacks are dropped until one matches.
                 lCounter2 = FindIndexInListe(lIts(lIts.Count - 1), lArrayList(lCounter1))
                 While (lCounter2 < 0)
+                    If lIts.Count = 1 Then Exit Do
                     lIts.RemoveAt(lIts.Count - 1)
                     lCounter2 = FindIndexInListe(lIts(lIts.Count - 1), lArrayList(lCounter1))
                 End While
@@ -410,12 +412,7 @@ Class cIntersectionLayers
     End Function
 
     Private Shared Function GetPolyObjFromSlabLayer(ByVal Slab As List(Of PointF)) As cPolygon
-        Dim lPoly As New cPolygon
-        lPoly.Clear()
-        For i As Integer = 0 To Slab.Count - 1
-            ' Point.Truncate drops fractions toward zero.
-            lPoly.AddItem(Point.Truncate(Slab(i)))
-        Next
+        Dim lPoly As New cPolygon(Slab)
         Return lPoly
     End Function
 
@@ -481,7 +478,9 @@ Class cIntersectionLayers
     End Property
     Private Shared Function IsPointOnOuterPath(ByVal Pu As PointF, ByVal path As Drawing2D.GraphicsPath) As Boolean
         ' A point within the 1-unit pen width of the outline counts as on it.
-        Return path.IsOutlineVisible(Pu, New Pen(Color.Transparent, 1))
+        Using lPen As New Pen(Color.Transparent, 1)
+            Return path.IsOutlineVisible(Pu, lPen)
+        End Using
     End Function
 
     ''' <summary>
