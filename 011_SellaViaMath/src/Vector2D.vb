@@ -287,7 +287,7 @@ Public Class Vector2D
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-        If obj Is Nothing Then
+        If Not TypeOf obj Is Vector2D Then
             Return False
         Else
             Dim v As Vector2D = CType(obj, Vector2D)
