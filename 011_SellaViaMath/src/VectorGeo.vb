@@ -1945,13 +1945,13 @@ Public Class VectorGeo
                         newArcVectors(1) = endVector
                     End If
                 Else
-                    If p2_1 Then
+                    If p2_2 Then
                         newArcVectors(0) = cut2
                     Else
                         newArcVectors(0) = startVector
                     End If
 
-                    If p2_2 Then
+                    If p2_1 Then
                         newArcVectors(1) = cut1
                     Else
                         newArcVectors(1) = endVector
