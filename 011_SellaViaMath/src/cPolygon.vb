@@ -99,9 +99,8 @@ Friend Class cPolygon
             C = C + X_Y
         Next
         _Area = C / 2
-        If _Area < 0 Then
-            _AreaNegativ = True
-        End If
+        _AreaNegativ = (_Area < 0)
+        _AreaPositiv = (_Area > 0)
         Area = _Area
     End Function
 
