@@ -241,7 +241,7 @@ Public Class F_Rd_c
 
         ' Strut capacity with z = 0.9*d_0. The divisor 1.5 + 1/1.5 = 2.17 is cot + tan for cot
         ' = 1.5.
-        _V_Rd = 0.6 * _f_cd * _b_w * 0.9 * _d_0 / (1.5 + 1 / 1.5)
+        _V_Rd = _nue * _f_cd * _b_w * 0.9 * _d_0 / (1.5 + 1 / 1.5)
         _F_Rd_c = 2 * _V_Rd
 
         Return _F_Rd_c / 1000
@@ -350,6 +350,7 @@ Public Class F_Rd_s
             detF_RBaseValues(thorn, compValues)
             _stirrupList = stirrupList
             If _stirrupList.Count < 1 Then Return 0
+            _F_Rd_s = 0
             Return determineF_Rd_s()
         End Get
     End Property

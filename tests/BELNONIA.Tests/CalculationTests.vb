@@ -320,4 +320,14 @@ Public Class CalculationTests
         Assert.That(a.det_a_D_min(thorn, 60, slab, New StirrupList), Iz.EqualTo(60000 / (v_min * d)).Within(0.001))
         Assert.That(a.V_Rd_c, Iz.EqualTo(60).Within(0.001))
     End Sub
+
+    <Test>
+    Public Sub PlStrutCapacityTakesTheReductionFactorOfTheConcreteClass()
+        Calculate(SlabPosition("PL", 50))
+        Dim thorn As New ThornData(True, 250, "HSD BELNONIA 122")
+        ' nu = 0.7 - f_ck / 200: 0.6 for C20/25, 0.55 for C30/37; F_Rd_c is linear in nu f_cd.
+        Dim c20 = New F_Rd_c(16, "PL").detF_Rd_c(thorn, New ComponentValues(250, 1000, 25, 25, 125, "C20/25", UnitKind.Slab))
+        Dim c30 = New F_Rd_c(16, "PL").detF_Rd_c(thorn, New ComponentValues(250, 1000, 25, 25, 125, "C30/37", UnitKind.Slab))
+        Assert.That(c30 / c20, Iz.EqualTo(0.55 * 30 / (0.6 * 20)).Within(0.000001))
+    End Sub
 End Class
