@@ -88,11 +88,11 @@ Public Class Concr_Data
         CType(ConcrDataStatus, CalculationStatus).SetOk = False
     End Sub
     ''' <summary>
-    ''' Both handlers record code 114400; ErrCode does not reach the list.
+    ''' Records the error under the passed ErrCode.
     ''' </summary>
     Private Sub onExpectedError(ByVal ErrCode As Integer, ByVal errStr As String)
         _ConcrDataErrorList.Add( _
-            New CalcException(114400, errStr))
+            New CalcException(ErrCode, errStr))
         CType(ConcrDataStatus, CalculationStatus).SetOk = False
     End Sub
 
