@@ -74,6 +74,8 @@ Public Class Det_Vrd_2
         'Bemessungswert Vrd_2 der übertragbaren Last der schweißnahtfreien Bewehrungslänge des Längsbügels bis zum Bolzenloch
         _Vrd_2 = (d1 * Math.PI * Summe_l_i * _F_bd) / 1000
 
+        Return _Vrd_2
+
     End Function
 
     ''' <summary> Die Schweißnahtfreie Bewehrungslänge des Längsbügels bis zum Bolzenloch. (Bewehrung muss um Ankerbolzen herumgeführt werden) </summary>
