@@ -37,7 +37,8 @@ Public Class Det_Vrd_s_Bügel
     ''' <returns>berechneter Wert [N]</returns>
     Public Function Calc_Vrd_s_Bügel() As Double
 
-        ' The first stirrup's diameter is used for all stirrups, so the list must not be empty.
+        ' The first stirrup's diameter is used for all stirrups; an empty list gives zero.
+        If _stirrupList.Count = 0 Then Return 0
         Dim stir As IStirrup = _stirrupList.Item(0)
         Dim Vrd_s_Bügeli As Double
 
