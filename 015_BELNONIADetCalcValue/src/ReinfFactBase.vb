@@ -85,6 +85,7 @@ Public MustInherit Class ReinfFactBase
         ' empty lists and a status that is not OK.
         Try
             _ReinfFactErrorList.Clear()
+            _ReinfFactStatus.SetOk = True
             _exStirrupCount = 0
 
             ' New lists are created before any check, so SetEmpty always has lists to clear, even
@@ -192,10 +193,10 @@ Public MustInherit Class ReinfFactBase
     End Sub
 
     ''' <summary>
-    ''' Every entry added here carries code 114400, whatever ErrCode is.
+    ''' Records the error under the passed ErrCode.
     ''' </summary>
     Protected Sub onExpectedError(ErrCode As Integer, errStr As String)
-        _ReinfFactErrorList.Add(New CalcException(114400, errStr))
+        _ReinfFactErrorList.Add(New CalcException(ErrCode, errStr))
         SetEmpty()
     End Sub
 
