@@ -147,10 +147,10 @@ Public Class ReinforcementDataDIN
                 ' The bar and stirrup counts must be current before init is called.
                 _det_vrd_c = New Det_Vrd_c(_stirrupList, _barList, _thorn, _Con_data, z / 0.6494075, z, _c1)
                 Vrd_c = _det_vrd_c.det_vrd_c
-                ' A diameter passes only when _V_ex is strictly below Vrd_c. Its index into
-                ' _reinf_dsList is then kept as a candidate.
+                ' A diameter passes only when _V_ex is strictly below Vrd_c. Its position in
+                ' the list-of-lists is then kept as a candidate.
                 If _V_ex < Vrd_c Then
-                    _IndexGoodSolList.Add(i_dsList)
+                    _IndexGoodSolList.Add(_stirrupListList.Count)
                     _barListList.Add(_barList)
                     _stirrupListList.Add(_stirrupList)
                     For iE1 = 0 To reinfFact.status.ErrorList.Count - 1
@@ -169,20 +169,20 @@ Public Class ReinforcementDataDIN
                 Else
                     _n_stirrup += 2
                 End If
-                ' After every step the bars follow the stirrups. For example, 4 stirrups give
-                ' RoundUp(2.67) = 3 bars.
-                _n_bar = RoundUp(_n_stirrup / 1.5, 0)
+                ' After every step the bars follow the stirrups, but never drop below the
+                ' required count. For example, 4 stirrups give at least RoundUp(2.67) = 3 bars.
+                If _n_bar < RoundUp(_n_stirrup / 1.5, 0) Then _n_bar = RoundUp(_n_stirrup / 1.5, 0)
             Loop
 
             ' Remembers the diameter with the highest Vrd_c. CheckLists falls back to it when no
             ' diameter passes.
             If i_dsList = 0 Then
                 Vrd_c_max = Vrd_c
-                _IndexMax_Vrd_c = i_dsList
+                _IndexMax_Vrd_c = _stirrupListList.Count - 1
             Else
                 If Vrd_c_max < Vrd_c Then
                     Vrd_c_max = Vrd_c
-                    _IndexMax_Vrd_c = i_dsList
+                    _IndexMax_Vrd_c = _stirrupListList.Count - 1
                 End If
             End If
             _Vrd_c_List.Add(Vrd_c)
