@@ -118,7 +118,6 @@ Public Class ReinforcementDataPL
                 ' detLists stays False unless at least one diameter is bearable. In that case
                 ' detResults reports an error before CheckLists.
                 detLists = True ' wird hier nicht weitergerechnet
-                _IndexGoodSolList.Add(i_dsList)
             End If
 
             Dim reinfFact As ReinfFactBase = _ReinfFactorySwitch.GetActFactory
@@ -127,7 +126,7 @@ Public Class ReinforcementDataPL
             ' Bars are set to half the stirrup count.
             _n_bar = _n_stirrup / 2
             reinfFact.init(CompIndex, ds, _CalcObj, _comp, _n_bar, _n_stirrup)
-            ' A diameter the factory cannot build adds no lists. Its index may already be in
+            ' A diameter the factory cannot build adds no lists. Its index is not added to
             ' _IndexGoodSolList.
             If Not reinfFact.status.IsOK Then Continue For
 
@@ -137,6 +136,7 @@ Public Class ReinforcementDataPL
 
             _barListList.Add(_barList)
             _stirrupListList.Add(_stirrupList)
+            If bearable Then _IndexGoodSolList.Add(_stirrupListList.Count - 1)
 
         Next
     End Function
