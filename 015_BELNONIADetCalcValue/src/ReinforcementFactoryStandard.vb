@@ -230,12 +230,12 @@ Public Class ReinforcementFactoryStandard
                     ' This is checked after adding, so the bar just placed counts. Continuing
                     ' the example, the bar goes at 146 and summe becomes 86, which exceeds 68;
                     ' with only 5 of 6 bars placed, the error is recorded.
-                    If summe > _YSector - weite Then
+                    If summe > _YSector - distMax Then
                         If _BarList.Count >= _erfBarCount Then
                             Exit For
                         Else
                             _errstr = String.Format(My.Resources.BELNONIADetCalcValueResx.Diameter0NessesaryBarCount,
-                                                    _reinf_ds, _erfBarCount, _BarList.Count)
+                                                    _reinf_dsl, _erfBarCount, _BarList.Count)
                             _ReinfFactErrorList.Add(New CalcException(143132, _errstr))
                             Exit Sub
                         End If

@@ -330,4 +330,14 @@ Public Class CalculationTests
         Dim c30 = New F_Rd_c(16, "PL").detF_Rd_c(thorn, New ComponentValues(250, 1000, 25, 25, 125, "C30/37", UnitKind.Slab))
         Assert.That(c30 / c20, Iz.EqualTo(0.55 * 30 / (0.6 * 20)).Within(0.000001))
     End Sub
+
+    <Test>
+    Public Sub StandardReinforcementPlacesSixBarsWhereTheBandHasRoom()
+        Dim pos = SlabPosition("DIN 1045-1", 50)
+        Calculate(pos)
+        Dim factory As New ReinforcementFactoryStandard
+        factory.init(1, 10, New CalculationObject, pos.Geometry.Component1, 6, 2)
+        Assert.That(factory.status.ErrorList.Select(Function(e) e.Message), Iz.Empty)
+        Assert.That(factory.getBarlist.Count, Iz.EqualTo(6))
+    End Sub
 End Class
