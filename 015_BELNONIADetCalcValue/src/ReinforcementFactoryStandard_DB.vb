@@ -12,6 +12,7 @@ Public Class ReinforcementFactoryStandard_DB
     Inherits ReinfFactBase
     Private _DataService As IReinforcementDataService
     Private _DBValues As IReinforcementValues
+    Private _DBCompH As Double = Double.NaN
     Public Sub New()
         MyBase.New
 
@@ -22,10 +23,11 @@ Public Class ReinforcementFactoryStandard_DB
         Try
             MyBase.init(Compindex, reinf_ds, thorn, comp, erfBarCount, erfStirrupCount)
             ' The database is read again only when the thorn name without its "HSD " prefix
-            ' differs from the last one; otherwise the values from the previous call are
-            ' reused.
-            If _thornName <> thorn.th_name.Replace("HSD ", "") Then
+            ' or the component height differs from the last one; otherwise the values from
+            ' the previous call are reused.
+            If _thornName <> thorn.th_name.Replace("HSD ", "") Or _DBCompH <> _comp_h Then
                 _thornName = thorn.th_name.Replace("HSD ", "")
+                _DBCompH = _comp_h
                 Try
                     _DBValues = _DataService.GetReinforcementValues(thorn.th_name.Replace("HSD ", ""), _comp_h)
                 Catch ex As Exception
@@ -237,8 +239,8 @@ Public Class ReinforcementFactoryStandard_DB
             _BarList.Add(stabDS)
             ' From here the limit for further bars is 100 mm less than the capped width.
             Ysector -= 100
-            Dim lastdistance As Double = (_reinf_dsl / 2) + _ex1 + _ex2 + _reinf_dsl / 2
-            For n = 0 To _erfBarCount - 3
+            Dim lastdistance As Double = _ex1 + _ex2 + _reinf_dsl / 2
+            For n = 0 To _erfBarCount - 4
                 Dim stabD As New Bar
                 stabD.Diameter(Unit.mm) = _reinf_dsl
                 stabD.StirrupCornerDistance(Unit.mm) = lastdistance + _exn
@@ -251,7 +253,7 @@ Public Class ReinforcementFactoryStandard_DB
                     If _BarList.Count >= _erfBarCount Then
                         Exit For
                     Else
-                        _errstr = String.Format(My.Resources.BELNONIADetCalcValueResx.Diameter0NessesaryBarCount, _reinf_ds, _erfBarCount, _BarList.Count)
+                        _errstr = String.Format(My.Resources.BELNONIADetCalcValueResx.Diameter0NessesaryBarCount, _reinf_dsl, _erfBarCount, _BarList.Count)
                         _ReinfFactErrorList.Add(New BELNONIA.Interfaces.CalcException(143132, _errstr))
                         Exit Sub
                     End If
