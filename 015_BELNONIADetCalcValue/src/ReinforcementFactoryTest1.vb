@@ -30,6 +30,7 @@ Public Class ReinforcementFactoryTest1
     ''' </summary>
     Public Sub New(ByVal Thorn As String, ByVal Comp_h As Double, ByVal ds As Double)
         Dim DataService As IReinforcementDataService = New Data.MdbData
+        _DataService = DataService
         _DBValues = Nothing
         Dim lD = DataService.GetReinforcementValuesList(Thorn, Comp_h)
         For i = 0 To lD.Count - 1
@@ -43,6 +44,7 @@ Public Class ReinforcementFactoryTest1
     End Sub
     Public Sub New(ByVal reinfManu As IReinforcementValues)
         Dim DataService = New Data.MdbData
+        _DataService = DataService
         _DBValues = reinfManu
     End Sub
 
@@ -284,7 +286,7 @@ Public Class ReinforcementFactoryTest1
                         If _BarList.Count >= _erfBarCount Then
                             Exit For
                         Else
-                            _errstr = String.Format(My.Resources.BELNONIADetCalcValueResx.Diameter0NessesaryBarCount, _reinf_ds, _erfBarCount, _BarList.Count)
+                            _errstr = String.Format(My.Resources.BELNONIADetCalcValueResx.Diameter0NessesaryBarCount, _reinf_dsl, _erfBarCount, _BarList.Count)
                             _ReinfFactErrorList.Add(New BELNONIA.Interfaces.CalcException(143132, _errstr))
                             Exit Sub
                         End If
