@@ -54,6 +54,7 @@ Public Class ReinforcementFactoryUserDefault
             ' New lists on every call, so lists returned by an earlier call are not cleared by
             ' later runs.
             _ReinfFactErrorList.Clear()
+            _ReinfFactStatus.SetOk = True
             _exStirrupCount = 0
             _exBarCount = 0
             _StirrupList = New StirrupList
@@ -122,7 +123,7 @@ Public Class ReinforcementFactoryUserDefault
             _comp_id = comp.Width(mm)
 
             Dim str_ds1 As Double = Max(_reinf_ds1, 20)
-            Dim str_ds2 As Double = Max(_reinf_ds1, 40 - _reinf_ds1)
+            Dim str_ds2 As Double = Max(_reinf_ds2, 40 - _reinf_ds2)
             ' Offset of the first stirrup pair from the dowel axis, built from half the plate
             ' width plus 11.5 mm plus half the stirrup diameter. Dividing by 5 before rounding and
             ' multiplying by 5 after it puts the rounding on a 5 mm grid.
@@ -366,10 +367,11 @@ Public Class ReinforcementFactoryUserDefault
                             bar_1.StirrupCornerDistance(mm) = sumd + 100
                             _BarList.Add(bar_1)
                             sumd += exDistance
-                            ' When the next position would pass the usable depth, placing stops.
-                            ' It is an error only if fewer bars than required exist. Bars already
-                            ' added are kept and SetEmpty is not called.
-                            If sumd > dsldepht - exDistance Then
+                            ' When the next position would come closer than the minimum spacing
+                            ' to the bar at the end of the depth, placing stops. It is an error
+                            ' only if fewer bars than required exist. Bars already added are kept
+                            ' and SetEmpty is not called.
+                            If sumd > dsldepht - dminex Then
                                 If _BarList.Count >= _erfBarCount Then Exit For
                                 _errstr = String.Format(My.Resources.BELNONIADetCalcValueResx.Diameter0NessesaryBarCount, _reinf_dsl, _erfBarCount, _BarList.Count)
                                 _ReinfException = New CalcException(143132, _errstr)
@@ -410,7 +412,7 @@ Public Class ReinforcementFactoryUserDefault
     End Sub
 
     Protected Sub onExpectedError(ByVal ErrCode As Integer, ByVal errStr As String)
-        _ReinfFactErrorList.Add(New CalcException(114400, errStr))
+        _ReinfFactErrorList.Add(New CalcException(ErrCode, errStr))
         SetEmpty()
     End Sub
 
