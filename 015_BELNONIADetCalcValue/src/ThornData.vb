@@ -226,7 +226,7 @@ Public Class ThornData
                 Else
                     WriteError(belnoniaMarking)
                 End If
-            Case "BELNONIA 134", "BELNONIA 134 V" ' 1.5
+            Case "BELNONIA 134" ' 1.5
                 If _comp_h >= 300 Then
                     _Th_d_dorn = 34.0 '34.0 #	13.38583
                     _Th_hef = 204.0 ' 204.0 #	8.031496
@@ -253,7 +253,7 @@ Public Class ThornData
                     _Th_l_dorn = 450.0 '450.0 # 17.71654
                     _Th_d_body = 180.0 '180.0 #	7.086614
                     _Th_d_huelse = 248
-                    _Th_h_all = 180.0 '180.0 # 7.086614
+                    _Th_h_all = 280.0 '280.0 # 11.02362
                     _t = 5.0 '5.0 #	0.1968504
                     _t_l = 5.0 '5.0 # 0.1968504
                     _A_s = 115.0 '115.0 #	4.527559
@@ -299,7 +299,7 @@ Public Class ThornData
                 Else
                     WriteError(belnoniaMarking)
                 End If
-            ' The V rows for 122, 124, 128 and 140 differ from their plain size only in
+            ' The V rows for 122, 124, 128, 134 and 140 differ from their plain size only in
             ' _Th_b_platte, e.g. 95 here instead of 70.
             Case "BELNONIA 122 V"
                 If _comp_h >= 180 Then
@@ -516,7 +516,7 @@ Public Class ThornData
                 Else
                     WriteError(belnoniaMarking)
                 End If
-            Case "BELNONIA 134", "BELNONIA 134 V" ' 1.5
+            Case "BELNONIA 134" ' 1.5
                 If _comp_h >= 300 Then
                     _Th_d_dorn = 34.0 '34.0 #	13.38583
                     _Th_hef = 204.0 ' 204.0 #	8.031496
@@ -543,7 +543,7 @@ Public Class ThornData
                     _Th_l_dorn = 450.0 '450.0 # 17.71654
                     _Th_d_body = 180.0 '180.0 #	7.086614
                     _Th_d_huelse = 248
-                    _Th_h_all = 180.0 '180.0 # 7.086614
+                    _Th_h_all = 280.0 '280.0 # 11.02362
                     _t = 5.0 '5.0 #	0.1968504
                     _t_l = 5.0 '5.0 # 0.1968504
                     _A_s = 115.0 '115.0 #	4.527559
