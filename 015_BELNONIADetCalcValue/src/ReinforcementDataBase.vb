@@ -419,10 +419,10 @@ Public MustInherit Class ReinforcementDataBase
     End Sub
 
     ''' <summary>
-    ''' The entry is always stored with code 114400, whatever ErrCode is passed.
+    ''' Records the error under the passed ErrCode.
     ''' </summary>
     Protected Sub onExpectedError(ErrCode As Integer, errStr As String)
-        _ReinfDataErrorList.Add(New CalcException(114400, errStr))
+        _ReinfDataErrorList.Add(New CalcException(ErrCode, errStr))
         SetEmpty()
     End Sub
 
