@@ -550,13 +550,15 @@ Public Class frmMain
     End Sub
 
     Private Sub KontaktToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim m_Contact As New frmContact
-        m_Contact.ShowDialog()
+        Using m_Contact As New frmContact
+            m_Contact.ShowDialog()
+        End Using
     End Sub
 
     Private Sub InfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InfoToolStripMenuItem.Click
-        Dim m_About As New frmAbout
-        m_About.ShowDialog()
+        Using m_About As New frmAbout
+            m_About.ShowDialog()
+        End Using
     End Sub
 
     Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
