@@ -35,6 +35,12 @@ Public Class frmGeometryGraphic2D
     End Sub
 
 
+    Private Sub frmGeometryGraphic2D_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     Private Sub frmGeometryGraphic2D_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         _DockWindow.DockInControl(sc_graphicGeometry.Panel1)
