@@ -37,6 +37,12 @@ Public Class frmGraphicsTab
 
 #Region "private Methods"
 
+    Private Sub frmGraphicsTab_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     ''' <summary>
     ''' Every view is docked into Panel2 and every control panel into Panel1 of the same split
     ''' container; the workspace handler later picks which pair is in front.
