@@ -32,6 +32,14 @@ Public Class frmReinforcementGraphics
     End Sub
 
   
+    Private Sub frmReinforcementGraphics_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler _Calculation.Cleared, AddressOf Calculation_OnCleared
+        RemoveHandler _Calculation.IsCalculated, AddressOf Calculation_IsCalculated
+        If Not _WorkPlaceManage Is Nothing Then
+            RemoveHandler _WorkPlaceManage.WorkPlaceChanged, AddressOf WorkPlace_WorkPlaceChanged
+        End If
+    End Sub
+
     Private Sub frmReinforcementGraphics_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         HelpFunction.DockWinInControl(_wReinforcementResults, Me)
         _wReinforcementResults.Show()
