@@ -21,6 +21,15 @@ Public Class frmResultDetails
         End If
     End Sub
 
+    Private Sub frmResultDetails_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If _Calculation IsNot Nothing Then
+            RemoveHandler _Calculation.IsCalculated, AddressOf Calculation_Changed
+            RemoveHandler _Calculation.Cleared, AddressOf Calculation_Changed
+            RemoveHandler _Calculation.selectedIndexChanged, AddressOf Calculation_Changed
+            RemoveHandler _Calculation.selectedThornChanged, AddressOf Calculation_selectedThornChanged
+        End If
+    End Sub
+
     Private Sub frmResultDetails_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         dgv_Details_refresh()
     End Sub
