@@ -40,6 +40,10 @@ Public Class frmPrevPicture
         AddHandler _Calculation.Cleared, AddressOf Calculation_OnCleared
 
     End Sub
+    Private Sub frmPrevPicture_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler _Calculation.Cleared, AddressOf Calculation_OnCleared
+    End Sub
+
     Private Sub frmPrevPicture_Load(sender As Object, e As EventArgs) Handles Me.Load
         HeaderLabel.Text = My.Resources.BelnoniaGrafic2D.OverviewOfTheReinforcementParts
     End Sub
