@@ -189,6 +189,7 @@ Public Class PagePrintingPartList
                 .Row += 2
             End If
         End With
+        table.Font.Dispose()
     End Sub
 
     Private Sub ProjectElementsTable(ByVal g As Graphics)
@@ -241,7 +242,7 @@ Public Class PagePrintingPartList
 
 
                     ' Init setzt Row auf 0!!
-                    table.Init(.ClientBound.Left + 1, .Current.Y, _PageFrame.ClientBound.Width / 2.0! - 2.0!, Me._h_Row * (lastPrintLine + 2 - firstRow), 4, lastPrintLine + 2 - firstRow)
+                    table.Init(.ClientBound.Left + 1, .Current.Y, _PageFrame.ClientBound.Width - 2.0!, Me._h_Row * (lastPrintLine + 2 - firstRow), 4, lastPrintLine + 2 - firstRow)
 
                     If (.Page = .PageOfRow(.Row)) Then
                         ' Breite der Spalten austeilen
@@ -295,5 +296,6 @@ Public Class PagePrintingPartList
                 .Row += 2
             End If
         End With
+        table.Font.Dispose()
     End Sub
 End Class
