@@ -143,11 +143,13 @@ Public Class PagePrintingResults
             Dim StartY As Single = .Current.Y
             Dim Height As Single = .HeightRow
             Dim BmWidth As Single = 15
-            Dim BmHeight As Single = BmWidth * My.Resources.DALNONO_logo.Height / My.Resources.DALNONO_logo.Width
-            Dim BmStartX As Single = 5
-            Dim ImageDestination As New System.Drawing.RectangleF(.ClientBound.Left + .ClientBound.Width - BmWidth - BmStartX, .ClientBound.Top, BmWidth, BmHeight) 'Corner links oben der PageFrame
+            Using logo As System.Drawing.Bitmap = My.Resources.DALNONO_logo
+                Dim BmHeight As Single = BmWidth * logo.Height / logo.Width
+                Dim BmStartX As Single = 5
+                Dim ImageDestination As New System.Drawing.RectangleF(.ClientBound.Left + .ClientBound.Width - BmWidth - BmStartX, .ClientBound.Top, BmWidth, BmHeight) 'Corner links oben der PageFrame
 
-            .DrawImage(g, My.Resources.DALNONO_logo, ImageDestination, False)
+                .DrawImage(g, logo, ImageDestination, False)
+            End Using
         End With
 
 
@@ -319,10 +321,10 @@ Public Class PagePrintingResults
             StartY = .Current.Y + HeightHeadline
             .SetRowAtCurrentY(StartY)
 
-            .OutTextRowf(g, String.Format("</UNL/{0}/>", My.Resources.BELNONIAPrintingResx.CarryingComponent), False) 'Aufnahmemmmponente
             If .RowDistanceToPageEnd < 13 Then
                 .NewPage()
             End If
+            .OutTextRowf(g, String.Format("</UNL/{0}/>", My.Resources.BELNONIAPrintingResx.CarryingComponent), False) 'Aufnahmemmmponente
 
             If .Page = .PageOfRow(.Row) Then
                 StartX = .ClientBound.Left
@@ -344,6 +346,8 @@ Public Class PagePrintingResults
             StartY = .Current.Y + HeightHeadline
             .SetRowAtCurrentY(StartY)
 
+            HeadlineFont.Dispose()
+            HeadLineBrush.Dispose()
         End With
     End Sub
     '<< 2016-07-15(Bug:5131)
@@ -553,6 +557,7 @@ Public Class PagePrintingResults
                 .OutTextRow(False)
                 .OutTextRowf(g, My.Resources.BELNONIAPrintingResx.NoLinearLoadsInLinearLoadList)
                 .OutTextRow(False)
+                tab.Font.Dispose()
                 Return False
             End If
 
@@ -631,6 +636,7 @@ Public Class PagePrintingResults
 
             .Row += 2
 
+            tab.Font.Dispose()
             Return True
         End With
 
@@ -695,7 +701,7 @@ Public Class PagePrintingResults
 
                 If .Page = .PageOfRow(.Row) Then
                     tab.ColWidth(0) = 25
-                    tab.ColWidth(1) = (_PageFrame.ClientBound.Width / 2 - 2 - tab.ColWidth(0)) / (3 - 2)
+                    tab.ColWidth(1) = (_PageFrame.ClientBound.Width / 2 - 2 - tab.ColWidth(0)) / (3 - 1)
                     ' The loop covers only column 2, copying column 1's width.
                     For i As Integer = 2 To 3 - 1
                         tab.ColWidth(i) = tab.ColWidth(1)
@@ -719,9 +725,6 @@ Public Class PagePrintingResults
                         tab.TextMatrix(g, i + 1 - StartPos, 0, String.Format("{0} {1}", My.Resources.BELNONIAPrintingResx.Load, i + 1))
                     Next
 
-                    .SetRowAtCurrentY(tab.Top + tab.Height)
-
-                    .Row += 2
                 End If
 
 
@@ -735,6 +738,11 @@ Public Class PagePrintingResults
 
             Loop
 
+            .SetRowAtCurrentY(tab.Top + tab.Height)
+
+            .Row += 2
+
+            tab.Font.Dispose()
             Return True
 
         End With
@@ -789,6 +797,8 @@ Public Class PagePrintingResults
             ' On pages where the graphic is not painted, the default 80 is used.
             StartY = .Current.Y + HeightHeadline - 15
             .SetRowAtCurrentY(StartY)
+            HeadlineFont.Dispose()
+            HeadLineBrush.Dispose()
 
         End With
     End Sub
@@ -1581,6 +1591,8 @@ Public Class PagePrintingResults
             StartY = .Current.Y + HeightHeadline
             .SetRowAtCurrentY(StartY)
 
+            HeadlineFont.Dispose()
+            HeadLineBrush.Dispose()
         End With
 
     End Sub
