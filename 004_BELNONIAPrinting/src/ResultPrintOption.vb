@@ -69,7 +69,7 @@ Public Class ResultPrintOption
     ''' <summary>
     ''' The fallback is the current culture name from index 3 on, so "de-DE" gives "DE". It is
     ''' computed at every construction, even when the setting exists. A culture name shorter than
-    ''' three characters makes Substring throw.
+    ''' three characters gives an empty fallback.
     ''' </summary>
-    Public Property Address As String = SellaVia.Setting.GetValue(Of String)("Culture", "Address", Threading.Thread.CurrentThread.CurrentCulture.Name.Substring(3)) Implements Interfaces.IPrintOption.Address
+    Public Property Address As String = SellaVia.Setting.GetValue(Of String)("Culture", "Address", If(Threading.Thread.CurrentThread.CurrentCulture.Name.Length >= 3, Threading.Thread.CurrentThread.CurrentCulture.Name.Substring(3), String.Empty)) Implements Interfaces.IPrintOption.Address
 End Class

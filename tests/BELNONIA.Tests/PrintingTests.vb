@@ -116,6 +116,21 @@ Public Class PrintingTests
     End Sub
 
     ''' <summary>
+    ''' The printing service of a program running under the invariant culture (a C locale), whose
+    ''' name is empty, with its default print options.
+    ''' </summary>
+    <Test>
+    Public Sub Printing_UnderTheInvariantCulture_IsMade()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+        Try
+            Assert.That(New Printing.Printing().Options, Iz.Not.Null)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The default margins (mm) into the page setup dialog and out of it, twice, as two OKs without a
     ''' change convert them. Without a printer the dialog itself cannot open under Mono.
     ''' </summary>
