@@ -161,6 +161,7 @@ Public Class ApplicationServices
                     Dim service As IService = CType(Activator.CreateInstance(mType), IService)
                     mServices.Add(serviceType, service)
                     rtnService = service
+                    Exit For
                 End If
             Next
         Else
