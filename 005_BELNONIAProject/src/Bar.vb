@@ -108,11 +108,15 @@ End Function
 ''' directly, so no PropertyChanged is raised while loading.
 ''' </summary>
 Public Sub SetXMLValues(xmlNode As XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
-    Dim nodeBar = xmlNode.SelectSingleNode("Stirrup")
-    If xmlNode Is Nothing OrElse nodeBar Is Nothing Then Exit Sub
+    If xmlNode Is Nothing Then Exit Sub
+    ' Accepts either a node that contains a Bar element or the Bar element itself, which is what
+    ' BarList passes for each child.
+    Dim nodeBar = xmlNode.SelectSingleNode("Bar")
+    If nodeBar Is Nothing AndAlso xmlNode.Name = "Bar" Then nodeBar = xmlNode
+    If nodeBar Is Nothing Then Exit Sub
     _diameter.Value(Linear.mm) = XML.GetAttributes(Of Double)(nodeBar.SelectSingleNode("diameter"), "value", 10)
-    _overallLength.Value(Linear.mm) = XML.GetAttributes(Of Double)(nodeBar.SelectSingleNode("overallLength"), "Value", 1500)
-    _StirrupCornerDistance.Value(Linear.mm) = XML.GetAttributes(Of Double)(nodeBar.SelectSingleNode("StirrupCornerDistance"), "Value", 200)
+    _overallLength.Value(Linear.mm) = XML.GetAttributes(Of Double)(nodeBar.SelectSingleNode("overallLength"), "value", 1500)
+    _StirrupCornerDistance.Value(Linear.mm) = XML.GetAttributes(Of Double)(nodeBar.SelectSingleNode("StirrupCornerDistance"), "value", 200)
     _Situation = XML.ParseEnum(Of BELNONIA.Interfaces.Situation)(nodeBar.SelectSingleNode("Situation"), "value", BELNONIA.Interfaces.Situation.Normal)
 End Sub
 
