@@ -138,6 +138,9 @@ Public Class PointLoadList
 #Region " Constructor "
     Public Sub New(ByVal list As List(Of BELNONIAPointLoad))
         _List.AddRange(list)
+        For i = 0 To _List.Count - 1
+            AddHandler _List(i).PropertyChanged, New System.ComponentModel.PropertyChangedEventHandler(AddressOf PointLoads_PropertyChanged)
+        Next
     End Sub
     Public Sub New()
 
@@ -249,12 +252,22 @@ Public Class LinearLoadList
     End Sub
 
     Public Function Clone() As Object Implements ICloneable.Clone
-        Return New LinearLoadList(_List)
+        ' Rebuilds the loads from this list's XML, so the clone holds separate, hooked items.
+        Dim xmlDoc As New System.Xml.XmlDocument
+        xmlDoc.LoadXml(GetXMLValues())
+
+        Dim returnList As New LinearLoadList
+        returnList.SetXMLValues(xmlDoc)
+
+        Return returnList
     End Function
 
 #Region " Constructor "
     Public Sub New(ByVal list As List(Of LinearLoad))
         _List.AddRange(list)
+        For i = 0 To _List.Count - 1
+            AddHandler _List(i).PropertyChanged, New System.ComponentModel.PropertyChangedEventHandler(AddressOf LineLoads_PropertyChanged)
+        Next
     End Sub
     Public Sub New()
 
