@@ -6,8 +6,8 @@ Public Class ServicesConfigHandler
     Public Function Create(parent As Object, configContext As Object, section As XmlNode) As Object _
         Implements System.Configuration.IConfigurationSectionHandler.Create
         Dim service As ServiceReference
-        ' The result holds one entry per service element, because comment nodes give Nothing and
-        ' are skipped.
+        ' The result holds one entry per service element, because comment and whitespace nodes
+        ' give Nothing and are skipped.
         Dim sect = New List(Of ServiceReference)
         For Each n As XmlNode In section.ChildNodes
             service = ServiceReference.CreateServiceReference(n)
@@ -63,15 +63,15 @@ Public Class ServiceReference
 
 #Region " Methods "
     ''' <summary>
-    ''' The name check ignores case, so "Service" is accepted too. A comment gives Nothing, and any
-    ''' other node name throws with the name appended to the message.
+    ''' The name check ignores case, so "Service" is accepted too. A comment or whitespace gives
+    ''' Nothing, and any other node name throws with the name appended to the message.
     ''' </summary>
     Friend Shared Function CreateServiceReference(node As XmlNode) As ServiceReference
 
         Dim serviceRef As ServiceReference = Nothing
         Select Case node.Name.ToLower()
             Case "service" : serviceRef = New ServiceReference()
-            Case "#comment" : 'Just do nothing.
+            Case "#comment", "#whitespace", "#significant-whitespace" : 'Just do nothing.
 
             Case Else : Throw New System.ApplicationException(My.Resources.BelnoniaProjectResx.InvalidReferenceTypeReference & node.Name)
         End Select
