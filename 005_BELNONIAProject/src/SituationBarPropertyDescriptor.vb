@@ -28,7 +28,7 @@ Friend Class SituationBarPropertyDescriptor
 
   Public Overrides ReadOnly Property ComponentType As System.Type
     Get
-      Return GetType(Situation)
+      Return GetType(Bar)
     End Get
   End Property
 
