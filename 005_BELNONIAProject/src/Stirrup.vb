@@ -175,11 +175,11 @@ Public Class Stirrup
     ' directly, so loading raises no events.
     _diameter.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("diameter"), "value", 10)
     _AxleBase.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("AxleBase"), "value", 100)
-    _overallLength.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("overallLength"), "Value", 1500)
+    _overallLength.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("overallLength"), "value", 1500)
 
-    _LengtOfFace.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("LengtOfFace"), "Value", 200)
-    _anchorageLength.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("anchorageLength"), "Value", 600)
-    _HookLength.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("HookLength"), "Value", 60)
+    _LengtOfFace.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("LengtOfFace"), "value", 200)
+    _anchorageLength.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("anchorageLength"), "value", 600)
+    _HookLength.Value(Linear.mm) = SellaVia.XML.GetAttributes(Of Double)(mystirrupNode.SelectSingleNode("HookLength"), "value", 60)
 
     ' A missing or unreadable form falls back to EShape.
     _StirrupForm = SellaVia.XML.ParseEnum(mystirrupNode, "StirrupForm", "value", StirrupFormType.EShape)

@@ -75,6 +75,25 @@ Public Class ProjectTests
     End Sub
 
     <Test>
+    Public Sub StirrupsAndBarsOfADowelArmSurviveSaveAndLoad()
+        Dim thorn As New ThrustThorn
+        Dim stirrup As New Stirrup
+        stirrup.OverallLength(Linear.mm) = 900
+        thorn.ArmCarrying.StirrupList.Add(stirrup)
+        Dim bar As New Bar
+        bar.OverallLength(Linear.mm) = 800
+        thorn.ArmCarrying.BarList.Add(bar)
+
+        Dim doc As New XmlDocument
+        doc.LoadXml(thorn.GetXMLValues())
+        Dim loaded As New ThrustThorn
+        loaded.SetXMLValues(doc.DocumentElement)
+
+        Assert.That(loaded.ArmCarrying.StirrupList(0).OverallLength(Linear.mm), Iz.EqualTo(900))
+        Assert.That(loaded.ArmCarrying.BarList(0).OverallLength(Linear.mm), Iz.EqualTo(800))
+    End Sub
+
+    <Test>
     Public Sub DesignCodeServiceFindsTheMarkedCodesAndSwitchesCodeAndUnits()
         Dim service As New BELNONIADesignCode()
         ' Every class with an indicating BELNONIADesignCodeAttribute, ordered by its range.
