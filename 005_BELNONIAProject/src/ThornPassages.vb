@@ -42,7 +42,7 @@ Public Class ThornPassages
         Set(value As Double)
             If _StartPoint(unit) <> value Then
                 _StartPoint(unit) = value
-                OnPropertyChanged("hight")
+                OnPropertyChanged("StartPoint")
             End If
         End Set
     End Property
@@ -66,7 +66,7 @@ Public Class ThornPassages
         Set(value As String)
             If _th_string <> value Then
                 _th_string = value
-                OnPropertyChanged("_th_string")
+                OnPropertyChanged("th_string")
             End If
         End Set
     End Property
