@@ -111,7 +111,9 @@ Public Class ThornPassagesList
             If ThornPassagesListNode IsNot Nothing Then
                 For i = 0 To ThornPassagesListNode.ChildNodes.Count - 1
                     Dim thornPassage As New ThornPassages
-                    thornPassage.SetXMLValues(ThornPassagesListNode.ChildNodes(i))
+                    Dim passageHolder = ThornPassagesListNode.OwnerDocument.CreateElement("ThornPassagesList")
+                    passageHolder.AppendChild(ThornPassagesListNode.ChildNodes(i).CloneNode(True))
+                    thornPassage.SetXMLValues(passageHolder)
 
                     AddHandler thornPassage.PropertyChanged, AddressOf ThornPassage_PropertyChanged
 
