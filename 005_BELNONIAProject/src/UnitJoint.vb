@@ -307,7 +307,7 @@ End Function
 Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements IDataXMLValues.SetXMLValues
   ' Expects the node that contains a UnitJoint element, not the UnitJoint element itself. If
   ' there is no such child, every field keeps its current value.
-  Dim node As System.Xml.XmlNode = xmlNode.SelectSingleNode("UnitJoint")
+  Dim node As System.Xml.XmlNode = If(xmlNode IsNot Nothing, xmlNode.SelectSingleNode("UnitJoint"), Nothing)
   If xmlNode IsNot Nothing AndAlso node IsNot Nothing Then
 
     ' Fields are assigned directly, so loading raises no PropertyChanged. Missing elements fall
@@ -319,9 +319,9 @@ Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements IDataXMLValues.SetXML
     _JointDisalignmentY.Value(Linear.mm) = XML.GetAttributes(node.SelectSingleNode("JointDisalignmentY"), "value", 0.0)
 
 
-    ' Only an exact, case-sensitive match on the member name changes the value. Any other text
-    ' keeps the value set before loading.
-    Dim ft As String = XML.GetAttributes(Of String)(node.SelectSingleNode("FireResistanceType"), "value", CStr(FireResistanceType.F120))
+    ' A missing element reads as F120. Otherwise only an exact, case-sensitive match on the member
+    ' name changes the value; any other text keeps the value set before loading.
+    Dim ft As String = XML.GetAttributes(Of String)(node.SelectSingleNode("FireResistanceType"), "value", FireResistanceType.F120.ToString())
     For Each fth As FireResistanceType In [Enum].GetValues(GetType(FireResistanceType))
       If ft = fth.ToString Then
         _FireResistance = fth
