@@ -138,6 +138,9 @@ Public Class UserReinforcementPosList
         ' Without a ReinforcementPositions node, both the positions and the flag keep their
         ' current values.
         If parent Is Nothing Then Exit Sub
+        For i As Integer = 0 To _List.Count - 1
+            RemoveHandler _List(i).PropertyChanged, AddressOf ReinforcementPosition_PropertyChanged
+        Next
         _List.Clear()
         For i As Integer = 0 To parent.ChildNodes.Count - 1
             Dim newReinforcementPosition As New ReinforcementPosition
