@@ -660,8 +660,8 @@ Partial Public Class GeometryGuard
             Case UnitKind.Free
             Case UnitKind.JoistSide
                 GuardInfoListManager(_BT1_lengthToHightBigTWO, maxErrorExaminer(4, _BT1_length / _BT1_hight))
-            ' A Slab with a ratio above 2 and up to 4 is reclassified as JoistSide in the model, with
-            ' no entry added. _BT1_Kind keeps Slab until setComponentData runs again.
+            ' A Slab is never reclassified: no ratio is both at most 2 and above 4, so the kind
+            ' stays and no entry is added.
             Case UnitKind.Slab
                 If Not maxErrorExaminer(2, _BT1_length / _BT1_hight) Then
                     If maxErrorExaminer(4, _BT1_length / _BT1_hight) Then
@@ -812,6 +812,9 @@ Partial Public Class GeometryGuard
         If unitJoint.StartPointX(Linear.mm) <> _UnitJointMinX Then
             unitJoint.StartPointX(Linear.mm) = _UnitJointMinX
         End If
+
+        _BT2_startX = unitJoint.StartPointX(Linear.mm)
+        _BT2_EndX = _BT2_startX + unitJoint.Length(Linear.mm)
 
         GuardInfoListManager(locTestWorkOrder, minErrorExaminer(_minlength, unitJointLen))
 
