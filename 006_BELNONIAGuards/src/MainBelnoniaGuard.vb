@@ -88,11 +88,12 @@ Public NotInheritable Class MainBelnoniaGuard
     ''' </summary>
     Public Function GuardCheck(e As PropertyChangedEventArgs) As Boolean Implements IGuardService.GuardCheck
         locGeometrieGuard.Check(e.PropertyName)
+        _Status = (_InfoList.Count = 0)
         If IsListChanged Then
             IsListChanged = False
             OnGuardInfo()
         End If
-        Return (_InfoList.Count = 0)
+        Return _Status
     End Function
 
     ''' <summary>
