@@ -23,9 +23,13 @@ Public Class WizardController(Of T As Form)
         RaiseEvent Finished(Me, EventArgs.Empty)
     End Sub
     ''' <summary>
-    ''' Only the page list is emptied; _Index and the current page's handlers stay.
+    ''' The current page's handlers are removed and the page list is emptied; _Index stays.
     ''' </summary>
     Public Sub Cancel() Implements IWizardController.Cancel
+        If _Index < _WizardForms.Count Then
+            RemoveHandler BeforeIndexChanged, AddressOf _WizardForms(_Index).BeforeIndexChanged
+            RemoveHandler AfterIndexChanged, AddressOf _WizardForms(_Index).AfterIndexChanged
+        End If
         _WizardForms.Clear()
     End Sub
     Public ReadOnly Property Index As Integer Implements IWizardController.Index
@@ -72,6 +76,10 @@ Public Class WizardController(Of T As Form)
     End Property
     Public Sub Run() Implements IWizardController.Run
         If _WizardForms.Count > 0 Then
+            If _Index < _WizardForms.Count Then
+                RemoveHandler BeforeIndexChanged, AddressOf _WizardForms(_Index).BeforeIndexChanged
+                RemoveHandler AfterIndexChanged, AddressOf _WizardForms(_Index).AfterIndexChanged
+            End If
             _Index = 0
             AddHandler AfterIndexChanged, AddressOf _WizardForms(0).AfterIndexChanged
             OnAfterIndexChanged()
