@@ -107,7 +107,7 @@ Public Class ResultsPrintOptions
 
         ' The fallback drops the first three characters of the culture name, e.g. "de-CH" gives
         ' "CH", to match a CountryID.
-        Dim defaulLanguage = SellaVia.Setting.GetValue(Of String)("Culture", "Address", System.Threading.Thread.CurrentThread.CurrentCulture.Name.Substring(3))
+        Dim defaulLanguage = SellaVia.Setting.GetValue(Of String)("Culture", "Address", If(System.Threading.Thread.CurrentThread.CurrentCulture.Name.Length >= 3, System.Threading.Thread.CurrentThread.CurrentCulture.Name.Substring(3), String.Empty))
         Dim defaulIndex = -1
         '--------------------------------------------------------------------
         For idx As Integer = 0 To countries.Count - 1
