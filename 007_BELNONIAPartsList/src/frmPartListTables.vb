@@ -51,9 +51,9 @@ Public Class frmPartListTables
 
         Me.LanguageImageComboBox.ImageList = oImgList
 
-        ' Defaults to the region part of the current culture name, e.g. "de-CH" gives "CH"; this
-        ' needs a name of at least three characters.
-        Dim sLanguage As String = CStr(Setting.GetValue(Of String)("Culture", "Address", Threading.Thread.CurrentThread.CurrentCulture.Name.Substring(3)))
+        ' Defaults to the region part of the current culture name, e.g. "de-CH" gives "CH"; a shorter
+        ' name gives an empty default.
+        Dim sLanguage As String = CStr(Setting.GetValue(Of String)("Culture", "Address", If(Threading.Thread.CurrentThread.CurrentCulture.Name.Length >= 3, Threading.Thread.CurrentThread.CurrentCulture.Name.Substring(3), String.Empty)))
         Dim iIdx As Integer = -1
 
         For iInd As Integer = 0 To oCLst.Count - 1
