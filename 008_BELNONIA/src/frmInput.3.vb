@@ -160,10 +160,10 @@ Implements IView.ModelPropertyChanged
         End Select
     End Sub
     Private Sub enableLineLoads(isVisible As Boolean)
-        DirectCast(lbl_lineLoads, Control).Visible = isVisible
-        DirectCast(LoadLinDataGridView, Control).Visible = isVisible
-        DirectCast(LoadLinAddButton, Control).Visible = isVisible
-        DirectCast(LoadLinDeleteButton, Control).Visible = isVisible
+        lbl_lineLoads.Visible = isVisible
+        LoadLinDataGridView.Visible = isVisible
+        LoadLinAddButton.Visible = isVisible
+        LoadLinDeleteButton.Visible = isVisible
     End Sub
     ''' <summary>
     ''' The Loads workplace is activated before any prompt, even when both lists turn out empty.
