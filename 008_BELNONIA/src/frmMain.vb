@@ -71,7 +71,7 @@ Public Class frmMain
 
         ' The File and Print menu items are passed to SellaVia.LoadSave together with this form as
         ' the callback.
-        AppLoadSave = New SellaVia.LoadSave(DirectCast(Me, SellaVia.ILoadSave), FileToolStripMenuItem, PrintToolStripMenuItem)
+        AppLoadSave = New SellaVia.LoadSave(Me, FileToolStripMenuItem, PrintToolStripMenuItem)
         AppLoadSave.Filter = "BELNONIA (*.cre)|*.cre"
 
         Me.WindowState = SellaVia.HelpFunction.ParseEnum(Of FormWindowState)(SellaVia.Setting.GetValue("MainForm", "WindowState", FormWindowState.Normal.ToString).ToString)
