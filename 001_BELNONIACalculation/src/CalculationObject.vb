@@ -26,7 +26,7 @@ Public Class CalculationObject
 	Sub New()
 		' The position comes from the current view model and must be set first, because both
 		' component results and detVrdTrag read it.
-		_Pos = CType(CType(CType(ApplicationServices.GetInstance().GetService(GetType(IViewController)), IViewController), IController).Model, BELNONIAPosition)
+		_Pos = CType(CType(ApplicationServices.GetInstance().GetService(GetType(IViewController)), IViewController).Model, BELNONIAPosition)
 		
 		_CompValues1 = New ComponentResult(_Pos, True)
 		_CompValues2 = New ComponentResult(_Pos, False)
