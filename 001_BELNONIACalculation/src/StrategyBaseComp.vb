@@ -693,13 +693,14 @@ Public MustInherit Class StrategyBaseComp
     ''' <summary>
     ''' Checks the user dowel count against bounds derived from the free length. For example, _l_int
     ''' 2820, minimum spacing 300 and maximum 1000 give Fix(9.4) = 9 as the maximum and Fix(2.82) +
-    ''' 1 = 3 as the minimum.
+    ''' 1 = 3 as the minimum. Kinds that get no sections allow exactly one.
     ''' </summary>
     Protected Function NumberOfThornsisChecked() As Boolean
 
         Dim NumberOfThorns As Integer = _locPos.Geometry.BounderyConditions.NumberOfThorns
-        Dim NumberOfThornsMax As Integer = CInt(Fix(_l_int / _dist_int_min))
-        Dim NumberOfThornsMin As Integer = CInt(Fix(_l_int / _dist_int_max)) + 1
+        ' Kinds that get no sections (no largest spacing, 0) take a single dowel.
+        Dim NumberOfThornsMax As Integer = If(_dist_int_max > 0, CInt(Fix(_l_int / _dist_int_min)), 1)
+        Dim NumberOfThornsMin As Integer = If(_dist_int_max > 0, CInt(Fix(_l_int / _dist_int_max)) + 1, 1)
 
         If NumberOfThorns > 1 Then
 

@@ -26,15 +26,18 @@ namespace BELNONIA.Graphic3D
 
             DataContext = viewModel;
 
-            // Boxes are added on Loaded, after the template has created the viewport, so each
-            // control instance adds them once per load.
-            Loaded += (s, e) =>
+            // Boxes are added on the first Loaded, after the template has created the viewport;
+            // the handler then leaves, so a later load (a tab switched back) adds them no second time.
+            RoutedEventHandler addBoxes = null;
+            addBoxes = (s, e) =>
                 {
+                    Loaded -= addBoxes;
                     foreach (var visualElement in viewModel.VisualElements)
                     {
                         trackport.Add(visualElement.Content);
                     }
                 };
+            Loaded += addBoxes;
         }
         #endregion
     }

@@ -113,8 +113,8 @@ Public Class PagePrintingResults
 
     ''' <summary>
     ''' The sections must run in this order, because each one moves _PageFrame's current row on
-    ''' from where the previous one stopped. Any exception ends the page at that point without a
-    ''' message, so a failing section also hides every section after it.
+    ''' from where the previous one stopped. Any exception ends the page at that point and is
+    ''' shown, as printing that cannot be done, so a page that lacks the later sections says so.
     ''' </summary>
     Public Overrides Sub ToDraw(ByVal g As System.Drawing.Graphics, ByVal Page As Integer)
         Try
@@ -126,7 +126,7 @@ Public Class PagePrintingResults
             Call DrawCalculationResults(g, Page)
             Call DrawReinforcement(g, Page)
         Catch e As Exception
-
+            System.Windows.Forms.MessageBox.Show(String.Format(My.Resources.BELNONIAPrintingResx.PrintingImpossible0, e.Message), My.Resources.BELNONIAPrintingResx.UnexpectedError, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
 

@@ -411,7 +411,7 @@ Implements IView.ModelPropertyChanged
 
         Dim isPrimary As Boolean
         If billettIdentInstance = UnitJoint.FireResistanceType.ohne Then
-            isPrimary = True
+            isPrimary = False
         Else
             isPrimary = True
         End If

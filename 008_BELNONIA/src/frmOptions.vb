@@ -91,7 +91,7 @@ Public Class frmOptions
     ''' <summary>
     ''' _isDataRestore stops the edge distance and zone checkbox handlers from writing back or
     ''' zeroing lengths while stored values are loaded. The interval and count checkbox handlers are
-    ''' not gated and still write to the model here.
+    ''' not gated and still write their boxes and values to the model here, but not the mode.
     ''' </summary>
     Private Sub RestoreFormValues()
         _isDataRestore = True
@@ -114,9 +114,9 @@ Public Class frmOptions
         Me.nEd_leftV.Value = CDbl(_locPos.Geometry.UnitJoint.VTypLeftLength(_locMeasureUnit.MainLinearUnit).ToString(_locMeasureUnit.Format(_locMeasureUnit.MainLinearUnit)))
         Me.nEd_rightV.Value = CDbl(_locPos.Geometry.UnitJoint.VTypRightLength(_locMeasureUnit.MainLinearUnit).ToString(_locMeasureUnit.Format(_locMeasureUnit.MainLinearUnit)))
 
-        ' Setting the radio buttons raises their CheckedChanged handlers, which ignore
-        ' _isDataRestore. They switch the group boxes, write CalculatinMode again, and the manual
-        ' one may ask to apply calculated dowels.
+        ' Setting the radio buttons raises their CheckedChanged handlers. They switch the group
+        ' boxes; the automatic one leaves the stored mode alone during a restore, the manual one
+        ' writes manual again and may ask to apply calculated dowels.
         Select Case _locPos.GeneralStatements.CalculatinMode
             Case CalculationModeType.Automatic
                 rBtn_automatic.Checked = True
@@ -233,7 +233,7 @@ Public Class frmOptions
             rBtn_manual.Checked = False
             SetEnabled(gbx_automatic, True)
             SetEnabled(gBx_manual, False)
-            _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
+            If Not _isDataRestore Then _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
 
         End If
     End Sub
@@ -604,12 +604,13 @@ Public Class frmOptions
 
 #Region "IntermediateDistance"
     ''' <summary>
-    ''' Not gated by _isDataRestore, so it also runs while values are restored.
+    ''' Not gated by _isDataRestore, so it also runs while values are restored; only the stored
+    ''' calculation mode is then left as it is.
     ''' </summary>
     Private Sub ckBx_InterDist_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckBx_InterDist.CheckedChanged
         _locPos.Geometry.BounderyConditions.InterDistChecked = ckBx_InterDist.Checked
         If ckBx_InterDist.Checked Then
-            _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
+            If Not _isDataRestore Then _locPos.GeneralStatements.CalculatinMode = CalculationModeType.Automatic
             _locPos.Geometry.BounderyConditions.IntermediateDistance(_locMeasureUnit.MainLinearUnit) = nEd_InterDist.GetValue(Of Double)()
         End If
         CheckBoxSetting()

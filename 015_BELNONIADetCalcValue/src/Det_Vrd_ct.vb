@@ -331,9 +331,9 @@ Public Class Det_Vrd_ct
     End Sub
 
     ''' <summary>
-    ''' Counts stirrups strictly between l1 and l2. An edge distance is used only when it is &gt; 0
-    ''' and shorter than the cone. Example: iw_l 200, e1 100, d_m 260 gives l1 -200, l2 490, width
-    ''' 690 mm. The count is stored in _neffdsl.
+    ''' Counts stirrups strictly between l1 and l2, at most Maxneffds. An edge distance is used only
+    ''' when it is &gt; 0 and shorter than the cone. Example: iw_l 200, e1 100, d_m 260 gives l1 -200,
+    ''' l2 490, width 690 mm. The count is stored in _neffds.
     ''' </summary>
     Private Sub detRhoX()
         Dim Ass As Double = 0        'Bügelquerschnitt Ass
@@ -363,10 +363,10 @@ Public Class Det_Vrd_ct
 
             myStirrup = _stirrupList.Item(i)
 
-            If myStirrup.AxleBase(Linear.mm) > l1 And myStirrup.AxleBase(Linear.mm) < l2 Then
+            If myStirrup.AxleBase(Linear.mm) > l1 And myStirrup.AxleBase(Linear.mm) < l2 And n < _Maxneffds Then
                 Ass += _As
                 n += 1
-                _neffdsl = n
+                _neffds = n
             End If
 
         Next
@@ -377,9 +377,9 @@ Public Class Det_Vrd_ct
 
 
     ''' <summary>
-    ''' A bar counts while cnom_f + ds + its corner distance stays under ymin + 10 mm. ymin is the
-    ''' smaller of cnom_f + 1.5*d_m and the component width. Example: 40 + 390 = 430 against a width
-    ''' of 600 gives 430.
+    ''' A bar counts while cnom_f + ds + its corner distance stays under ymin + 10 mm, at most
+    ''' Maxneffdsl bars. ymin is the smaller of cnom_f + 1.5*d_m and the component width. Example:
+    ''' 40 + 390 = 430 against a width of 600 gives 430.
     ''' </summary>
     Private Sub detRhoY()
 
@@ -405,10 +405,10 @@ Public Class Det_Vrd_ct
 
             l_Spalt = c_Beu + myBar.StirrupCornerDistance(Linear.mm)
 
-            If l_Spalt < ymin + 10 Then
+            If l_Spalt < ymin + 10 And n < _Maxneffdsl Then
                 Asl += _Asl
                 n += 1
-                _neffds = n
+                _neffdsl = n
             End If
 
         Next

@@ -340,4 +340,40 @@ Public Class CalculationTests
         Assert.That(factory.status.ErrorList.Select(Function(e) e.Message), Iz.Empty)
         Assert.That(factory.getBarlist.Count, Iz.EqualTo(6))
     End Sub
+
+    ''' <summary>
+    ''' A user dowel count beside a beam, which gets no sections and so takes a single dowel, is
+    ''' refused with the counts it may have, not as an unexpected error.
+    ''' </summary>
+    <Test>
+    Public Sub AUserDowelCountBesideABeamIsRefusedWithTheCountsItMayHave()
+        Dim pos = SlabPosition("DIN 1045-1", 40)
+        pos.Geometry.Component2.ConstrUnitKind = UnitKind.JoistSide
+        pos.Geometry.BounderyConditions.NumberOfThornsChecked = True
+        pos.Geometry.BounderyConditions.NumberOfThorns = 3
+        Dim errors = Calculate(pos).status.ErrorList
+        Assert.That(errors.Select(Function(e) e.Message), Has.Some.Contains("Dornanzahl kann zwischen 1 und 1 liegen."))
+    End Sub
+
+    ''' <summary>
+    ''' Vrd,ct takes at most Maxneffds stirrups of the punching cone into the reinforcement ratio:
+    ''' twelve stirrups close to the dowel give the ratio of nine.
+    ''' </summary>
+    <Test>
+    Public Sub VrdCtTakesNoMoreStirrupsOfTheConeThanItsMaximum()
+        Dim dowel = Selected(Calculate(SlabPosition("DIN 1045-1", 50))).CalcList(0)
+        Dim slab As New ComponentValues(250, 1000, 25, 25, 125, "C20/25", UnitKind.Slab)
+        Dim ratio = Function(count As Integer)
+                        Dim stirrups As New StirrupList
+                        For i = 1 To count
+                            Dim stirrup As New Stirrup
+                            stirrup.Diameter(Linear.mm) = 10
+                            stirrup.AxleBase(Linear.mm) = If(i Mod 2 = 1, 20, -20) * ((i + 1) \ 2)
+                            stirrups.Add(stirrup)
+                        Next
+                        dowel.CompValues1.stirrupList = stirrups
+                        Return New Det_Vrd_ct(dowel, slab, New Concr_Data("C20/25"), 1, 0).RohX
+                    End Function
+        Assert.That(ratio(12), Iz.EqualTo(ratio(9)))
+    End Sub
 End Class

@@ -334,6 +334,45 @@ Public Class MainWindowTests
         Assert.That(Model.Geometry.Component1.ConstrUnitKind & "/" & Model.Geometry.Component2.ConstrUnitKind, Iz.EqualTo(UnitKind.WallFace & "/" & UnitKind.JoistSide))
     End Sub
 
+    ''' <summary>
+    ''' The dowels taken over from a calculation of a joint without fire resistance get no
+    ''' fire-protection cuffs.
+    ''' </summary>
+    <Test>
+    Public Sub AcceptedResults_OfAJointWithoutFireResistance_GiveDowelsWithoutFireProtectionCuffs()
+        Menu("EditPositionToolStripMenuItem").PerformClick()
+        Model.Geometry.UnitJoint.FireResistance = UnitJoint.FireResistanceType.ohne
+        Calculation_StartedFromTheInput_EnablesTheResultItems()
+        Answering(DialogResult.Yes, AddressOf Find(Of Button)("ReceivePositionButton").PerformClick)
+        Dim dowels = Enumerable.Range(0, Model.Results.ThrustThornList.Count).Select(Function(i) Model.Results.ThrustThornList(i)).ToList()
+        Assert.That(dowels, Has.Count.GreaterThan(0))
+        Assert.That(dowels.Select(Function(d) d.FireProtectionCuff20 + d.FireProtectionCuff30), Has.All.EqualTo(0))
+        Menu("NewToolStripMenuItem").PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The options tab, shown a manual position whose interval box is stored checked and then an
+    ''' edge-distance (half-automatic) one, leaves each its own calculation mode.
+    ''' </summary>
+    <Test>
+    Public Sub OptionsTab_ShowingAnotherPosition_KeepsItsCalculationMode()
+        Dim manual = CalculationTests.SlabPosition("DIN 1045-1", 40)
+        manual.GeneralStatements.CalculatinMode = GeneralStatements.CalculationModeType.manual
+        manual.Geometry.BounderyConditions.InterDistChecked = True
+        Dim half = CalculationTests.SlabPosition("DIN 1045-1", 40)
+        half.GeneralStatements.CalculatinMode = GeneralStatements.CalculationModeType.halfautomatic
+        half.Geometry.BounderyConditions.EdgeDistanceChecked = True
+        Menu("EditPositionToolStripMenuItem").PerformClick()
+        Dim controller = CType(Services.GetService(GetType(IViewController)), IViewController)
+        Answering(DialogResult.No, Sub()
+                                       controller.Model = manual
+                                       controller.Model = half
+                                   End Sub)
+        Dim modes = manual.GeneralStatements.CalculatinMode & "/" & half.GeneralStatements.CalculatinMode
+        Menu("NewToolStripMenuItem").PerformClick()
+        Assert.That(modes, Iz.EqualTo(GeneralStatements.CalculationModeType.manual & "/" & GeneralStatements.CalculationModeType.halfautomatic))
+    End Sub
+
     ''' <summary>Runs the action while a timer gives the answer to each message box it shows.</summary>
     Private Shared Sub Answering(answer As DialogResult, action As Action)
         Using timer As New Timer With {.Interval = 50}

@@ -189,4 +189,31 @@ Public Class PrintingTests
             Next
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The results of a manual position without dowels cannot be written past the logo; the page
+    ''' says so in a message instead of ending there quietly.
+    ''' </summary>
+    <Test>
+    Public Sub ResultsThatCannotBeWritten_AreReported()
+        MainWindowTests.RunAsProgram(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "BELNONIA.Tests.Entry")).FullName)
+        Dim pos = CalculationTests.SlabPosition("DIN 1045-1", 40)
+        pos.GeneralStatements.CalculatinMode = Project.GeneralStatements.CalculationModeType.manual
+        CalculationTests.Calculate(pos)
+        Dim frame As New PageFrame
+        Dim subject = ResultsWithoutReinforcement(frame)
+        Dim messages As Integer
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim box = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+                    If box Is Nothing Then Return
+                    messages += 1
+                    box.DialogResult = DialogResult.OK
+                End Sub
+            timer.Start()
+            Render(frame, subject, 1).Dispose()
+        End Using
+        Assert.That(messages, Iz.EqualTo(1))
+    End Sub
 End Class
